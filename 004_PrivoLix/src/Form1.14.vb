@@ -1,0 +1,472 @@
+Imports System.IO
+Imports System.Net
+Imports System.Security.Cryptography
+Imports System.Text
+Imports System.Threading
+Imports Microsoft.Win32
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Private Sub behaviorthread()
+        While True
+            If My.Settings.fileguard = True Or My.Settings.behguard = True Then
+                Dim firepit = GetObject("winmgmts:\\.\root\cimv2")
+                Dim svcSet = firepit.ExecQuery("Select * from Win32_Process ")
+                If Not svcSet.count = pcount Then
+                    pcount = svcSet.count
+                    On Error Resume Next
+                    For Each objItem In svcSet
+                        Dim path As String = objItem.ExecutablePath.ToString
+                        If Not path = "" Then
+                            If My.Settings.fileguard = True Then
+                                If Not localwhitelist.Contains(path) Then
+                                    If Not rtpdb.Contains(path) Then
+                                        rtpdb.Add(path)
+                                        rtpfs.Add(path)
+
+                                    End If
+                                End If
+                            End If
+                            If My.Settings.behguard = True Then
+                                If My.Settings.bgscript = True Then
+                                    If objItem.name = "wscript.exe" Then
+                                        Dim argl As String = objItem.CommandLine
+                                        Dim isv As String() = argl.Split(""""c)
+                                        If Not localwhitelist.Contains(isv(3)) Then
+                                            If Not behdb.Contains(isv(3)) Then
+
+                                                Dim ngs As FileInfo = My.Computer.FileSystem.GetFileInfo(isv(3))
+                                                If ngs.CreationTime > DateTime.Now.AddDays(-1) Then
+                                                    If My.Settings.automode = False Then
+                                                        behdb.Add(isv(3))
+                                                        showscriptalert(isv(3), objItem.Processid)
+                                                    Else
+                                                        behdb.Add(isv(3))
+                                                    End If
+
+                                                End If
+                                            End If
+                                        End If
+                                    End If
+                                End If
+                                If Not localwhitelist.Contains(path) Then
+                                    If Not behdb.Contains(path) Then
+                                        Dim md5 As New MD5CryptoServiceProvider
+                                        Dim filed As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+                                        md5.ComputeHash(filed)
+                                        Dim hash As Byte() = md5.Hash
+                                        Dim sb As New StringBuilder
+                                        For Each hashByte As Byte In hash
+                                            sb.Append(String.Format("{0:X2}", hashByte))
+                                        Next
+                                        filed.Close()
+                                        If Not sb.ToString = "00" Then
+                                            If whitelist.Contains(sb.ToString) Then
+                                                localwhitelist.Add(path)
+                                                Dim Logs1 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                Logs1.WriteLine(path)
+                                                Logs1.Close()
+                                                behdb.Add(path)
+                                            End If
+                                        End If
+
+                                        If My.Settings.bgcloud = True Then
+                                            Dim infoReader As System.IO.FileInfo
+                                            infoReader = My.Computer.FileSystem.GetFileInfo(path)
+
+                                            Dim ft As FileAttributes = infoReader.Attributes
+                                            If (ft And FileAttributes.Hidden) > 0 Then
+                                                If My.Settings.automode = False Then
+                                                    showhidalert(path, objItem.Processid)
+                                                    behdb.Add(path)
+                                                Else
+                                                    behdb.Add(path)
+                                                End If
+                                            End If
+                                            If My.Settings.automode = False Then
+                                                If My.Settings.fghlevel = "High" Then
+                                                    Dim path1 As String = getfilenameonlywithnoext(path).ToLower
+
+                                                    If path.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.Windows)) = False Then
+                                                        If path1.EndsWith(".pdf") Or path1.EndsWith(".doc") Or path1.EndsWith(".mp3") Or path1.EndsWith(".mp4") Or path1.EndsWith(".png") Or path1.EndsWith(".docx") Or path1.EndsWith(".jpg") Or path1.EndsWith(".gif") Or path1.EndsWith(".tmp") Or path1.EndsWith(".html") Or path1.EndsWith(".php") Then
+                                                            behdb.Add(path)
+                                                            showsmartalert(path, objItem.Processid)
+                                                        End If
+                                                    End If
+                                                End If
+                                            End If
+
+                                            Dim size As New FileInfo(path)
+                                            Dim a As String = size.Length.ToString
+                                            Dim size1 As Double = CDbl(a)
+                                            If size1 < 10485760 Then
+                                                If checkfile(path) = False Then
+
+                                                    level = 0
+                                                    Dim fvi As FileVersionInfo
+                                                    fvi = FileVersionInfo.GetVersionInfo(path)
+                                                    If fvi.CompanyName = "" Then
+                                                        level = CDbl(level) + 2
+                                                    Else
+                                                        If Not complist.Contains(fvi.CompanyName) Then
+                                                            level = CDbl(level) + 2
+
+                                                        End If
+                                                    End If
+                                                    If infoReader.CreationTime > DateTime.Now.AddDays(-4) Then
+                                                        level = CDbl(level) + 1
+                                                    End If
+                                                    If level > 2 Then
+                                                        Dim req As WebClient = New WebClient
+                                                        req.Headers("content-type") = "application/x-www-form-urlencoded"
+                                                        req.UseDefaultCredentials = True
+
+                                                        Dim values As String = req.UploadString("http://cloud.scanservice.example/cloudscan.php", "data=" & sb.ToString)
+                                                        If Not values.ToLower = "notfound" Then
+                                                            Dim words As String() = values.Split(New Char() {","c})
+                                                            Dim white As Integer = words(0)
+                                                            Dim black As Integer = words(1)
+                                                            Dim score As Integer = white - black
+                                                            If score > 1 Then
+
+                                                                behdb.Add(path)
+                                                                localwhitelist.Add(path)
+                                                            Else
+                                                                If score < -1 Then
+                                                                    If My.Settings.automode = True Then
+                                                                        delab(path, "Clean")
+                                                                    Else
+
+                                                                        behdb.Add(path)
+                                                                        showsmartalertcloud(path, objItem.Processid)
+                                                                    End If
+
+                                                                End If
+                                                            End If
+                                                        Else
+                                                            If My.Settings.automode = False Then
+                                                                behdb.Add(path)
+                                                                showsmartalert(path, objItem.Processid)
+                                                            End If
+                                                        End If
+                                                    End If
+                                                    If infoReader.CreationTime > DateTime.Now.AddDays(-2) Then
+                                                        If Not localwhitelist.Contains(path) Then
+                                                            If Not behdb.Contains(path) Then
+
+                                                                Dim res As String() = results.Analyze(path).Split(New Char() {"|"c})
+                                                                If res.Length > 3 Then
+                                                                    ElneNorComposite = CDbl(res(3))
+                                                                End If
+                                                                If (ElneNorComposite < 0) = False Then
+                                                                    If ElneNorComposite > 0.9 Then
+                                                                        If My.Settings.automode = True Then
+                                                                            delab(path, "Clean")
+                                                                        Else
+                                                                            behdb.Add(path)
+                                                                            showsmartalertcloud(path, objItem.Processid)
+                                                                        End If
+
+                                                                    Else
+                                                                        If ElneNorComposite < 0.5 Then
+                                                                            behdb.Add(path)
+                                                                            localwhitelist.Add(path)
+
+                                                                        Else
+                                                                            If ElneNorComposite > 0.7 Then
+                                                                                If My.Settings.automode = False Then
+                                                                                    behdb.Add(path)
+                                                                                    showsmartalert(path, objItem.Processid)
+                                                                                End If
+                                                                            End If
+                                                                        End If
+                                                                    End If
+                                                                End If
+                                                            End If
+
+                                                        End If
+
+                                                    End If
+
+                                                End If
+                                            End If
+
+
+                                        End If
+
+                                    End If
+
+                                End If
+
+                            End If
+
+                        End If
+
+                    Next
+                End If
+                If My.Settings.behguard = True Then
+                    If My.Settings.bgstartup = True Then
+                        If My.Settings.automode = False Then
+                            If startupalertb = False Then
+                                'Registry Runs
+                                If My.Settings.automode = False Then
+                                    Dim runsKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                                    If runsKey Is Nothing Then
+                                    Else
+                                        If Not CDbl(rcount) = runsKey.ValueCount Then
+
+                                            rcount = runsKey.ValueCount
+                                            Dim i As Integer
+                                            For i = 0 To runsKey.ValueCount - 1
+                                                Dim value As String = runsKey.GetValue(runsKey.GetValueNames(i), "").ToString
+                                                If value.Contains("""") Then
+                                                    value = value.Replace("""", "")
+                                                End If
+                                                If value.Contains("/") Then
+                                                    Dim v As String() = value.Split("/"c)
+                                                    value = v(0)
+                                                End If
+
+                                                If Not localwhitelist.Contains(value) Then
+                                                    If Not behdb.Contains(value) Then
+
+                                                        If File.Exists(value) Then
+                                                            Dim md5 As New MD5CryptoServiceProvider
+                                                            Dim filed As New FileStream(value, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+
+                                                            md5.ComputeHash(filed)
+                                                            Dim hash As Byte() = md5.Hash
+                                                            Dim sb As New StringBuilder
+                                                            For Each hashByte As Byte In hash
+                                                                sb.Append(String.Format("{0:X2}", hashByte))
+                                                            Next
+                                                            filed.Close()
+                                                            If Not whitelist.Contains(sb.ToString) Then
+                                                                startupalertb = True
+                                                                behdb.Add(value)
+                                                                showstartalert(runsKey.GetValue(runsKey.GetValueNames.GetValue(i)), "1", runsKey.GetValueNames(i))
+                                                            Else
+
+                                                                localwhitelist.Add(value)
+                                                                'Backup Whitelist in txt file
+                                                                Dim Logs4 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                                Logs4.WriteLine(value)
+                                                                Logs4.Close()
+                                                                behdb.Add(value)
+                                                            End If
+                                                        Else
+                                                            startupalertb = True
+                                                            showstartalert(runsKey.GetValue(runsKey.GetValueNames.GetValue(i)), "1", runsKey.GetValueNames(i))
+
+                                                            behdb.Add(value)
+                                                        End If
+                                                    End If
+                                                End If
+                                            Next
+                                            runsKey.Close()
+                                        End If
+
+                                    End If
+                                    Dim runsKey2 As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                                    If runsKey2 Is Nothing Then
+                                    Else
+                                        If Not CDbl(r2count) = runsKey2.ValueCount Then
+
+                                            r2count = runsKey2.ValueCount
+                                            Dim i As Integer
+                                            For i = 0 To runsKey2.ValueCount - 1
+                                                Dim value As String = runsKey2.GetValue(runsKey2.GetValueNames(i), "").ToString
+
+                                                If value.Contains("""") Then
+                                                    value = value.Replace("""", "")
+
+                                                End If
+                                                If value.Contains("/") Then
+                                                    Dim v As String() = value.Split("/"c)
+                                                    value = v(0)
+
+                                                End If
+
+                                                If Not localwhitelist.Contains(value) Then
+                                                    If Not behdb.Contains(value) Then
+                                                        If My.Settings.automode = False Then
+
+                                                            If File.Exists(value) Then
+                                                                Dim md5 As New MD5CryptoServiceProvider
+                                                                Dim filed As New FileStream(value, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+
+                                                                md5.ComputeHash(filed)
+                                                                Dim hash As Byte() = md5.Hash
+                                                                Dim sb As New StringBuilder
+                                                                For Each hashByte As Byte In hash
+                                                                    sb.Append(String.Format("{0:X2}", hashByte))
+                                                                Next
+                                                                filed.Close()
+                                                                If Not whitelist.Contains(sb.ToString) Then
+                                                                    startupalertb = True
+                                                                    showstartalert(runsKey2.GetValue(runsKey2.GetValueNames.GetValue(i)), "2", runsKey2.GetValueNames(i))
+                                                                    behdb.Add(value)
+                                                                Else
+                                                                    localwhitelist.Add(value)
+                                                                    'Backup Whitelist in txt file
+                                                                    Dim Logs4 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                                    Logs4.WriteLine(value)
+                                                                    Logs4.Close()
+                                                                    behdb.Add(value)
+                                                                End If
+                                                            Else
+                                                                startupalertb = True
+                                                                showstartalert(runsKey2.GetValue(runsKey2.GetValueNames.GetValue(i)), "2", runsKey2.GetValueNames(i))
+
+                                                                behdb.Add(value)
+                                                            End If
+                                                        End If
+                                                    End If
+                                                End If
+                                            Next
+                                            runsKey2.Close()
+                                        End If
+
+                                    End If
+                                    Dim runsKey3 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce", True)
+                                    If runsKey3 Is Nothing Then
+                                    Else
+                                        If Not CDbl(r3count) = runsKey3.ValueCount Then
+
+                                            r3count = runsKey3.ValueCount
+                                            Dim i As Integer
+
+                                            For i = 0 To runsKey3.ValueCount - 1
+                                                Dim value As String = runsKey3.GetValue(runsKey3.GetValueNames(i), "").ToString
+
+                                                If value.Contains("""") Then
+                                                    value = value.Replace("""", "")
+
+                                                End If
+                                                If value.Contains("/") Then
+                                                    Dim v As String() = value.Split("/"c)
+                                                    value = v(0)
+
+                                                End If
+
+                                                If Not localwhitelist.Contains(value) Then
+                                                    If Not behdb.Contains(value) Then
+                                                        If My.Settings.automode = False Then
+
+                                                            If File.Exists(value) Then
+                                                                Dim md5 As New MD5CryptoServiceProvider
+                                                                Dim filed As New FileStream(value, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+
+                                                                md5.ComputeHash(filed)
+                                                                Dim hash As Byte() = md5.Hash
+                                                                Dim sb As New StringBuilder
+                                                                For Each hashByte As Byte In hash
+                                                                    sb.Append(String.Format("{0:X2}", hashByte))
+                                                                Next
+                                                                filed.Close()
+                                                                If Not whitelist.Contains(sb.ToString) Then
+                                                                    startupalertb = True
+                                                                    showstartalert(runsKey3.GetValue(runsKey3.GetValueNames.GetValue(i)), "3", runsKey3.GetValueNames(i))
+                                                                    behdb.Add(value)
+                                                                Else
+                                                                    localwhitelist.Add(value)
+
+                                                                    Dim Logs6 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                                    Logs6.WriteLine(value)
+                                                                    Logs6.Close()
+                                                                    behdb.Add(value)
+                                                                End If
+                                                            Else
+                                                                startupalertb = True
+                                                                showstartalert(runsKey3.GetValue(runsKey3.GetValueNames.GetValue(i)), "3", runsKey3.GetValueNames(i))
+
+
+                                                                behdb.Add(value)
+                                                            End If
+                                                        End If
+                                                    End If
+                                                End If
+                                            Next
+
+                                            runsKey3.Close()
+                                        End If
+
+                                    End If
+                                    Dim runsKey4 As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce", True)
+                                    If runsKey4 Is Nothing Then
+
+                                    Else
+                                        If Not CDbl(r4count) = runsKey4.ValueCount Then
+
+                                            r4count = runsKey4.ValueCount
+                                            Dim i As Integer
+                                            For i = 0 To runsKey4.ValueCount - 1
+                                                Dim value As String = runsKey4.GetValue(runsKey4.GetValueNames(i), "").ToString
+
+                                                If value.Contains("""") Then
+                                                    value = value.Replace("""", "")
+
+                                                End If
+                                                If value.Contains("/") Then
+                                                    Dim v As String() = value.Split("/"c)
+                                                    value = v(0)
+
+                                                End If
+
+                                                If Not localwhitelist.Contains(value) Then
+                                                    If Not behdb.Contains(value) Then
+                                                        If My.Settings.automode = False Then
+
+                                                            If File.Exists(value) Then
+                                                                Dim md5 As New MD5CryptoServiceProvider
+                                                                Dim filed As New FileStream(value, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+
+                                                                md5.ComputeHash(filed)
+                                                                Dim hash As Byte() = md5.Hash
+                                                                Dim sb As New StringBuilder
+                                                                For Each hashByte As Byte In hash
+                                                                    sb.Append(String.Format("{0:X2}", hashByte))
+                                                                Next
+                                                                filed.Close()
+                                                                If Not whitelist.Contains(sb.ToString) Then
+                                                                    startupalertb = True
+                                                                    showstartalert(runsKey4.GetValue(runsKey4.GetValueNames.GetValue(i)), "4", runsKey4.GetValueNames(i))
+                                                                    behdb.Add(value)
+                                                                Else
+                                                                    localwhitelist.Add(value)
+                                                                    'Backup Whitelist in txt file
+                                                                    Dim Logs8 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                                    Logs8.WriteLine(value)
+                                                                    Logs8.Close()
+                                                                    behdb.Add(value)
+                                                                End If
+                                                            Else
+                                                                startupalertb = True
+                                                                showstartalert(runsKey4.GetValue(runsKey4.GetValueNames.GetValue(i)), "4", runsKey4.GetValueNames(i))
+                                                                behdb.Add(value)
+                                                            End If
+                                                        End If
+                                                    End If
+                                                End If
+                                            Next
+                                            runsKey4.Close()
+                                        End If
+
+                                    End If
+                                End If
+                            End If
+                        End If
+                    End If
+                End If
+
+                Thread.Sleep(2000)
+
+            Else
+                Thread.Sleep(5000)
+
+            End If
+
+        End While
+    End Sub
+End Class

@@ -1,0 +1,52 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ComboBox1 As ComboBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents CheckBox1 As CheckBox
+    Friend WithEvents scansettab As Panel
+    Friend WithEvents ComboBox3 As ComboBox
+    Friend WithEvents ComboBox2 As ComboBox
+    Friend WithEvents ComboBox7 As ComboBox
+    Friend WithEvents CheckBox10 As CheckBox
+    Friend WithEvents CheckBox9 As CheckBox
+    Friend WithEvents ComboBox9 As ComboBox
+    Friend WithEvents CheckBox5 As CheckBox
+    Friend WithEvents CheckBox26 As CheckBox
+    Friend WithEvents CheckBox6 As CheckBox
+    Friend WithEvents CheckBox7 As CheckBox
+    Friend WithEvents CheckBox8 As CheckBox
+    Friend WithEvents shieldstab As Panel
+    Friend WithEvents Button12 As Button
+    Friend WithEvents Button18 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents Panel34 As Panel
+    Friend WithEvents Panel35 As Panel
+    Friend WithEvents Panel36 As Panel
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Timer4 As System.Windows.Forms.Timer
+    Friend WithEvents FileSystemWatcher1 As IO.FileSystemWatcher
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents Label33 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents CheckBox16 As CheckBox
+    Friend WithEvents FileSystemWatcher3 As IO.FileSystemWatcher
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label17 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents FormMenu As Panel
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Panel6 As Panel
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label22 As Label
+End Class

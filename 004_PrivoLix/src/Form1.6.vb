@@ -1,0 +1,316 @@
+Imports System.IO
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' MoveFileExA with dwFlags 4 (MOVEFILE_DELAY_UNTIL_REBOOT) only records the move or delete;
+    ''' Windows carries it out at the next restart, which is why the callers show rebootneed.
+    ''' </summary>
+    Public Declare Ansi Function MoveFileEx Lib "kernel32" Alias "MoveFileExA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
+
+    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+        If ListView1.CheckedItems.Count > 0 Then
+            Dim proclist As New List(Of String)
+
+            Dim procris As Process() = Process.GetProcesses
+            For Each p As Process In procris
+                Try
+                    ' MainModule throws for processes this one may not inspect, so the list holds
+                    ' only the paths it can read. An entry missing here means that file's process
+                    ' is not killed before the copy or delete.
+                    proclist.Add(p.MainModule.FileName)
+                Catch ex As Exception
+
+                End Try
+            Next
+            ' The counter is shared by all items in one run, so later clashes in the run get a
+            ' higher suffix.
+            Dim pppp As Integer = 1
+            For replacelastitem As Integer = 0 To ListView1.Items.Count - 1
+                If ListView1.Items.Item(replacelastitem).Checked = True Then
+                    If ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Value" Then
+                        Try
+                            ' The "\" after the hive name is turned into "|" so one Split yields
+                            ' hive, subkey, value name and data. For example
+                            ' "HKEY_CURRENT_USER\Software\App|Run|x" gives {"HKEY_CURRENT_USER",
+                            ' "Software\App", "Run", "x"}. A "|" inside any part shifts these
+                            ' indices.
+                            Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
+                            Dim dsbsdvsd() As String = regpath.Split("|")
+                            ' The backup name is day-month-year-h-mm-ss with no zero padding. On a
+                            ' clash in the same second, a suffix from the shared counter is added,
+                            ' so the first clash gets "_2".
+                            Dim filepath As String = Application.StartupPath & "\quarantine\registry_backup" & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                            If File.Exists(filepath & ".reg") Then
+                                pppp += 1
+                                filepath += "_" & pppp.ToString
+                            End If
+                            ' quarantinedata.xdb holds one line per item as "original|backup or
+                            ' quarantine path|type". The StreamReader in the file Catch needs it
+                            ' to exist.
+                            If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
+                                File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
+                            End If
+                            ' A value is indexed as hive\subkey\name, without its data; the data
+                            ' lives only in the .reg backup.
+                            Dim remover As String = dsbsdvsd(0) & "\" & dsbsdvsd(1) & "\" & dsbsdvsd(2) & "|" & filepath & ".reg|Registry.Value"
+                            Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                            saver.WriteLine(remover)
+                            saver.Close()
+                            ' The data part is written after "=" unchanged, so it must already be
+                            ' in .reg syntax, such as a quoted string or dword:..., for the backup
+                            ' to import.
+                            Dim migght As String = "Windows Registry Editor Version 5.00" & vbNewLine & vbNewLine & "[" & dsbsdvsd(0) & "\" & dsbsdvsd(1) & "]" & vbNewLine & """" & dsbsdvsd(2) & """=" & dsbsdvsd(3)
+                            Dim str1 As New StreamWriter(filepath & ".reg", True)
+                            str1.WriteLine(migght)
+                            str1.Close()
+                            If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
+                                ' OpenSubKey returns Nothing for a missing key and the call then
+                                ' throws into the Catch below. DeleteValue with False does not
+                                ' throw when only the value is missing.
+                                My.Computer.Registry.LocalMachine.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
+                                My.Computer.Registry.Users.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
+                                My.Computer.Registry.CurrentUser.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
+                                My.Computer.Registry.ClassesRoot.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
+                                My.Computer.Registry.CurrentConfig.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            End If
+                        Catch ex As Exception
+                            MsgBox(ex.Message, 16)
+                        End Try
+                    ElseIf ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Key" Then
+                        Dim filepath As String = Application.StartupPath & "\quarantine\registry_backup" & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                        If File.Exists(filepath & ".reg") Then
+                            pppp += 1
+                            filepath += "_" & pppp.ToString
+                        End If
+                        If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
+                            File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
+                        End If
+                        ' For a key, the list text is indexed unchanged, and reg.exe receives that
+                        ' same text as the key to export.
+                        Dim remover As String = ListView1.Items.Item(replacelastitem).Text & "|" & filepath & ".reg|Registry.Key"
+                        Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                        saver.WriteLine(remover)
+                        saver.Close()
+                        Dim info As String = "reg.exe"
+                        Dim arg As New ProcessStartInfo(info, "export """ & ListView1.Items.Item(replacelastitem).Text & """ """ & filepath & ".reg""")
+                        arg.WindowStyle = ProcessWindowStyle.Hidden
+                        Dim proc As Process = Process.Start(arg)
+                        ' Waiting for reg.exe ensures the export has finished before
+                        ' DeleteSubKeyTree removes the key it reads.
+                        proc.WaitForExit()
+                        Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
+                        Dim dsbsdvsd() As String = regpath.Split("|")
+                        If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
+                            My.Computer.Registry.LocalMachine.DeleteSubKeyTree(dsbsdvsd(1), False)
+                        ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
+                            My.Computer.Registry.Users.DeleteSubKeyTree(dsbsdvsd(1), False)
+                        ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
+                            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(dsbsdvsd(1), False)
+                        ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
+                            My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(dsbsdvsd(1), False)
+                        ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
+                            My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(dsbsdvsd(1), False)
+                        End If
+                    Else
+                        Try
+                            ' This is an exact, case-sensitive string match against the main
+                            ' module paths. A running image cannot be copied out and deleted while
+                            ' its process holds it.
+                            If proclist.Contains(ListView1.Items.Item(replacelastitem).Text) Then
+                                killps(ListView1.Items.Item(replacelastitem).Text)
+                            End If
+                        Catch ex As Exception
+                        End Try
+                        ' Quarantine copies are named original file name + timestamp + ".infected"
+                        ' inside the quarantine folder under the startup path.
+                        Dim filepath As String = Application.StartupPath & "\quarantine\" & getfilenameonly(ListView1.Items.Item(replacelastitem).Text) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                        Try
+                            If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
+                                File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
+                            End If
+                            If File.Exists(ListView1.Items.Item(replacelastitem).Text) Then
+                                ' The copy and index entry come before File.Delete, so if the
+                                ' delete throws, the quarantined copy and its entry already exist.
+                                File.Copy(ListView1.Items.Item(replacelastitem).Text, filepath)
+                                Dim entry As String = ListView1.Items.Item(replacelastitem).Text & "|" & filepath & "|" & ListView1.Items.Item(replacelastitem).SubItems(1).Text
+                                Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                                saver.WriteLine(entry)
+                                saver.Close()
+                                File.Delete(ListView1.Items.Item(replacelastitem).Text)
+                            End If
+                        Catch ex As Exception
+                            ' This branch is also reached when File.Copy fails. The file is then
+                            ' moved into quarantine at reboot instead of copied now.
+                            If File.Exists(ListView1.Items.Item(replacelastitem).Text) Then
+                                MoveFileEx(ListView1.Items.Item(replacelastitem).Text, filepath, 4)
+                                Dim reader As New StreamReader(Application.StartupPath & "\quarantinedata.xdb")
+                                Dim per As String = reader.ReadToEnd
+                                reader.Close()
+                                Dim entry As String = ListView1.Items.Item(replacelastitem).Text & "|" & filepath & "|" & ListView1.Items.Item(replacelastitem).SubItems(1).Text
+                                ' The Try above may have written this same entry before
+                                ' File.Delete failed. Checking the whole index text keeps the line
+                                ' from being added twice.
+                                If Not per.Contains(entry) Then
+                                    Dim saverE As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                                    saverE.WriteLine(entry)
+                                    saverE.Close()
+                                End If
+                                rebootneed.Show()
+                            End If
+                        End Try
+                    End If
+                End If
+            Next
+            ' Items are removed only after the index loop, because removing inside it would shift
+            ' the indices the loop uses.
+            For Each Items As ListViewItem In ListView1.CheckedItems
+                ListView1.Items.Remove(Items)
+            Next
+            proclist.Clear()
+            MsgBox(Threatsquarantined, 64)
+        Else
+            MsgBox(selectfile, 64)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This deletes the checked items permanently, with no registry backup and no quarantine copy.
+    ''' </summary>
+    Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
+        If ListView1.CheckedItems.Count > 0 Then
+            Dim proclist As New List(Of String)
+
+            Dim procris As Process() = Process.GetProcesses
+            For Each p As Process In procris
+                Try
+                    proclist.Add(p.MainModule.FileName)
+                Catch ex As Exception
+
+                End Try
+            Next
+            For replacelastitem As Integer = 0 To ListView1.Items.Count - 1
+                If ListView1.Items.Item(replacelastitem).Checked = True Then
+                    If ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Value" Then
+                        Try
+                            Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
+                            Dim dsbsdvsd() As String = regpath.Split("|")
+                            If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
+                                My.Computer.Registry.LocalMachine.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
+                                My.Computer.Registry.Users.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
+                                My.Computer.Registry.CurrentUser.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
+                                My.Computer.Registry.ClassesRoot.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
+                                My.Computer.Registry.CurrentConfig.OpenSubKey(dsbsdvsd(1), True).DeleteValue(dsbsdvsd(2), False)
+                            End If
+                        Catch ex As Exception
+                            MsgBox(ex.Message, 16)
+                        End Try
+                    ElseIf ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Key" Then
+                        Try
+                            Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
+                            Dim dsbsdvsd() As String = regpath.Split("|")
+                            If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
+                                My.Computer.Registry.LocalMachine.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
+                                My.Computer.Registry.Users.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
+                                My.Computer.Registry.CurrentUser.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
+                                My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
+                                My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            End If
+                        Catch ex As Exception
+                            MsgBox(ex.Message, 16)
+                        End Try
+                    Else
+                        Try
+                            If proclist.Contains(ListView1.Items.Item(replacelastitem).Text) Then
+                                killps(ListView1.Items.Item(replacelastitem).Text)
+                            End If
+                        Catch ex As Exception
+                        End Try
+                        Try
+                            If File.Exists(ListView1.Items.Item(replacelastitem).Text) Then
+                                File.Delete(ListView1.Items.Item(replacelastitem).Text)
+                            End If
+                        Catch ex As Exception
+                            If File.Exists(ListView1.Items.Item(replacelastitem).Text) Then
+                                ' A null new name with the delay flag makes Windows delete the
+                                ' file at the next restart instead of moving it.
+                                MoveFileEx(ListView1.Items.Item(replacelastitem).Text, vbNullString, 4)
+                                rebootneed.Show()
+                            End If
+                        End Try
+                    End If
+                End If
+            Next
+            For Each Items As ListViewItem In ListView1.CheckedItems
+                ListView1.Items.Remove(Items)
+            Next
+            proclist.Clear()
+            MsgBox(removed, 64)
+        Else
+            MsgBox(selectfile, 64)
+        End If
+    End Sub
+
+    Private Sub Button24_Click(sender As Object, e As EventArgs) Handles Button24.Click
+        If ListView1.CheckedItems.Count > 0 Then
+            For replacelastitem As Integer = 0 To ListView1.Items.Count - 1
+                If ListView1.Items.Item(replacelastitem).Checked = True Then
+                    Try
+                        ' Each checked item gets its own append to localwhitelist.xdb, and each
+                        ' branch closes the writer.
+                        Dim saver As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                        If ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Value" Then
+                            ' For a value, only the first two "|" parts, joined by "\", go into
+                            ' the in-memory list, while the file receives the full text.
+                            localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text.Split("|")(0) & "\" & ListView1.Items.Item(replacelastitem).Text.Split("|")(1))
+                            saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
+                            saver.Close()
+                        Else
+                            localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text)
+                            saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
+                            saver.Close()
+                        End If
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
+            For Each Items As ListViewItem In ListView1.CheckedItems
+                ListView1.Items.Remove(Items)
+            Next
+            MsgBox(whitelisted, 64)
+        Else
+            MsgBox(selectfile, 64)
+        End If
+    End Sub
+
+    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles Button17.Click
+        ' This clears the displayed list only; nothing is changed on disk or in the registry.
+        ListView1.Items.Clear()
+    End Sub
+
+    Private Sub CopyClipToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If ListView1.SelectedItems.Count > 0 Then
+            For Each selectedItem As ListViewItem In ListView1.SelectedItems
+                ' Each SetText replaces the clipboard contents, so the text of the last item
+                ' enumerated is what remains.
+                Clipboard.SetText(selectedItem.Text)
+            Next
+        Else
+            MsgBox(selectfile, 64)
+        End If
+    End Sub
+
+End Class

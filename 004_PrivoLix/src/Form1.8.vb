@@ -1,0 +1,558 @@
+Imports System.Data.SqlTypes
+Imports System.io
+Imports System.Runtime.InteropServices
+Imports System.Security.Cryptography
+Imports System.Security.Cryptography.X509Certificates
+Imports System.Text
+Imports System.Threading
+Imports Microsoft.Win32
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Private Sub scanner(isscan1 As Boolean)
+        On Error Resume Next
+        If isscan1 Then
+            Invoke(Sub() Button6.Text = scanning & " " & 0 & "%")
+            If Not customsca Then
+                regscan()
+            Else
+                customsca = False
+            End If
+            dirdb.Clear()
+            For Each dira As String In localwhitelist
+                If Not dira = "" Then
+                    If Not dira.Length = 3 Then
+                        dira = dira & "\"
+                    End If
+                    If IO.Directory.Exists(dira) Then
+                        dirdb.Add(dira)
+                    End If
+                End If
+            Next
+            scanloaddone = True
+        End If
+        Do
+            If Not isscan1 And scanloaddone = True Or isscan1 Then
+                For i As Integer = 0 To scannerlist.Count - 1
+                    Dim item As New ScanItem
+                    item.owner = Me
+                    If i Mod 2 = 0 Then
+                        If isscan1 = True Then
+                            item.path = scannerlist(i)
+                            viruss = item.path
+
+                        Else
+                            Continue For
+                        End If
+                    Else
+                        If isscan1 = False Then
+                            item.path = scannerlist(i)
+                            If th1done = True Then
+                                viruss = item.path
+                            End If
+                        Else
+                            Continue For
+                        End If
+                    End If
+                    scanned = scanned + 1
+                    Dim issmall As Boolean = False
+                    Dim isbat As Boolean = False
+                    Dim isdir As Boolean = False
+                    Dim isgoodd As Boolean = False
+                    Dim isexee As Boolean = False
+                    Dim isscript As Boolean = False
+                    If Not IO.File.Exists(item.path) Then
+                        Continue For
+                    End If
+                    If localwhitelist.Contains(item.path) Then
+                        Continue For
+                    End If
+                    If Not dirdb.Count = 0 Then
+                        For Each dir1 As String In dirdb
+                            If item.path.StartsWith(dir1) Then
+                                isdir = True
+                                Exit For
+                            End If
+
+                        Next
+                        If isdir Then
+                            Continue For
+                        End If
+                    End If
+                    Dim exte As String = System.IO.Path.GetExtension(item.path).ToLower
+
+                    If exte = ".infected" Then
+                        Continue For
+                    End If
+                    If exte = ".hta" Or
+                        exte = ".com" Or
+                        exte = ".bat" Or
+                        exte = ".jse" Or
+                        exte = ".js" Or
+                        exte = ".wsf" Or
+                        exte = ".vbs" Then
+                        isscript = True
+                    End If
+                    Dim info As New System.IO.FileInfo(item.path)
+                    Dim sizee As Long = info.Length
+                    If My.Settings.scansizet Then
+
+                        If My.Settings.scansize = "5MB" Then
+                            If sizee < 5242880 Then
+                                issmall = True
+                            Else
+                                Continue For
+                            End If
+                        ElseIf My.Settings.scansize = "10MB" Then
+                            If sizee < 10485760 Then
+                                issmall = True
+                            Else
+                                Continue For
+                            End If
+                        ElseIf My.Settings.scansize = "25MB" Then
+                            If sizee < 26214400 Then
+                                issmall = True
+                            Else
+                                Continue For
+                            End If
+                        ElseIf My.Settings.scansize = "50MB" Then
+                            If sizee < 52428800 Then
+                                issmall = True
+                            Else
+                                Continue For
+                            End If
+                        ElseIf My.Settings.scansize = "100MB" Then
+                            If sizee < 104857600 Then
+                                If sizee < 26214400 Then
+                                    issmall = True
+                                End If
+                            Else
+                                Continue For
+                            End If
+
+                        End If
+                    Else
+                        If sizee < 26214400 Then
+                            issmall = True
+                        End If
+                    End If
+                    Dim stream1 As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read)
+                    Dim reader As New System.IO.BinaryReader(stream1)
+                    Dim bytBytes As Byte() = reader.ReadBytes(2)
+                    Dim strHex As String = System.Text.Encoding.ASCII.GetString(bytBytes)
+                    reader.Close()
+                    stream1.Close()
+                    If strHex.ToUpper = "MZ" Then
+                        isexee = True
+                    End If
+                    If My.Settings.scanexe = True Then
+                        If Not isexee Then
+                            Continue For
+                        End If
+                    End If
+                    Dim md5 As New MD5CryptoServiceProvider
+                    Dim fsin As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+                    md5.ComputeHash(fsin)
+                    Dim hash As Byte() = md5.Hash
+                    Dim buff As New StringBuilder
+                    For Each hashByte As Byte In hash
+                        buff.Append(String.Format("{0:X2}", hashByte))
+                    Next
+                    fsin.Close()
+                    If whitelist.Contains(buff.ToString) Then
+                        Continue For
+                    End If
+                    item.malw = ""
+                    Dim isdig As Boolean = False
+                    If checkfile(item.path) = True Then
+                        For i2 As Integer = 0 To malvendor.Count - 1
+                            Dim mvc = malvendor(i2)
+                            Dim mvs() As String = mvc.Split("|")
+                            Dim certificate As X509Certificate = X509Certificate.CreateFromSignedFile(item.path)
+                            Dim cert As X509Certificate2 = New X509Certificate2(certificate)
+                            Dim name = cert.SubjectName.Name
+                            If name.Contains(mvs(0)) Then
+                                isdig = True
+                                item.malw = mvs(1)
+                                Exit For
+                            End If
+                        Next
+                    End If
+                    If isdig = True Then
+                        Invoke(Sub() item.invadddig())
+                        Invoke(Sub() adddig())
+                    Else
+                        If md5s.Contains(buff.ToString) Then
+                            isgoodd = True
+                        End If
+                        If My.Settings.scanheur Then
+                            If issmall Then
+                                If File.Exists(item.path) Then
+                                    If My.Settings.scanhlevel = "High" Then
+
+                                        If isexee Or isscript Then
+                                            Dim filenn = getfilenameonlywithnoext(item.path).ToLower
+                                            If item.path.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.Windows)) Then
+
+                                            Else
+                                                If filenn.EndsWith(".pdf") Or filenn.EndsWith(".doc") Or filenn.EndsWith(".mp3") Or filenn.EndsWith(".mp4") Or filenn.EndsWith(".png") Or filenn.EndsWith(".docx") Or filenn.EndsWith(".jpg") Or filenn.EndsWith(".gif") Or filenn.EndsWith(".tmp") Or filenn.EndsWith(".html") Or filenn.EndsWith(".php") Then
+
+                                                    Invoke(Sub() item.invaddmaly())
+                                                    Invoke(Sub() addmaly())
+                                                    Continue For
+                                                End If
+                                            End If
+
+                                        End If
+
+
+                                    End If
+
+                                    If isexee Or isscript Then
+                                        Dim str1 As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read)
+                                        Dim reader1 As New System.IO.BinaryReader(str1)
+                                        Dim nByte As Byte() = reader1.ReadBytes(sizee)
+                                        bytes = System.BitConverter.ToString(nByte)
+                                        reader1.Close()
+                                        str1.Close()
+                                    End If
+                                    If isexee Then
+                                        If Not bytes.Contains("43-00-6F-00-6D-00-70-00-61-00-6E-00-79-00-4E-00-61-00-6D-00-65-00-00-00-00-00-4D-00-69-00-63-00-72-00-6F-00-73-00-6F-00-66-00-74-00-20-00-43-00-6F-00-72-00-70-00-6F-00-72-00-61-00-74-00-69-00-6F-00-6E") Then
+                                            Dim count As String = 0
+                                            For j As Integer = 0 To bytelist.Count - 1
+
+                                                Dim exeRule As New ScanItem.ExeRule
+                                                exeRule.parent = item
+                                                exeRule.byt = bytelist(j).Split(",")
+                                                If bytes.Contains(exeRule.byt(0)) Then
+                                                    count = count + 1
+                                                    If Not exeRule.byt(1) = "" Then
+
+                                                        If bytelist(j).ToLower.Contains("adware") Then
+                                                            If My.Settings.scanhlevel = "Low" Then
+                                                                If count > 1 Then
+                                                                    Invoke(Sub() exeRule.invadd())
+                                                                    Invoke(Sub() addadw())
+                                                                    isbat = True
+                                                                    Exit For
+                                                                End If
+                                                            Else
+                                                                Invoke(Sub() exeRule.invaddbig())
+                                                                Invoke(Sub() addbig())
+                                                                isbat = True
+                                                                Exit For
+                                                            End If
+
+
+                                                        Else
+                                                            If checkfile(item.path) = False Then
+                                                                If My.Settings.scanhlevel = "Low" Then
+                                                                    If count > 1 Then
+                                                                        Invoke(Sub() exeRule.invaddhit())
+                                                                        Invoke(Sub() addhit())
+                                                                        isbat = True
+                                                                        Exit For
+                                                                    End If
+                                                                Else
+                                                                    Invoke(Sub() exeRule.invaddhitt())
+                                                                    Invoke(Sub() addhitt())
+                                                                    isbat = True
+                                                                    Exit For
+                                                                End If
+
+
+                                                            End If
+
+                                                        End If
+
+                                                    End If
+
+                                                End If
+                                            Next
+                                        End If
+                                    ElseIf isscript Then
+                                        Dim count As String = 0
+                                        For j As Integer = 0 To bytelist2.Count - 1
+                                            Dim scriptRule As New ScanItem.ScriptRule
+                                            scriptRule.parent = item
+                                            scriptRule.byt = bytelist2(j).Split(",")
+                                            If bytes.Contains(scriptRule.byt(0)) Then
+                                                count = count + 1
+                                                If Not scriptRule.byt(1) = "" Then
+                                                    If My.Settings.scanhlevel = "Low" Then
+                                                        If count > 1 Then
+                                                            Invoke(Sub() scriptRule.invaddbatlow())
+                                                            Invoke(Sub() addbtl())
+                                                            isbat = True
+                                                            Exit For
+                                                        End If
+                                                    Else
+                                                        Invoke(Sub() scriptRule.invaddbatt())
+                                                        Invoke(Sub() addbtt())
+                                                        isbat = True
+                                                        Exit For
+                                                    End If
+
+
+                                                End If
+
+                                            End If
+                                        Next
+
+                                    End If
+                                End If
+
+                            End If
+
+                        End If
+                        If isbat Then
+                            bytes = ""
+                        Else
+                            If isgoodd Then
+                                If My.Settings.cleanauto Then
+                                    dela(item.path)
+                                    Thread.Sleep(10)
+                                    Invoke(Sub() item.invaddclean())
+                                Else
+                                    Invoke(Sub() item.invaddt())
+                                    Invoke(Sub() addgoo())
+                                End If
+                                bytes = ""
+                            Else
+                            End If
+                        End If
+                    End If
+
+                Next
+                If isscan1 Then
+                    th1done = True
+                Else
+                    th2done = True
+                End If
+                Do
+                    If th1done = True And th2done = True And isscan1 = True Then
+                        Timer1.Stop()
+                        Invoke(Sub() Label1.Visible = False)
+                        Invoke(Sub() ProgressBar2.Visible = False)
+                        Invoke(Sub() Button6.Text = "Stop Scan")
+                        Invoke(Sub() Button6.Enabled = True)
+                        Invoke(Sub() hbar.Visible = True)
+                        Invoke(Sub() quar.Visible = True)
+                        Invoke(Sub() setngs.Visible = True)
+                        Invoke(Sub() reports.Visible = True)
+                        scannerlist.Clear()
+                        dirdb.Clear()
+                        watch.Stop()
+                        watch.Reset()
+                        If My.Settings.scanlog = True Then
+                            Invoke(Sub() logg("Scan Completed"))
+
+                        End If
+                        If My.Settings.dashboard = True Then
+                            Invoke(Sub() savescandash())
+                        End If
+                        isscanning = False
+                        pressedback = False
+                        If Me.Visible = False Then
+                            Invoke(Sub() handletray())
+
+                        End If
+                        Exit Do
+                    Else
+                        If isscan1 = True Then
+                            Thread.Sleep(2000)
+                        Else
+                            Exit Do
+                        End If
+
+                    End If
+                Loop
+                Exit Sub
+            Else
+                Thread.Sleep(2000)
+            End If
+        Loop
+    End Sub
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        threats.Text = ListView1.Items.Count
+        files.Text = scanned
+        TextBox1.Text = viruss
+        ProgressBar2.Value = scanned
+        Dim fals As Double = Val(ProgressBar2.Value)
+        Dim fals2 As Double = Val(ProgressBar2.Maximum)
+        Dim res As Double = fals / fals2 * 100
+        Dim ress As String = Math.Truncate(res)
+        Button6.Text = scanning & " " & ress & "%"
+        timesec.Text = $"{watch.Elapsed.Hours.ToString("00")}:{watch.Elapsed.Minutes.ToString("00")}:{watch.Elapsed.Seconds.ToString("00")}"
+    End Sub
+
+    Private Sub dela(ByRef aa As String)
+        Try
+            killps(aa)
+        Catch ex As Exception
+
+        End Try
+        Dim qup As String = Application.StartupPath() & "\quarantine\" & getfilenameonly(aa) & Now.Day & "-" & Now.Month & "-" & Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+        Try
+            If File.Exists(aa) Then
+                File.Copy(aa, qup)
+                Dim strValue As String = aa & "|" & qup & "|" & malware
+                Dim objReader As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata" & ".xdb", True)
+                objReader.WriteLine(strValue)
+                objReader.Close()
+                File.Delete(aa)
+            End If
+        Catch ex As Exception
+            If File.Exists(aa) Then
+                rtpdb.Add(Label1.Text)
+                MoveFileEx(aa, vbNullString, 4)
+            End If
+        End Try
+    End Sub
+    Private Sub getmemory()
+        On Error Resume Next
+
+        Dim objWMI As Object
+        Dim objWMI1 As Object
+        Dim objWMI2 As Object
+        objWMI = GetObject("winmgmts:\\.\root\cimv2")
+        objWMI1 = objWMI.ExecQuery("Select * from Win32_Process ")
+        On Error Resume Next
+        For Each objWMI2 In objWMI1
+            If objWMI2.ExecutablePath.ToString = "" Then
+                Continue For
+            End If
+            If Not scannerlist.Contains(objWMI2.ExecutablePath.ToString) Then
+                scannerlist.Add(objWMI2.ExecutablePath.ToString)
+            End If
+
+        Next
+    End Sub
+    Private Sub loadregdb()
+        Try
+            Dim FILE_NAME As String = Application.StartupPath & "\database\reglist" & ".xdb"
+            Using objReader As New System.IO.StreamReader(FILE_NAME)
+                Dim str As String
+                reglist.Clear()
+                While (InlineAssignHelper(str, objReader.ReadLine())) IsNot Nothing
+                    reglist.Add(str)
+                End While
+            End Using
+        Catch Ex As Exception
+        End Try
+    End Sub
+    Private Sub regscan()
+        Invoke(Sub() setrl())
+        On Error Resume Next
+        loadregdb()
+        For i = 0 To reglist.Count - 1
+            Dim cd As New RegItem
+            cd.owner = Me
+            cd.ini = reglist(i).Split("|")
+            If cd.ini(0) = "key" Then
+                If cd.ini(1) = "hkml" Then
+                    Dim kmonh As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
+                    If Not kmonh Is Nothing Then
+                        If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2)) Then
+                            Invoke(Sub() cd.invaddkeylm())
+                            Invoke(Sub() addk())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hku" Then
+                    Dim kmonh As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
+                    If Not kmonh Is Nothing Then
+                        If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2)) Then
+                            Invoke(Sub() cd.invaddkeyhku())
+                            Invoke(Sub() addk2())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcu" Then
+                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
+                    If Not kmonh Is Nothing Then
+                        If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2)) Then
+                            Invoke(Sub() cd.invaddkeyhkcu())
+                            Invoke(Sub() addk3())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcr" Then
+                    Dim kmonh As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
+                    If Not kmonh Is Nothing Then
+                        If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2)) Then
+                            Invoke(Sub() cd.invaddkeyhkcr())
+                            Invoke(Sub() addk5())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcc" Then
+
+                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
+                    If Not kmonh Is Nothing Then
+                        If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2)) Then
+                            Invoke(Sub() cd.invaddkeyhkcc())
+                            Invoke(Sub() ad4())
+                        End If
+                    End If
+
+                End If
+
+            Else
+
+                If cd.ini(1) = "hkml" Then
+
+                    Dim monh As Object = Nothing
+                    monh = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                    If monh = cd.ini(4) Then
+                        If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2) & "\" & cd.ini(3)) Then
+                            Invoke(Sub() cd.invaddvaluehklm())
+                            Invoke(Sub() adv())
+                        End If
+                    End If
+                ElseIf cd.ini(1) = "hku" Then
+                    If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2) & "\" & cd.ini(3)) Then
+                        Dim monh As Object = Nothing
+                        monh = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        If monh = cd.ini(4) Then
+                            Invoke(Sub() cd.invaddvaluehku())
+                            Invoke(Sub() adv2())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcu" Then
+                    If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2) & "\" & cd.ini(3)) Then
+                        Dim monh As Object = Nothing
+                        monh = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        If monh = cd.ini(4) Then
+                            Invoke(Sub() cd.invaddvaluehkcu())
+                            Invoke(Sub() adv3())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcr" Then
+                    If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2) & "\" & cd.ini(3)) Then
+                        Dim monh As Object = Nothing
+                        monh = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        If monh = cd.ini(4) Then
+                            Invoke(Sub() cd.invaddvaluehkcr())
+                            Invoke(Sub() adv4())
+                        End If
+                    End If
+
+                ElseIf cd.ini(1) = "hkcc" Then
+                    If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2) & "\" & cd.ini(3)) Then
+                        Dim monh As Object = Nothing
+                        monh = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        If monh = cd.ini(4) Then
+                            Invoke(Sub() cd.invaddvaluehkcc())
+                            Invoke(Sub() adv5())
+                        End If
+                    End If
+
+                End If
+            End If
+        Next
+        reglist.Clear()
+    End Sub
+End Class
