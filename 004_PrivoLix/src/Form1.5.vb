@@ -6,7 +6,6 @@ Imports System.Security.Principal
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private custom As Thread
     Private Sub Timer6_Tick(sender As Object, e As EventArgs) Handles Timer6.Tick
         ' The folder request is checked first, so if both request files exist, the file request
         ' waits until this scan has ended.

@@ -3,12 +3,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' MoveFileExA with dwFlags 4 (MOVEFILE_DELAY_UNTIL_REBOOT) only records the move or delete;
-    ''' Windows carries it out at the next restart, which is why the callers show rebootneed.
-    ''' </summary>
-    Public Declare Ansi Function MoveFileEx Lib "kernel32" Alias "MoveFileExA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
-
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
         If ListView1.CheckedItems.Count > 0 Then
             Dim proclist As New List(Of String)

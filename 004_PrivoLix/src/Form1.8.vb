@@ -179,8 +179,8 @@ Partial Public Class Form1
                         Next
                     End If
                     If isdig = True Then
-                        Invoke(Sub() item.invadddig())
-                        Invoke(Sub() adddig())
+                        Invoke(New MethodInvoker(AddressOf item.invadddig))
+                        Invoke(New MethodInvoker(AddressOf adddig))
                     Else
                         If md5s.Contains(buff.ToString) Then
                             isgoodd = True
@@ -197,8 +197,8 @@ Partial Public Class Form1
                                             Else
                                                 If filenn.EndsWith(".pdf") Or filenn.EndsWith(".doc") Or filenn.EndsWith(".mp3") Or filenn.EndsWith(".mp4") Or filenn.EndsWith(".png") Or filenn.EndsWith(".docx") Or filenn.EndsWith(".jpg") Or filenn.EndsWith(".gif") Or filenn.EndsWith(".tmp") Or filenn.EndsWith(".html") Or filenn.EndsWith(".php") Then
 
-                                                    Invoke(Sub() item.invaddmaly())
-                                                    Invoke(Sub() addmaly())
+                                                    Invoke(New MethodInvoker(AddressOf item.invaddmaly))
+                                                    Invoke(New MethodInvoker(AddressOf addmaly))
                                                     Continue For
                                                 End If
                                             End If
@@ -231,14 +231,14 @@ Partial Public Class Form1
                                                         If bytelist(j).ToLower.Contains("adware") Then
                                                             If My.Settings.scanhlevel = "Low" Then
                                                                 If count > 1 Then
-                                                                    Invoke(Sub() exeRule.invadd())
-                                                                    Invoke(Sub() addadw())
+                                                                    Invoke(New MethodInvoker(AddressOf exeRule.invadd))
+                                                                    Invoke(New MethodInvoker(AddressOf addadw))
                                                                     isbat = True
                                                                     Exit For
                                                                 End If
                                                             Else
-                                                                Invoke(Sub() exeRule.invaddbig())
-                                                                Invoke(Sub() addbig())
+                                                                Invoke(New MethodInvoker(AddressOf exeRule.invaddbig))
+                                                                Invoke(New MethodInvoker(AddressOf addbig))
                                                                 isbat = True
                                                                 Exit For
                                                             End If
@@ -248,14 +248,14 @@ Partial Public Class Form1
                                                             If checkfile(item.path) = False Then
                                                                 If My.Settings.scanhlevel = "Low" Then
                                                                     If count > 1 Then
-                                                                        Invoke(Sub() exeRule.invaddhit())
-                                                                        Invoke(Sub() addhit())
+                                                                        Invoke(New MethodInvoker(AddressOf exeRule.invaddhit))
+                                                                        Invoke(New MethodInvoker(AddressOf addhit))
                                                                         isbat = True
                                                                         Exit For
                                                                     End If
                                                                 Else
-                                                                    Invoke(Sub() exeRule.invaddhitt())
-                                                                    Invoke(Sub() addhitt())
+                                                                    Invoke(New MethodInvoker(AddressOf exeRule.invaddhitt))
+                                                                    Invoke(New MethodInvoker(AddressOf addhitt))
                                                                     isbat = True
                                                                     Exit For
                                                                 End If
@@ -281,14 +281,14 @@ Partial Public Class Form1
                                                 If Not scriptRule.byt(1) = "" Then
                                                     If My.Settings.scanhlevel = "Low" Then
                                                         If count > 1 Then
-                                                            Invoke(Sub() scriptRule.invaddbatlow())
-                                                            Invoke(Sub() addbtl())
+                                                            Invoke(New MethodInvoker(AddressOf scriptRule.invaddbatlow))
+                                                            Invoke(New MethodInvoker(AddressOf addbtl))
                                                             isbat = True
                                                             Exit For
                                                         End If
                                                     Else
-                                                        Invoke(Sub() scriptRule.invaddbatt())
-                                                        Invoke(Sub() addbtt())
+                                                        Invoke(New MethodInvoker(AddressOf scriptRule.invaddbatt))
+                                                        Invoke(New MethodInvoker(AddressOf addbtt))
                                                         isbat = True
                                                         Exit For
                                                     End If
@@ -312,10 +312,10 @@ Partial Public Class Form1
                                 If My.Settings.cleanauto Then
                                     dela(item.path)
                                     Thread.Sleep(10)
-                                    Invoke(Sub() item.invaddclean())
+                                    Invoke(New MethodInvoker(AddressOf item.invaddclean))
                                 Else
-                                    Invoke(Sub() item.invaddt())
-                                    Invoke(Sub() addgoo())
+                                    Invoke(New MethodInvoker(AddressOf item.invaddt))
+                                    Invoke(New MethodInvoker(AddressOf addgoo))
                                 End If
                                 bytes = ""
                             Else
@@ -454,8 +454,8 @@ Partial Public Class Form1
                     Dim kmonh As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2)) Then
-                            Invoke(Sub() cd.invaddkeylm())
-                            Invoke(Sub() addk())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddkeylm))
+                            Invoke(New MethodInvoker(AddressOf addk))
                         End If
                     End If
 
@@ -463,8 +463,8 @@ Partial Public Class Form1
                     Dim kmonh As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
                         If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2)) Then
-                            Invoke(Sub() cd.invaddkeyhku())
-                            Invoke(Sub() addk2())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddkeyhku))
+                            Invoke(New MethodInvoker(AddressOf addk2))
                         End If
                     End If
 
@@ -472,8 +472,8 @@ Partial Public Class Form1
                     Dim kmonh As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
                         If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2)) Then
-                            Invoke(Sub() cd.invaddkeyhkcu())
-                            Invoke(Sub() addk3())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcu))
+                            Invoke(New MethodInvoker(AddressOf addk3))
                         End If
                     End If
 
@@ -481,8 +481,8 @@ Partial Public Class Form1
                     Dim kmonh As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
                         If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2)) Then
-                            Invoke(Sub() cd.invaddkeyhkcr())
-                            Invoke(Sub() addk5())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcr))
+                            Invoke(New MethodInvoker(AddressOf addk5))
                         End If
                     End If
 
@@ -491,8 +491,8 @@ Partial Public Class Form1
                     Dim kmonh As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
                         If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2)) Then
-                            Invoke(Sub() cd.invaddkeyhkcc())
-                            Invoke(Sub() ad4())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcc))
+                            Invoke(New MethodInvoker(AddressOf ad4))
                         End If
                     End If
 
@@ -506,8 +506,8 @@ Partial Public Class Form1
                     monh = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
                     If monh = cd.ini(4) Then
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                            Invoke(Sub() cd.invaddvaluehklm())
-                            Invoke(Sub() adv())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddvaluehklm))
+                            Invoke(New MethodInvoker(AddressOf adv))
                         End If
                     End If
                 ElseIf cd.ini(1) = "hku" Then
@@ -515,8 +515,8 @@ Partial Public Class Form1
                         Dim monh As Object = Nothing
                         monh = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
                         If monh = cd.ini(4) Then
-                            Invoke(Sub() cd.invaddvaluehku())
-                            Invoke(Sub() adv2())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddvaluehku))
+                            Invoke(New MethodInvoker(AddressOf adv2))
                         End If
                     End If
 
@@ -525,8 +525,8 @@ Partial Public Class Form1
                         Dim monh As Object = Nothing
                         monh = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
                         If monh = cd.ini(4) Then
-                            Invoke(Sub() cd.invaddvaluehkcu())
-                            Invoke(Sub() adv3())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcu))
+                            Invoke(New MethodInvoker(AddressOf adv3))
                         End If
                     End If
 
@@ -535,8 +535,8 @@ Partial Public Class Form1
                         Dim monh As Object = Nothing
                         monh = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
                         If monh = cd.ini(4) Then
-                            Invoke(Sub() cd.invaddvaluehkcr())
-                            Invoke(Sub() adv4())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcr))
+                            Invoke(New MethodInvoker(AddressOf adv4))
                         End If
                     End If
 
@@ -545,8 +545,8 @@ Partial Public Class Form1
                         Dim monh As Object = Nothing
                         monh = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
                         If monh = cd.ini(4) Then
-                            Invoke(Sub() cd.invaddvaluehkcc())
-                            Invoke(Sub() adv5())
+                            Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcc))
+                            Invoke(New MethodInvoker(AddressOf adv5))
                         End If
                     End If
 

@@ -112,7 +112,7 @@ Partial Public Class Form1
     ''' Returns a zero handle on failure. Every non-zero handle has to be released with CloseHandle,
     ''' or the thread object stays open for the life of this process.
     ''' </summary>
-    Declare Function OpenThread Lib "kernel32.dll" (ByVal dwDesiredAccess As ThreadAccess, ByVal bInheritHandle As Boolean, ByVal dwThreadId As UInt32) As IntPtr
+    Declare Function OpenThread Lib "kernel32.dll" (ByVal dwDesiredAccess As askalert.ThreadAccess, ByVal bInheritHandle As Boolean, ByVal dwThreadId As UInt32) As IntPtr
     ''' <summary>
     ''' Returns the thread's previous suspend count, or &amp;HFFFFFFFF on failure. Each call raises
     ''' the count by one, and the thread runs again only once the count is back at zero.
