@@ -520,4 +520,81 @@ Partial Public Class Form1
         settingstab.Visible = True
     End Sub
 
+    ''' <summary>
+    ''' Closure holders for quarantine_Load, which fills the history page from a background thread;
+    ''' their methods run on the UI thread. vars holds the form and the current quarantinedata.xdb
+    ''' line split at "|" (original|quarantined|threat name).
+    ''' </summary>
+    Public Class vars
+        Public fn As Form1
+        Public spli() As String
+    End Class
+
+    ''' <summary>
+    ''' Builds one ListView2 row the way Button25_Click does: threat name ("Unknown" for a
+    ''' two-field line), file name, original path, quarantined path.
+    ''' </summary>
+    Public Class vars22
+        Public fn As vars
+        Public item As ListViewItem
+
+        Sub dec()
+            item = fn.fn.ListView2.Items.Add("Unknown", 0)
+        End Sub
+
+        Sub dec2()
+            item = fn.fn.ListView2.Items.Add(fn.spli(2), 0)
+        End Sub
+
+        Sub dec3()
+            item.SubItems.Add(fn.fn.getfilenameonly(fn.spli(0)))
+        End Sub
+
+        Sub dec4()
+            item.SubItems.Add(fn.spli(0))
+        End Sub
+
+        Sub dec5()
+            item.SubItems.Add(fn.spli(1))
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' One log file: fn2 lists its path in ListView3.
+    ''' </summary>
+    Public Class vars2
+        Public fn As Form1
+        Public logpath As String
+
+        Sub New(ByVal other As vars2)
+            If other IsNot Nothing Then
+                fn = other.fn
+                logpath = other.logpath
+            End If
+        End Sub
+
+        Sub fn2()
+            fn.ListView3.Items.Add(logpath)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' One local whitelist entry: fn2 lists it in ListView4.
+    ''' </summary>
+    Public Class vars3
+        Public fn As Form1
+        Public comp As String
+
+        Sub New(ByVal other As vars3)
+            If other IsNot Nothing Then
+                fn = other.fn
+                comp = other.comp
+            End If
+        End Sub
+
+        Sub fn2()
+            fn.ListView4.Items.Add(comp)
+        End Sub
+    End Class
+
 End Class

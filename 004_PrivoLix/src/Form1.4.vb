@@ -640,4 +640,50 @@ Partial Public Class Form1
     End Sub
 
 
+    ''' <summary>
+    ''' Queues every file under the folder into scannerlist, walking the subfolders one by one so a
+    ''' folder that can't be read is passed over and the walk goes on.
+    ''' </summary>
+    Private Sub foo(ByVal folder As String)
+        Try
+            For Each filePath As String In Directory.GetFiles(folder)
+                scannerlist.Add(filePath)
+                ffcount = ffcount + 1
+                viruss = loadingscan & "- " & ffcount
+            Next
+        Catch ex As Exception
+        End Try
+        Try
+            For Each subfolder As String In Directory.GetDirectories(folder)
+                foo(subfolder)
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the UI thread once the files are queued: the progress bar counts up to them.
+    ''' </summary>
+    Private Sub addlistviewitem()
+        ProgressBar2.Maximum = scannerlist.Count
+    End Sub
+
+    Private Sub addvirusdb()
+        addlistviewitem()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the scan as running: the end of a scan hides the progress bar and Label1, and the
+    ''' pause button is enabled only while a scan runs.
+    ''' </summary>
+    Private Sub startscancon()
+        ProgressBar2.Visible = True
+        Label1.Visible = True
+        Button14.Enabled = True
+    End Sub
+
+    Private Sub starttimer()
+        startscancon()
+    End Sub
+
 End Class

@@ -22,7 +22,7 @@ Partial Public Class Form1
             For Each dira As String In localwhitelist
                 If Not dira = "" Then
                     If Not dira.Length = 3 Then
-                        dira = dira & "\"
+                        dira = dira & IO.Path.DirectorySeparatorChar
                     End If
                     If IO.Directory.Exists(dira) Then
                         dirdb.Add(dira)
@@ -345,11 +345,11 @@ Partial Public Class Form1
                         watch.Stop()
                         watch.Reset()
                         If My.Settings.scanlog = True Then
-                            Invoke(Sub() logg("Scan Completed"))
+                            Invoke(Sub() savelog())
 
                         End If
                         If My.Settings.dashboard = True Then
-                            Invoke(Sub() savescandash())
+                            Invoke(Sub() publiclog())
                         End If
                         isscanning = False
                         pressedback = False
@@ -555,4 +555,324 @@ Partial Public Class Form1
         Next
         reglist.Clear()
     End Sub
+
+    ''' <summary>
+    ''' True when the file carries an Authenticode signature: reading the signer's certificate
+    ''' throws for an unsigned file.
+    ''' </summary>
+    Private Function checkfile(ByVal path As String) As Boolean
+        Try
+            X509Certificate.CreateFromSignedFile(path)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    Private Function getfilenameonly(ByVal fullpath As String) As String
+        Return askalert.getfilenameonly(fullpath)
+    End Function
+
+    Private Function getfilenameonlywithnoext(ByVal fullpath As String) As String
+        Return vault.getfilenamewithext(fullpath)
+    End Function
+
+    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
+        target = value
+        Return value
+    End Function
+
+    Private Sub SaveFromResources(ByVal filePath As String, ByVal resource As Byte())
+        My.Computer.FileSystem.WriteAllBytes(filePath, resource, False)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the scanner's lists from the database folder: MD5s of known malware, the heuristic
+    ''' rules for executables and for scripts, MD5s of known good files, signer|threat name pairs
+    ''' and known company names. A missing file leaves its list empty.
+    ''' </summary>
+    Private Sub loaddb()
+        readdb(md5s, "viruslist", "dailylist")
+        readdb(bytelist, "heurlist")
+        readdb(bytelist2, "heurblist")
+        readdb(whitelist, "whitelist", "dailywl")
+        readdb(malvendor, "malvendor")
+        readdb(complist, "complist")
+    End Sub
+
+    Private Sub readdb(ByVal list As List(Of String), ByVal ParamArray names() As String)
+        list.Clear()
+        For Each name As String In names
+            Try
+                list.AddRange(File.ReadAllLines(Application.StartupPath & "\database\" & name & ".xdb"))
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A registry value is written to the file as "key|name|data" and held in memory as
+    ''' "key\name", the form regscan looks up (see Button24_Click).
+    ''' </summary>
+    Private Sub loadwhitelist()
+        localwhitelist.Clear()
+        For Each line As String In File.ReadAllLines(Application.StartupPath & "\localwhitelist.xdb")
+            If line.Contains("|") Then line = line.Split("|")(0) & "\" & line.Split("|")(1)
+            localwhitelist.Add(line)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Ends the first process whose image is the given file, compared without case. Processes
+    ''' whose modules can't be read are skipped.
+    ''' </summary>
+    Private Sub killps(ByVal path As String)
+        For Each p As Process In Process.GetProcesses()
+            Dim modpath As String
+            Try
+                modpath = p.Modules(0).FileName
+            Catch ex As Exception
+                modpath = "n/a"
+            End Try
+            If Not modpath = "n/a" Then
+                If String.Compare(modpath, path, StringComparison.InvariantCultureIgnoreCase) = 0 Then
+                    Try
+                        ZwTerminateProcess(p.Handle, 0)
+                    Catch ex As Exception
+                    End Try
+                    Exit Sub
+                End If
+            End If
+        Next
+    End Sub
+
+    Private Sub setrl()
+        viruss = Registryscan
+    End Sub
+
+    Private Sub handletray()
+        scancomplete.Show()
+    End Sub
+
+#Region "Detection counters"
+    ''' <summary>
+    ''' Each runs on the UI thread right after a detection of its kind is listed, and brings the
+    ''' threats count up to date.
+    ''' </summary>
+    Private Sub adddig()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addmaly()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addadw()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addbig()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addhit()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addhitt()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addbtl()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addbtt()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addgoo()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addk()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addk2()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addk3()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub addk5()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub ad4()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adv()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adv2()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adv3()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adv4()
+        threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adv5()
+        threats.Text = ListView1.Items.Count
+    End Sub
+#End Region
+
+    Public Delegate Sub MyInvokds_()
+    Public Delegate Sub MyInvoker()
+
+    ''' <summary>
+    ''' One file under scan. Its inv* methods run on the UI thread and list the file in ListView1
+    ''' with its threat name.
+    ''' </summary>
+    Public Class ScanItem
+        Public owner As Form1
+        Public path As String
+        Public malw As String
+
+        ''' <summary>
+        ''' Signed by a vendor from malvendor.xdb: the vendor's threat name.
+        ''' </summary>
+        Sub invadddig()
+            owner.ListView1.Items.Add(path).SubItems.Add(malw)
+        End Sub
+
+        ''' <summary>
+        ''' A program named like a document (report.pdf.exe).
+        ''' </summary>
+        Sub invaddmaly()
+            owner.ListView1.Items.Add(path).SubItems.Add(owner.malware)
+        End Sub
+
+        ''' <summary>
+        ''' Found in the MD5 list and already quarantined by dela (cleanauto).
+        ''' </summary>
+        Sub invaddclean()
+            owner.ListView1.Items.Add(path).SubItems.Add(owner.Quarantined)
+        End Sub
+
+        ''' <summary>
+        ''' Found in the MD5 list.
+        ''' </summary>
+        Sub invaddt()
+            owner.ListView1.Items.Add(path).SubItems.Add(owner.malware)
+        End Sub
+
+        ''' <summary>
+        ''' A heuristic rule for executables, "hex pattern,name": the file is listed under the
+        ''' rule's name.
+        ''' </summary>
+        Public Class ExeRule
+            Public parent As ScanItem
+            Public byt() As String
+
+            Sub invadd()
+                parent.owner.ListView1.Items.Add(parent.path).SubItems.Add(byt(1))
+            End Sub
+
+            Sub invaddbig()
+                invadd()
+            End Sub
+
+            Sub invaddhit()
+                invadd()
+            End Sub
+
+            Sub invaddhitt()
+                invadd()
+            End Sub
+        End Class
+
+        ''' <summary>
+        ''' A heuristic rule for scripts, in the same form.
+        ''' </summary>
+        Public Class ScriptRule
+            Public parent As ScanItem
+            Public byt() As String
+
+            Sub invaddbatlow()
+                parent.owner.ListView1.Items.Add(parent.path).SubItems.Add(byt(1))
+            End Sub
+
+            Sub invaddbatt()
+                invaddbatlow()
+            End Sub
+        End Class
+    End Class
+
+    ''' <summary>
+    ''' One line of reglist.xdb split at "|": "key|hive|path" or "value|hive|path|name|data". A key
+    ''' is listed as "HIVE\path" with "Registry.Key", a value as "HIVE\path|name|data" with
+    ''' "Registry.Value", the forms that Button13, Button16 and Button24 take apart.
+    ''' </summary>
+    Public Class RegItem
+        Public owner As Form1
+        Public ini() As String
+
+        Private Sub addkey(ByVal hive As String)
+            owner.ListView1.Items.Add(hive & "\" & ini(2)).SubItems.Add("Registry.Key")
+        End Sub
+
+        Private Sub addvalue(ByVal hive As String)
+            owner.ListView1.Items.Add(hive & "\" & ini(2) & "|" & ini(3) & "|" & ini(4)).SubItems.Add("Registry.Value")
+        End Sub
+
+        Sub invaddkeylm()
+            addkey("HKEY_LOCAL_MACHINE")
+        End Sub
+
+        Sub invaddkeyhku()
+            addkey("HKEY_USERS")
+        End Sub
+
+        Sub invaddkeyhkcu()
+            addkey("HKEY_CURRENT_USER")
+        End Sub
+
+        Sub invaddkeyhkcr()
+            addkey("HKEY_CLASSES_ROOT")
+        End Sub
+
+        Sub invaddkeyhkcc()
+            addkey("HKEY_CURRENT_CONFIG")
+        End Sub
+
+        Sub invaddvaluehklm()
+            addvalue("HKEY_LOCAL_MACHINE")
+        End Sub
+
+        Sub invaddvaluehku()
+            addvalue("HKEY_USERS")
+        End Sub
+
+        Sub invaddvaluehkcu()
+            addvalue("HKEY_CURRENT_USER")
+        End Sub
+
+        Sub invaddvaluehkcr()
+            addvalue("HKEY_CLASSES_ROOT")
+        End Sub
+
+        Sub invaddvaluehkcc()
+            addvalue("HKEY_CURRENT_CONFIG")
+        End Sub
+    End Class
 End Class

@@ -102,7 +102,7 @@ Public Class askalert
         End If
     End Sub
 
-    Private Function getfilenameonly(ByVal fullpath As String) As String
+    Friend Shared Function getfilenameonly(ByVal fullpath As String) As String
         Dim getfilename As String
         getfilename = IO.Path.GetFileName(fullpath)
 
