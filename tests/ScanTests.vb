@@ -27,10 +27,10 @@ Public Class ScanTests
         For Each d In {"database", "logs", "quarantine"}
             Directory.CreateDirectory(Path.Combine(app, d))
         Next
-        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto"}
+        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan"}
             saved(n) = settings(n)
         Next
-        For Each f In {"viruslist", "heurblist", "reglist"}
+        For Each f In {"viruslist", "heurlist", "heurblist", "reglist"}
             Dim p = Path.Combine(app, "database", f & ".xdb")
             savedFiles(p) = If(File.Exists(p), File.ReadAllText(p), Nothing)
         Next
@@ -206,6 +206,44 @@ Public Class ScanTests
         settings("scansize") = "5MB"
         CustomScan()
         Assert.Equal({small}, Rows().Keys.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ExecutableRulesFollowTheLevelAndExeOnlySkipsOtherFiles()
+        Dim mz = "MZ" & New String(" "c, 64)
+        Dim one = Sample("one.exe", mz & "AAAA")
+        Dim two = Sample("two.exe", mz & "AAAA BBBB")
+        Dim listed = Sample("listed.exe", mz & Guid.NewGuid().ToString())
+        Dim text = Sample("text.bin", "not a program " & Guid.NewGuid().ToString())
+        Db("viruslist", Md5Of(listed), Md5Of(text))
+        Db("heurlist", "41-41-41-41,Heur.First", "42-42-42-42,Heur.Second")
+        Db("reglist")
+        settings("scanhlevel") = "Low" : settings("scanexe") = True
+        CustomScan()
+        Dim r = Rows()
+        Assert.Equal(2, r.Count)
+        Assert.Equal("Heur.Second", r(two))
+        Assert.Equal("Malware", r(listed))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduledScanStartsWhenDueAndPausesResumesAndStops()
+        Db("reglist")
+        settings("sche") = True : settings("schetime") = "Daily" : settings("lastautoscan") = New Date(2000, 1, 1)
+        Run("Timer3_Tick", Nothing, EventArgs.Empty)
+        Assert.True(frm.isscanning)
+        Assert.True(CDate(settings("lastautoscan")) > Now.AddMinutes(-1))
+        Pump(Function() Member("scannerThread2") IsNot Nothing)
+        Dim pauseBtn = CType(Member("Button14"), Button)
+        Dim pauseText = pauseBtn.Text
+        Click("Button14_Click")
+        Assert.False(CType(Member("Timer1"), Timer).Enabled)
+        Click("Button14_Click")
+        Assert.Equal(pauseText, pauseBtn.Text)
+        Assert.True(CType(Member("Timer1"), Timer).Enabled)
+        Click("Button10_Click")
+        Assert.False(frm.isscanning)
+        Assert.False(pauseBtn.Enabled)
     End Sub
 
     <Fact>
