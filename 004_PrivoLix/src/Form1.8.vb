@@ -630,7 +630,7 @@ Partial Public Class Form1
         For Each p As Process In Process.GetProcesses()
             Dim modpath As String
             Try
-                modpath = p.Modules(0).FileName
+                modpath = p.MainModule.FileName
             Catch ex As Exception
                 modpath = "n/a"
             End Try
