@@ -1,6 +1,10 @@
 Imports System.IO
 Imports System.Net
 Imports System.Windows.Forms
+Imports Xunit
+
+' The programs share one folder, the registry and the display: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' What the tests share: the programs' folder, the stub server, and answering the dialogs a job opens.
 Public Module Harness
