@@ -13,14 +13,13 @@ Imports Xunit
 Public Class ScanTests
     Implements IDisposable
 
-    Private ReadOnly app As String = Application.StartupPath
+    Private ReadOnly app As String = Folder
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "plxscan" & Guid.NewGuid().ToString("N"))
     Private Const RegPath As String = "Software\PlxScanTest"
     Private ReadOnly settings As Configuration.ApplicationSettingsBase = GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing)
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly savedFiles As New Dictionary(Of String, String)
     Private ReadOnly frm As PrivoLix.Form1
-    Private answerer As Timer
 
     Public Sub New()
         Directory.CreateDirectory(work)
@@ -44,7 +43,6 @@ Public Class ScanTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If answerer IsNot Nothing Then answerer.Dispose()
         For Each f In Application.OpenForms.OfType(Of PrivoLix.scancomplete).ToList()
             f.Close()
         Next
@@ -74,26 +72,6 @@ Public Class ScanTests
         Run(handler, Nothing, EventArgs.Empty)
     End Sub
 
-    Private Shared Sub Pump(done As Func(Of Boolean))
-        Dim t = Stopwatch.StartNew()
-        Do Until done() OrElse t.Elapsed.TotalSeconds > 120
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
-    ''' <summary>Answers every modal box or dialog that opens from now on.</summary>
-    Private Sub Answer(result As DialogResult)
-        If answerer IsNot Nothing Then answerer.Dispose()
-        answerer = New Timer With {.Interval = 100}
-        AddHandler answerer.Tick, Sub()
-                                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                          If f.Modal Then f.DialogResult = result
-                                      Next
-                                  End Sub
-        answerer.Start()
-    End Sub
-
     Private Sub Db(name As String, ParamArray lines() As String)
         File.WriteAllLines(Path.Combine(app, "database", name & ".xdb"), lines)
     End Sub
@@ -119,16 +97,15 @@ Public Class ScanTests
         Return r
     End Function
 
-    ''' <summary>Starts the program's loading as Form1_Load does, then the scan, and waits for its end.</summary>
+    ''' <summary>Loads the lists as Form1_Load does, starts the scan and waits for its end.</summary>
     Private Sub Scan(handler As String)
         Run("loaddb") : Run("loadwhitelist")
-        Click(handler)
-        Pump(Function() Not frm.isscanning)
+        WithDialogs(Sub() Click(handler))
+        Assert.True(WaitFor(Function() Not frm.isscanning, 120))
     End Sub
 
     Private Sub CustomScan()
         CType(Member("FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = work
-        Answer(DialogResult.OK)
         Scan("Button4_Click")
     End Sub
 
@@ -171,10 +148,10 @@ Public Class ScanTests
 
         ' Whitelist one result, quarantine the other.
         lv1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = other).Checked = True
-        Click("Button24_Click")
+        WithDialogs(Sub() Click("Button24_Click"))
         Assert.Contains(other, File.ReadAllLines(Path.Combine(app, "localwhitelist.xdb")))
         lv1.Items(0).Checked = True
-        Click("Button13_Click")
+        WithDialogs(Sub() Click("Button13_Click"))
         Assert.Equal(0, lv1.Items.Count)
         Assert.False(File.Exists(bad))
         Dim record = File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")).Single(Function(l) l.StartsWith(bad & "|"))
@@ -184,12 +161,11 @@ Public Class ScanTests
 
         ' The history page lists it; restoring without whitelisting puts it back and drops the record.
         Click("Button9_Click")
-        Pump(Function() Not CBool(Member("qualoading")))
+        Assert.True(WaitFor(Function() Not CBool(Member("qualoading"))))
         Dim row = CType(Member("ListView2"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = bad)
         Assert.Equal({"Malware", "bad.bin", bad, record.Split("|"c)(1)}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray())
         row.Checked = True
-        Answer(DialogResult.No)
-        Click("Button20_Click")
+        WithDialogs(Sub() Click("Button20_Click"), DialogResult.No)
         Assert.True(File.Exists(bad))
         Assert.False(File.Exists(record.Split("|"c)(1)))
         Assert.DoesNotContain(File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")), Function(l) l.StartsWith(bad & "|"))
@@ -233,7 +209,7 @@ Public Class ScanTests
         Run("Timer3_Tick", Nothing, EventArgs.Empty)
         Assert.True(frm.isscanning)
         Assert.True(CDate(settings("lastautoscan")) > Now.AddMinutes(-1))
-        Pump(Function() Member("scannerThread2") IsNot Nothing)
+        Assert.True(WaitFor(Function() Member("scannerThread2") IsNot Nothing, 60))
         Dim pauseBtn = CType(Member("Button14"), Button)
         Dim pauseText = pauseBtn.Text
         Click("Button14_Click")
@@ -255,8 +231,7 @@ Public Class ScanTests
         CType(Member("OpenFileDialog1"), OpenFileDialog).FileName = afile
         Run("OpenFileDialog1_FileOk", Nothing, New System.ComponentModel.CancelEventArgs())
         CType(Member("FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = work
-        Answer(DialogResult.OK)
-        Click("Button26_Click")
+        WithDialogs(Sub() Click("Button26_Click"))
         Dim wlfile = Path.Combine(app, "localwhitelist.xdb")
         Assert.Equal({afile, work}, File.ReadAllLines(wlfile))
         Assert.Equal({afile, work}, lv4.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
