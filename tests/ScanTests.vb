@@ -15,7 +15,7 @@ Public Class ScanTests
 
     Private ReadOnly app As String = Folder
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "plxscan" & Guid.NewGuid().ToString("N"))
-    Private Const RegPath As String = "Software\PlxScanTest"
+    Private ReadOnly RegPath As String = "Software\PlxScanTest" & Guid.NewGuid().ToString("N")
     Private ReadOnly settings As Configuration.ApplicationSettingsBase = GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing)
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly savedFiles As New Dictionary(Of String, String)
@@ -53,7 +53,10 @@ Public Class ScanTests
         For Each kv In savedFiles
             If kv.Value Is Nothing Then File.Delete(kv.Key) Else File.WriteAllText(kv.Key, kv.Value)
         Next
-        Registry.CurrentUser.DeleteSubKeyTree(RegPath, False)
+        Try
+            Registry.CurrentUser.DeleteSubKeyTree(RegPath, False)
+        Catch ex As Exception
+        End Try
         Directory.Delete(work, True)
     End Sub
 
