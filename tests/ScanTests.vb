@@ -26,7 +26,7 @@ Public Class ScanTests
         For Each d In {"database", "logs", "quarantine"}
             Directory.CreateDirectory(Path.Combine(app, d))
         Next
-        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan"}
+        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan", "update", "first", "fileguard", "behguard", "netguard"}
             saved(n) = settings(n)
         Next
         For Each f In {"viruslist", "heurlist", "heurblist", "reglist"}
@@ -50,6 +50,7 @@ Public Class ScanTests
         For Each kv In saved
             settings(kv.Key) = kv.Value
         Next
+        settings.Save()
         For Each kv In savedFiles
             If kv.Value Is Nothing Then File.Delete(kv.Key) Else File.WriteAllText(kv.Key, kv.Value)
         Next
@@ -173,6 +174,23 @@ Public Class ScanTests
         Assert.False(File.Exists(record.Split("|"c)(1)))
         Assert.DoesNotContain(File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")), Function(l) l.StartsWith(bad & "|"))
         Assert.DoesNotContain(bad, File.ReadAllLines(Path.Combine(app, "localwhitelist.xdb")))
+    End Sub
+
+    <Fact>
+    Public Sub RightClickFileRequestScansTheNamedFile()
+        Dim bad = Sample("bad.bin", "known bad " & Guid.NewGuid().ToString())
+        Db("viruslist", Md5Of(bad))
+        Db("reglist")
+        ' Form1_Load runs on the Show; the guards and the update check stay off.
+        settings("update") = False : settings("first") = False : settings("fileguard") = False : settings("behguard") = False : settings("netguard") = False
+        Dim request = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix", "rightclickscanfil.xdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(request))
+        File.WriteAllText(request, bad & "|")
+        Run("loaddb") : Run("loadwhitelist")
+        WithDialogs(Sub() Run("Timer6_Tick", Nothing, EventArgs.Empty))
+        Assert.True(WaitFor(Function() Not frm.isscanning, 120))
+        Assert.False(File.Exists(request))
+        Assert.Equal("Malware", Rows()(bad))
     End Sub
 
     <Fact>
