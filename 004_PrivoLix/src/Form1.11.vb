@@ -320,7 +320,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' No parameters, so label15_Click and label12_Click can call it to reset the scan subpage.
     ''' </summary>
-    Private Sub label20_Click()
+    Private Sub label20_Click() Handles Label20.Click
         ' DarkGray fore colour marks the selected tab; the MouseLeave handlers test it to keep the
         ' selected tab bold.
         Label20.ForeColor = Color.DarkGray
@@ -340,17 +340,17 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub label20_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label20_MouseEnter(sender As Object, e As EventArgs) Handles Label20.MouseEnter
         Label20.Font = New Font("Segoe UI", 12, FontStyle.Bold)
     End Sub
 
-    Private Sub label20_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label20_MouseLeave(sender As Object, e As EventArgs) Handles Label20.MouseLeave
         If Not Label20.ForeColor = Color.DarkGray Then
             Label20.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If
     End Sub
 
-    Private Sub label19_Click(sender As Object, e As EventArgs)
+    Private Sub label19_Click(sender As Object, e As EventArgs) Handles Label19.Click
         Label20.ForeColor = Color.WhiteSmoke
         Label19.ForeColor = Color.DarkGray
         Label18.ForeColor = Color.WhiteSmoke
@@ -365,18 +365,18 @@ Partial Public Class Form1
         bguardtab.BringToFront()
     End Sub
 
-    Private Sub label19_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label19_MouseEnter(sender As Object, e As EventArgs) Handles Label19.MouseEnter
         Label19.Font = New Font("Segoe UI", 12, FontStyle.Bold)
 
     End Sub
 
-    Private Sub label19_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label19_MouseLeave(sender As Object, e As EventArgs) Handles Label19.MouseLeave
         If Not Label19.ForeColor = Color.DarkGray Then
             Label19.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If
     End Sub
 
-    Private Sub label18_Click(sender As Object, e As EventArgs)
+    Private Sub label18_Click(sender As Object, e As EventArgs) Handles Label18.Click
         Label20.ForeColor = Color.WhiteSmoke
         Label19.ForeColor = Color.WhiteSmoke
         Label18.ForeColor = Color.DarkGray
@@ -400,17 +400,17 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub label18_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label18_MouseEnter(sender As Object, e As EventArgs) Handles Label18.MouseEnter
         Label18.Font = New Font("Segoe UI", 12, FontStyle.Bold)
     End Sub
 
-    Private Sub label18_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label18_MouseLeave(sender As Object, e As EventArgs) Handles Label18.MouseLeave
         If Not Label18.ForeColor = Color.DarkGray Then
             Label18.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If
     End Sub
 
-    Private Sub label16_Click()
+    Private Sub label16_Click() Handles Label16.Click
         Label16.ForeColor = Color.DarkGray
         Label15.ForeColor = Color.WhiteSmoke
         Label12.ForeColor = Color.WhiteSmoke
@@ -425,18 +425,18 @@ Partial Public Class Form1
         gensettab.BringToFront()
     End Sub
 
-    Private Sub label16_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label16_MouseEnter(sender As Object, e As EventArgs) Handles Label16.MouseEnter
         Label16.Font = New Font("Segoe UI", 12, FontStyle.Bold)
 
     End Sub
 
-    Private Sub label16_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label16_MouseLeave(sender As Object, e As EventArgs) Handles Label16.MouseLeave
         If Not Label16.ForeColor = Color.DarkGray Then
             Label16.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If
     End Sub
 
-    Private Sub label15_Click(sender As Object, e As EventArgs)
+    Private Sub label15_Click(sender As Object, e As EventArgs) Handles Label15.Click
         Label16.ForeColor = Color.WhiteSmoke
         Label15.ForeColor = Color.DarkGray
         Label12.ForeColor = Color.WhiteSmoke
@@ -456,17 +456,17 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub label15_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label15_MouseEnter(sender As Object, e As EventArgs) Handles Label15.MouseEnter
         Label15.Font = New Font("Segoe UI", 12, FontStyle.Bold)
     End Sub
 
-    Private Sub label15_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label15_MouseLeave(sender As Object, e As EventArgs) Handles Label15.MouseLeave
         If Not Label15.ForeColor = Color.DarkGray Then
             Label15.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If
     End Sub
 
-    Private Sub label12_Click(sender As Object, e As EventArgs)
+    Private Sub label12_Click(sender As Object, e As EventArgs) Handles Label12.Click
         Label16.ForeColor = Color.WhiteSmoke
         Label15.ForeColor = Color.WhiteSmoke
         Label12.ForeColor = Color.DarkGray
@@ -487,11 +487,11 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub label12_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub label12_MouseEnter(sender As Object, e As EventArgs) Handles Label12.MouseEnter
         Label12.Font = New Font("Segoe UI", 12, FontStyle.Bold)
     End Sub
 
-    Private Sub label12_MouseLeave(sender As Object, e As EventArgs)
+    Private Sub label12_MouseLeave(sender As Object, e As EventArgs) Handles Label12.MouseLeave
         If Not Label12.ForeColor = Color.DarkGray Then
             Label12.Font = New Font("Segoe UI", 12, FontStyle.Regular)
         End If

@@ -322,7 +322,7 @@ Partial Public Class Form1
     ''' Restores default protection settings. When a settings password is set, the login dialog must
     ''' set settallow before anything changes.
     ''' </summary>
-    Private Sub Button21_Click(sender As Object, e As EventArgs)
+    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
         If My.Settings.passwordset = True Then
             login.formw = "settings"
             login.ShowDialog()
@@ -463,7 +463,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         If loadset = True Then
             If CheckBox2.Checked = False Then
                 Timer6.Stop()
@@ -497,7 +497,7 @@ Partial Public Class Form1
             My.Settings.Save()
         End If
     End Sub
-    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox3.CheckedChanged
         If CheckBox3.Checked = True Then
             My.Settings.automode = True
         Else
@@ -524,7 +524,7 @@ Partial Public Class Form1
             My.Settings.Save()
         End If
     End Sub
-    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox4.CheckedChanged
         If loadset = True Then
             If CheckBox4.Checked = True Then
                 My.Settings.update = True
@@ -536,7 +536,7 @@ Partial Public Class Form1
             My.Settings.Save()
         End If
     End Sub
-    Private Sub CheckBox22_CheckedChanged_1(sender As Object, e As EventArgs)
+    Private Sub CheckBox22_CheckedChanged_1(sender As Object, e As EventArgs) Handles CheckBox22.CheckedChanged
         If CheckBox22.Checked = True Then
             My.Settings.updatelog = True
         Else
@@ -544,7 +544,7 @@ Partial Public Class Form1
         End If
         My.Settings.Save()
     End Sub
-    Private Sub CheckBox24_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox24_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox24.CheckedChanged
         If loadset = True Then
             If My.Settings.pro = True Then
                 If CheckBox24.Checked = True Then

@@ -75,7 +75,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckBox15_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox15_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox15.CheckedChanged
         If CheckBox15.Checked = True Then
             My.Settings.fgexe = True
         Else
@@ -84,7 +84,7 @@ Partial Public Class Form1
         My.Settings.Save()
     End Sub
 
-    Private Sub ComboBox8_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox8_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox8.SelectedIndexChanged
 
 
         ' Any text other than low or medium saves "High".
@@ -101,7 +101,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckBox14_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox14_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox14.CheckedChanged
 
 
         If CheckBox14.Checked = True Then
@@ -112,7 +112,7 @@ Partial Public Class Form1
         My.Settings.Save()
     End Sub
 
-    Private Sub CheckBox12_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox12_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox12.CheckedChanged
 
         If CheckBox12.Checked = True Then
             My.Settings.fgsound = True
@@ -123,7 +123,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub ComboBox4_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox4_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox4.SelectedIndexChanged
 
 
         ' Any text not matched above saves "Clean".
@@ -143,7 +143,7 @@ Partial Public Class Form1
 
         End If
     End Sub
-    Private Sub CheckBox25_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox25_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox25.CheckedChanged
         ' Only acts once loadset is True. FileSystemWatcher1 follows the box from then on.
         If loadset = True Then
             If CheckBox25.Checked = True Then
@@ -158,7 +158,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox13_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox13_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox13.CheckedChanged
         If CheckBox13.Checked = True Then
 
             My.Settings.fgsizet = True
@@ -168,13 +168,13 @@ Partial Public Class Form1
         My.Settings.Save()
     End Sub
 
-    Private Sub ComboBox5_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox5_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox5.SelectedIndexChanged
 
         ' The combo text is stored exactly as shown, with no check.
         My.Settings.fgsize = ComboBox5.Text
         My.Settings.Save()
     End Sub
-    Private Sub CheckBox21_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox21_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox21.CheckedChanged
         If CheckBox21.Checked = True Then
 
             My.Settings.bgstartup = True
@@ -183,7 +183,7 @@ Partial Public Class Form1
         End If
         My.Settings.Save()
     End Sub
-    Private Sub CheckBox19_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox19_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox19.CheckedChanged
         ' Only acts once loadset is True, so loading the box does not apply or remove DACL
         ' protection.
         If loadset = True Then
@@ -198,7 +198,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub CheckBox27_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox27_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox27.CheckedChanged
         If CheckBox27.Checked = True Then
 
             My.Settings.bgscript = True
@@ -225,7 +225,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckBox18_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox18_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox18.CheckedChanged
         If CheckBox18.Checked = True Then
 
             My.Settings.bgcloud = True
@@ -234,7 +234,7 @@ Partial Public Class Form1
         End If
         My.Settings.Save()
     End Sub
-    Private Sub CheckBox23_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox23_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox23.CheckedChanged
         If CheckBox23.Checked = True Then
 
             My.Settings.bgsound = True
@@ -260,7 +260,7 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub CheckBox17_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox17_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox17.CheckedChanged
         ' Only acts once loadset is True. This changes the firewall through netsh and does not
         ' save a setting.
         If loadset = True Then
@@ -292,7 +292,7 @@ Partial Public Class Form1
         End If
 
     End Sub
-    Private Sub CheckBox11_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox11_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox11.CheckedChanged
         If loadset = True Then
             ' Only Pro users can store the firewall setting. Other users get the box cleared and
             ' the purchase window shown.

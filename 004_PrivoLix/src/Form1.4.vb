@@ -51,7 +51,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Label14_Click(sender As Object, e As EventArgs)
+    Private Sub Label14_Click(sender As Object, e As EventArgs) Handles Label14.Click
         If My.Settings.passwordset = True Then
             If My.Settings.protectlicense = True Then
                 login.formw = "license"
@@ -72,7 +72,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Label11_Click(sender As Object, e As EventArgs)
+    Private Sub Label11_Click(sender As Object, e As EventArgs) Handles Label11.Click
         About.Show()
     End Sub
 

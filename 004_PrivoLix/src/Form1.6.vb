@@ -295,7 +295,7 @@ Partial Public Class Form1
         ListView1.Items.Clear()
     End Sub
 
-    Private Sub CopyClipToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CopyClipToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyClipToolStripMenuItem.Click
         If ListView1.SelectedItems.Count > 0 Then
             For Each selectedItem As ListViewItem In ListView1.SelectedItems
                 ' Each SetText replaces the clipboard contents, so the text of the last item

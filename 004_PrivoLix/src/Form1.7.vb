@@ -22,7 +22,7 @@ Partial Public Class Form1
     ''' Shows the selected results in their own tools: a registry item opens in Regedit at its key,
     ''' and anything else opens in Explorer with the file selected.
     ''' </summary>
-    Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem4_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem4.Click
         If ListView1.SelectedItems.Count > 0 Then
             For Each item As ListViewItem In ListView1.SelectedItems
                 If item.SubItems(1).Text = "Registry.Key" Then
@@ -55,7 +55,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub AddToWhitelistToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AddToWhitelistToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddToWhitelistToolStripMenuItem.Click
 
         ' Opens the vendor's submission page in the default browser.
         Process.Start("http://www.telvevik.example/submit")
@@ -65,7 +65,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Deletes the selected items with no backup; compare with the quarantine handler below.
     ''' </summary>
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem3.Click
 
         If ListView1.SelectedItems.Count > 0 Then
 
@@ -155,7 +155,7 @@ Partial Public Class Form1
     ''' Quarantine: each item gets a backup and a line "original|backup|type" in quarantinedata.xdb,
     ''' then it is removed.
     ''' </summary>
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
         If ListView1.SelectedItems.Count > 0 Then
 
             Dim p_ As List(Of String) = New List(Of String)
@@ -314,7 +314,7 @@ Partial Public Class Form1
     ''' Whitelisted items are appended to localwhitelist.xdb and added to the in-memory list, so
     ''' localwhitelist must already be created.
     ''' </summary>
-    Private Sub AddToWhitelistToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AddToWhitelistToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddToWhitelistToolStripMenuItem1.Click
         If ListView1.SelectedItems.Count > 0 Then
             Dim wl As System.IO.StreamWriter
             wl = New System.IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
