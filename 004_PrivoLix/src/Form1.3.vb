@@ -24,7 +24,7 @@ Partial Public Class Form1
             Dim fi As IO.FileInfo
             For Each fi In aryFi
                 ' Replace removes every ".lng" in the text, not only the trailing extension.
-                ComboBox1.Items.Add(fi.ToString.Replace(".lng", ""))
+                ComboBox1.Items.Add(fi.Name.Replace(".lng", ""))
             Next
         Catch ex As Exception
 
