@@ -14,19 +14,3 @@ Partial Public Class Form1
     Friend setngs As Control
     Friend reports As Control
 End Class
-Public Class login
-    Inherits Form
-    Public formw As String
-End Class
-Public Class Buypro
-    Inherits Form
-    Public formw As String
-End Class
-Public Class managelicense
-    Inherits Form
-    Public formw As String
-End Class
-Public Class About
-    Inherits Form
-    Public formw As String
-End Class
