@@ -32,7 +32,6 @@ Public Class login
                     Form1.settallow = True
             End Select
         End If
-        TextBox1.Text = ""
         Me.Close()
     End Sub
 
@@ -47,7 +46,8 @@ Public Class login
         End If
     End Sub
 
-    Private Sub login_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub login_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' The dialog is kept and shown again by the next caller, so the typed password is cleared.
         TextBox1.Text = ""
     End Sub
 End Class
