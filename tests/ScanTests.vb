@@ -16,7 +16,7 @@ Public Class ScanTests
     Private ReadOnly app As String = Folder
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "plxscan" & Guid.NewGuid().ToString("N"))
     Private ReadOnly RegPath As String = "Software\PlxScanTest" & Guid.NewGuid().ToString("N")
-    Private ReadOnly settings As Configuration.ApplicationSettingsBase = GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing)
+    Private ReadOnly settings As PrivoLix.My.MySettings = PrivoLix.My.MySettings.Default
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly savedFiles As New Dictionary(Of String, String)
     Private ReadOnly frm As PrivoLix.Form1
@@ -36,8 +36,8 @@ Public Class ScanTests
         Dim lw = Path.Combine(app, "localwhitelist.xdb")
         savedFiles(lw) = If(File.Exists(lw), File.ReadAllText(lw), Nothing)
         File.AppendAllText(lw, "")
-        settings("scansize") = "25MB" : settings("scansizet") = True : settings("scanexe") = False
-        settings("scanheur") = True : settings("scanhlevel") = "High" : settings("scanlog") = True : settings("cleanauto") = False
+        settings.scansize = "25MB" : settings.scansizet = True : settings.scanexe = False
+        settings.scanheur = True : settings.scanhlevel = "High" : settings.scanlog = True : settings.cleanauto = False
         frm = New PrivoLix.Form1()
         Dim h = frm.Handle
     End Sub
@@ -62,18 +62,21 @@ Public Class ScanTests
     End Sub
 
     Private Function Member(name As String) As Object
-        Const all = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim f = GetType(PrivoLix.Form1).GetField(name, all)
-        If f IsNot Nothing Then Return f.GetValue(frm)
-        Return GetType(PrivoLix.Form1).GetProperty(name, all).GetValue(frm)
+        Return GetType(PrivoLix.Form1).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
     End Function
 
-    Private Sub Run(name As String, ParamArray args() As Object)
-        GetType(PrivoLix.Form1).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, args)
+    Private Sub Run(name As String)
+        GetType(PrivoLix.Form1).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
     End Sub
 
-    Private Sub Click(handler As String)
-        Run(handler, Nothing, EventArgs.Empty)
+    ''' <summary>Raises the component's event as the user or the clock does, through the form's Handles clauses.</summary>
+    Private Shared Sub Raise(c As Object, onEvent As String, Optional e As EventArgs = Nothing)
+        e = If(e, EventArgs.Empty)
+        c.GetType().GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Private Shared Sub Click(c As Control)
+        Raise(c, "OnClick")
     End Sub
 
     Private Sub Db(name As String, ParamArray lines() As String)
@@ -95,22 +98,22 @@ Public Class ScanTests
 
     Private Function Rows() As Dictionary(Of String, String)
         Dim r As New Dictionary(Of String, String)
-        For Each it As ListViewItem In CType(Member("ListView1"), ListView).Items
+        For Each it As ListViewItem In frm.ListView1.Items
             r(it.Text) = it.SubItems(1).Text
         Next
         Return r
     End Function
 
     ''' <summary>Loads the lists as Form1_Load does, starts the scan and waits for its end.</summary>
-    Private Sub Scan(handler As String)
+    Private Sub Scan(start As Action)
         Run("loaddb") : Run("loadwhitelist")
-        WithDialogs(Sub() Click(handler))
+        WithDialogs(start)
         Assert.True(WaitFor(Function() Not frm.isscanning, 120))
     End Sub
 
     Private Sub CustomScan()
-        CType(Member("FolderBrowserDialog1"), FolderBrowserDialog).SelectedPath = work
-        Scan("Button4_Click")
+        frm.FolderBrowserDialog1.SelectedPath = work
+        Scan(Sub() Click(frm.Button4))
     End Sub
 
     <Fact>
@@ -127,7 +130,7 @@ Public Class ScanTests
         ' A whitelisted folder, and a registry value whitelisted in the form Button24 writes.
         File.WriteAllLines(Path.Combine(app, "localwhitelist.xdb"), {Path.Combine(work, "wl"), "HKEY_CURRENT_USER\" & RegPath & "|Run2|C:\ok.exe"})
 
-        Scan("Button23_Click")
+        Scan(Sub() Click(frm.Button23))
 
         Dim r = Rows()
         Assert.Equal("Malware", r(bad))
@@ -135,7 +138,7 @@ Public Class ScanTests
         Assert.Equal("Registry.Value", r("HKEY_CURRENT_USER\" & RegPath & "|Run1|C:\evil.exe"))
         Assert.False(r.ContainsKey(copy))
         Assert.DoesNotContain(r.Keys, Function(k) k.Contains("Run2") OrElse k.Contains("Missing"))
-        Assert.Equal(r.Count.ToString(), CType(Member("threats"), Label).Text)
+        Assert.Equal(r.Count.ToString(), frm.threats.Text)
         Dim log = New DirectoryInfo(Path.Combine(app, "logs")).GetFiles("scanlog*").OrderBy(Function(f) f.LastWriteTime).Last()
         Assert.Contains(bad & "|Malware", File.ReadAllText(log.FullName))
     End Sub
@@ -147,15 +150,15 @@ Public Class ScanTests
         Db("viruslist", Md5Of(bad), Md5Of(other))
         Db("reglist")
         CustomScan()
-        Dim lv1 = CType(Member("ListView1"), ListView)
+        Dim lv1 = frm.ListView1
         Assert.Equal(2, lv1.Items.Count)
 
         ' Whitelist one result, quarantine the other.
         lv1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = other).Checked = True
-        WithDialogs(Sub() Click("Button24_Click"))
+        WithDialogs(Sub() Click(frm.Button24))
         Assert.Contains(other, File.ReadAllLines(Path.Combine(app, "localwhitelist.xdb")))
         lv1.Items(0).Checked = True
-        WithDialogs(Sub() Click("Button13_Click"))
+        WithDialogs(Sub() Click(frm.Button13))
         Assert.Equal(0, lv1.Items.Count)
         Assert.False(File.Exists(bad))
         Dim record = File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")).Single(Function(l) l.StartsWith(bad & "|"))
@@ -164,12 +167,12 @@ Public Class ScanTests
         Assert.True(File.Exists(record.Split("|"c)(1)))
 
         ' The history page lists it; restoring without whitelisting puts it back and drops the record.
-        Click("Button9_Click")
+        Click(frm.Button9)
         Assert.True(WaitFor(Function() Not CBool(Member("qualoading"))))
-        Dim row = CType(Member("ListView2"), ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = bad)
+        Dim row = frm.ListView2.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = bad)
         Assert.Equal({"Malware", "bad.bin", bad, record.Split("|"c)(1)}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray())
         row.Checked = True
-        WithDialogs(Sub() Click("Button20_Click"), DialogResult.No)
+        WithDialogs(Sub() Click(frm.Button20), DialogResult.No)
         Assert.True(File.Exists(bad))
         Assert.False(File.Exists(record.Split("|"c)(1)))
         Assert.DoesNotContain(File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")), Function(l) l.StartsWith(bad & "|"))
@@ -182,12 +185,12 @@ Public Class ScanTests
         Db("viruslist", Md5Of(bad))
         Db("reglist")
         ' Form1_Load runs on the Show; the guards and the update check stay off.
-        settings("update") = False : settings("first") = False : settings("fileguard") = False : settings("behguard") = False : settings("netguard") = False
+        settings.update = False : settings.first = False : settings.fileguard = False : settings.behguard = False : settings.netguard = False
         Dim request = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix", "rightclickscanfil.xdb")
         Directory.CreateDirectory(Path.GetDirectoryName(request))
         File.WriteAllText(request, bad & "|")
         Run("loaddb") : Run("loadwhitelist")
-        WithDialogs(Sub() Run("Timer6_Tick", Nothing, EventArgs.Empty))
+        WithDialogs(Sub() Raise(frm.Timer6, "OnTick"))
         Assert.True(WaitFor(Function() Not frm.isscanning, 120))
         Assert.False(File.Exists(request))
         Assert.Equal("Malware", Rows()(bad))
@@ -200,7 +203,7 @@ Public Class ScanTests
         File.WriteAllBytes(big, New Byte(6 * 1024 * 1024) {})
         Db("viruslist", Md5Of(small), Md5Of(big))
         Db("reglist")
-        settings("scansize") = "5MB"
+        settings.scansize = "5MB"
         CustomScan()
         Assert.Equal({small}, Rows().Keys.ToArray())
     End Sub
@@ -215,7 +218,7 @@ Public Class ScanTests
         Db("viruslist", Md5Of(listed), Md5Of(text))
         Db("heurlist", "41-41-41-41,Heur.First", "42-42-42-42,Heur.Second")
         Db("reglist")
-        settings("scanhlevel") = "Low" : settings("scanexe") = True
+        settings.scanhlevel = "Low" : settings.scanexe = True
         CustomScan()
         Dim r = Rows()
         Assert.Equal(2, r.Count)
@@ -226,19 +229,19 @@ Public Class ScanTests
     <Fact>
     Public Sub ScheduledScanStartsWhenDueAndPausesResumesAndStops()
         Db("reglist")
-        settings("sche") = True : settings("schetime") = "Daily" : settings("lastautoscan") = New Date(2000, 1, 1)
-        Run("Timer3_Tick", Nothing, EventArgs.Empty)
+        settings.sche = True : settings.schetime = "Daily" : settings.lastautoscan = New Date(2000, 1, 1)
+        Raise(frm.Timer3, "OnTick")
         Assert.True(frm.isscanning)
-        Assert.True(CDate(settings("lastautoscan")) > Now.AddMinutes(-1))
+        Assert.True(settings.lastautoscan > Now.AddMinutes(-1))
         Assert.True(WaitFor(Function() Member("scannerThread2") IsNot Nothing, 60))
-        Dim pauseBtn = CType(Member("Button14"), Button)
+        Dim pauseBtn = frm.Button14
         Dim pauseText = pauseBtn.Text
-        Click("Button14_Click")
-        Assert.False(CType(Member("Timer1"), Timer).Enabled)
-        Click("Button14_Click")
+        Click(frm.Button14)
+        Assert.False(frm.Timer1.Enabled)
+        Click(frm.Button14)
         Assert.Equal(pauseText, pauseBtn.Text)
-        Assert.True(CType(Member("Timer1"), Timer).Enabled)
-        Click("Button10_Click")
+        Assert.True(frm.Timer1.Enabled)
+        Click(frm.Button10)
         Assert.False(frm.isscanning)
         Assert.False(pauseBtn.Enabled)
     End Sub
@@ -247,24 +250,24 @@ Public Class ScanTests
     Public Sub WhitelistAddAndRemoveKeepTheFileInStepAndDeleteAllEmptiesLogs()
         File.WriteAllText(Path.Combine(app, "localwhitelist.xdb"), "")
         Run("loadwhitelist")
-        Dim lv4 = CType(Member("ListView4"), ListView)
+        Dim lv4 = frm.ListView4
         Dim afile = Sample("a.txt", "a")
-        CType(Member("OpenFileDialog1"), OpenFileDialog).FileName = afile
-        Run("OpenFileDialog1_FileOk", Nothing, New System.ComponentModel.CancelEventArgs())
-        CType(Member("FolderBrowserDialog2"), FolderBrowserDialog).SelectedPath = work
-        WithDialogs(Sub() Click("Button26_Click"))
+        frm.OpenFileDialog1.FileName = afile
+        Raise(frm.OpenFileDialog1, "OnFileOk", New System.ComponentModel.CancelEventArgs())
+        frm.FolderBrowserDialog2.SelectedPath = work
+        WithDialogs(Sub() Click(frm.Button26))
         Dim wlfile = Path.Combine(app, "localwhitelist.xdb")
         Assert.Equal({afile, work}, File.ReadAllLines(wlfile))
         Assert.Equal({afile, work}, lv4.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
 
         lv4.Items(0).Checked = True
-        Click("Button28_Click")
+        Click(frm.Button28)
         Assert.Equal({work}, File.ReadAllLines(wlfile))
         Assert.DoesNotContain(afile, frm.localwhitelist)
 
         File.WriteAllText(Path.Combine(app, "logs", "scanlog-test.txt"), "x")
-        Click("Button31_Click")
+        Click(frm.Button31)
         Assert.Empty(Directory.GetFiles(Path.Combine(app, "logs")))
-        Assert.Equal(0, CType(Member("ListView3"), ListView).Items.Count)
+        Assert.Equal(0, frm.ListView3.Items.Count)
     End Sub
 End Class
