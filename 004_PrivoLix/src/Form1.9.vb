@@ -91,7 +91,7 @@ Partial Public Class Form1
             wdownlaod2.CancelAsync()
         End If
         If vendorupdatec = False Then
-            wdownlaod.CancelAsync()
+            vendordownlaod.CancelAsync()
         End If
         If regupdatec = False Then
             regdownlaod.CancelAsync()
