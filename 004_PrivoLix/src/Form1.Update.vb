@@ -1,5 +1,3 @@
-Imports System.IO
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 #Region "update steps"
@@ -22,8 +20,7 @@ Partial Public Class Form1
     End Sub
     Private Sub NewVersionAvailable()
         Try
-            ' The updater reads the language name from currentlng.dat in the program's folder.
-            File.WriteAllText(Application.StartupPath & "\currentlng.dat", My.Settings.lang)
+            ' The updater takes the language from the currentlng.dat that load_lng writes.
             Process.Start(Application.StartupPath & "\xvirusupdate.exe")
         Catch ex As Exception
         End Try
