@@ -1,5 +1,6 @@
 Imports System.Configuration
 Imports System.IO
+Imports System.Net
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
@@ -13,7 +14,7 @@ Public Class UpdateTests
     Private Shared ReadOnly Lists As String() = {"viruslist", "dailylist", "heurlist", "heurblist", "whitelist", "dailywl", "reglist", "malvendor", "complist"}
     Private Shared ReadOnly Versions As String() = {"maindb", "dailydb", "heurdb", "heurdb2", "wv", "dailywv", "rv", "vendornumber", "compv"}
     Private Shared ReadOnly Keys As String() = {"maindb", "dailydb", "heurlist", "heurlist2", "whitelist", "whitelist2", "reglist", "malvendor", "complist"}
-    Private Shared ReadOnly Others As String() = {"update", "updatelog", "automode", "passwordset", "first", "ls"}
+    Private Shared ReadOnly Others As String() = {"update", "updatelog", "automode", "passwordset", "first", "ls", "lang"}
     Private Shared ReadOnly Settings As ApplicationSettingsBase = CType(GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing), ApplicationSettingsBase)
 
     Private ReadOnly data As String = Path.Combine(Folder, "stub-update")
@@ -21,6 +22,8 @@ Public Class UpdateTests
     Private ReadOnly server As Process
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly kept As New Dictionary(Of String, Byte())
+    Private ReadOnly language As String = Path.Combine(Folder, "language", "English.lng")
+    Private ReadOnly madeLanguage As Boolean = Not File.Exists(language)
     Private form As PrivoLix.Form1
 
     Public Sub New()
@@ -28,6 +31,11 @@ Public Class UpdateTests
             saved(key) = Settings(key)
         Next
         Directory.CreateDirectory(database)
+        ' Form1 ends the program when it finds no language file.
+        If madeLanguage Then
+            Directory.CreateDirectory(Path.GetDirectoryName(language))
+            File.WriteAllText(language, "[Form1]" & vbCrLf)
+        End If
         For Each list As String In Lists
             If File.Exists(Db(list)) Then kept(list) = File.ReadAllBytes(Db(list))
         Next
@@ -44,6 +52,7 @@ Public Class UpdateTests
         Settings("automode") = False
         Settings("passwordset") = False
         Settings("first") = False
+        Settings("lang") = "English"
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -59,6 +68,7 @@ Public Class UpdateTests
             If kept.ContainsKey(list) Then File.WriteAllBytes(Db(list), kept(list))
         Next
         Directory.Delete(data, True)
+        If madeLanguage Then File.Delete(language)
     End Sub
 
     Private Function Db(list As String) As String
@@ -153,5 +163,32 @@ Public Class UpdateTests
         Assert.Equal(Content("new", "heurlist"), File.ReadAllText(Db("heurlist")))
         Assert.Equal("2", Settings("heurlist"))
         Assert.False(Shown(Of PrivoLix.Updated)())
+    End Sub
+
+    <Fact>
+    Public Sub ANewProgramVersionStartsTheUpdater()
+        Dim download As String = Path.Combine(data, "avvendor.example", "download")
+        Directory.CreateDirectory(download)
+        File.WriteAllText(Path.Combine(download, "amv.txt"), "0.0.0.1")
+        ' What the updater fetches next: its installer, the tests' stand-in that records its arguments.
+        download = Path.Combine(data, "updates.example", "download")
+        Directory.CreateDirectory(download)
+        File.WriteAllText(Path.Combine(download, "amurl.txt"), "http://updates.example/download/setup.exe")
+        File.Copy(Path.Combine(Folder, "Installer.exe"), Path.Combine(download, "setup.exe"))
+        Dim started As String = Path.Combine(Folder, "Xvirus Updater.exe.args")
+        File.Delete(started)
+        Environment.SetEnvironmentVariable("http_proxy", CType(WebRequest.DefaultWebProxy, WebProxy).Address.ToString())
+        Try
+            Dim button As Control = Open()
+
+            CType(button, Button).PerformClick()
+
+            Assert.True(WaitFor(Function() File.Exists(started) AndAlso button.Text = "UPDATE", 60))
+            Assert.Equal("-silentupdate", File.ReadAllText(started))
+        Finally
+            Environment.SetEnvironmentVariable("http_proxy", Nothing)
+            File.Delete(started)
+            File.Delete(Path.Combine(Folder, "Xvirus Updater.exe"))
+        End Try
     End Sub
 End Class
