@@ -97,6 +97,10 @@ Public Class UpdateTests
         Return form.Controls.Find(name, True)(0)
     End Function
 
+    Private Function FormTimer(name As String) As Timer
+        Return CType(GetType(PrivoLix.Form1).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Timer)
+    End Function
+
     Private Function Shown(Of T As Form)() As Boolean
         Return Application.OpenForms.OfType(Of T).Any()
     End Function
@@ -133,12 +137,36 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub UpdateAtStartAndTheAutomaticUpdateFetchNewLists()
+        Serve("maindb.txt", "2")
+        Settings("update") = True
+
+        Dim button As Control = Open()
+
+        Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.Updated)()))
+        Assert.Equal(Content("new", "viruslist"), File.ReadAllText(Db("viruslist")))
+        Application.OpenForms.OfType(Of PrivoLix.Updated)().First().Close()
+        Serve("dailydb.txt", "2")
+        Dim timer4 As Timer = FormTimer("Timer4")
+        Assert.True(timer4.Enabled)
+        timer4.Interval = 100
+        Assert.True(WaitFor(Function() button.Text <> "UPDATE"))
+        timer4.Stop()
+
+        ' The automatic update fetches the list without the Updated window.
+        Assert.True(WaitFor(Function() button.Text = "UPDATE"))
+        Assert.Equal(Content("new", "dailylist"), File.ReadAllText(Db("dailylist")))
+        Assert.Equal("2", Settings("dailydb"))
+        Assert.False(Shown(Of PrivoLix.Updated)())
+    End Sub
+
+    <Fact>
     Public Sub CancelLeavesTheOldListsInPlace()
         Serve("maindb.txt", "2")
         ' A list large enough that the download is still running when Button11 is clicked.
         File.WriteAllBytes(Path.Combine(data, "cloud.avvendor.example", "database", "viruslist.xdb"), New Byte(64 * 1024 * 1024) {})
         Dim button As Control = Open()
-        Dim timer2 As Timer = CType(GetType(PrivoLix.Form1).GetProperty("Timer2", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Timer)
+        Dim timer2 As Timer = FormTimer("Timer2")
 
         CType(button, Button).PerformClick()
         Assert.True(WaitFor(Function() timer2.Enabled))
