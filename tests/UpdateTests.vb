@@ -1,7 +1,5 @@
-Imports System.Configuration
 Imports System.IO
 Imports System.Net
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -15,15 +13,13 @@ Public Class UpdateTests
     Private Shared ReadOnly Versions As String() = {"maindb", "dailydb", "heurdb", "heurdb2", "wv", "dailywv", "rv", "vendornumber", "compv"}
     Private Shared ReadOnly Keys As String() = {"maindb", "dailydb", "heurlist", "heurlist2", "whitelist", "whitelist2", "reglist", "malvendor", "complist"}
     Private Shared ReadOnly Others As String() = {"update", "updatelog", "automode", "passwordset", "first", "ls", "lang"}
-    Private Shared ReadOnly Settings As ApplicationSettingsBase = CType(GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing), ApplicationSettingsBase)
+    Private Shared ReadOnly Settings As PrivoLix.My.MySettings = PrivoLix.My.MySettings.Default
 
     Private ReadOnly data As String = Path.Combine(Folder, "stub-update")
     Private ReadOnly database As String = Path.Combine(Folder, "database")
     Private ReadOnly server As Process
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly kept As New Dictionary(Of String, Byte())
-    Private ReadOnly language As String = Path.Combine(Folder, "language", "English.lng")
-    Private ReadOnly madeLanguage As Boolean = Not File.Exists(language)
     Private form As PrivoLix.Form1
 
     Public Sub New()
@@ -31,11 +27,6 @@ Public Class UpdateTests
             saved(key) = Settings(key)
         Next
         Directory.CreateDirectory(database)
-        ' Form1 ends the program when it finds no language file.
-        If madeLanguage Then
-            Directory.CreateDirectory(Path.GetDirectoryName(language))
-            File.WriteAllText(language, "[Form1]" & vbCrLf)
-        End If
         For Each list As String In Lists
             If File.Exists(Db(list)) Then kept(list) = File.ReadAllBytes(Db(list))
         Next
@@ -68,7 +59,6 @@ Public Class UpdateTests
             If kept.ContainsKey(list) Then File.WriteAllBytes(Db(list), kept(list))
         Next
         Directory.Delete(data, True)
-        If madeLanguage Then File.Delete(language)
     End Sub
 
     Private Function Db(list As String) As String
@@ -87,18 +77,10 @@ Public Class UpdateTests
         Return File.ReadAllLines(Path.Combine(data, "requests.log")).Count(Function(l) l.EndsWith(".xdb "))
     End Function
 
-    Private Function Open() As Control
+    Private Function Open() As Button
         form = New PrivoLix.Form1()
         form.Show()
-        Return Find("Button5")
-    End Function
-
-    Private Function Find(name As String) As Control
-        Return form.Controls.Find(name, True)(0)
-    End Function
-
-    Private Function FormTimer(name As String) As Timer
-        Return CType(GetType(PrivoLix.Form1).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Timer)
+        Return form.Button5
     End Function
 
     Private Function Shown(Of T As Form)() As Boolean
@@ -110,10 +92,10 @@ Public Class UpdateTests
         Serve("maindb.txt", "2")
         Serve("heurdb.txt", "3")
         Settings("updatelog") = True
-        Dim button As Control = Open()
+        Dim button As Button = Open()
         Dim started As Date = Now
 
-        CType(button, Button).PerformClick()
+        button.PerformClick()
 
         Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.Updated)()))
         Assert.Equal(Content("new", "viruslist"), File.ReadAllText(Db("viruslist")))
@@ -129,7 +111,7 @@ Public Class UpdateTests
         Assert.Contains(File.ReadAllLines(log), Function(l) l.EndsWith(" 12"))
         Assert.True(CDate(Settings("ls")) >= started.AddSeconds(-1))
 
-        CType(button, Button).PerformClick()
+        button.PerformClick()
 
         Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.msgb)()))
         Assert.Equal(2, Fetches())
@@ -141,13 +123,13 @@ Public Class UpdateTests
         Serve("maindb.txt", "2")
         Settings("update") = True
 
-        Dim button As Control = Open()
+        Dim button As Button = Open()
 
         Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.Updated)()))
         Assert.Equal(Content("new", "viruslist"), File.ReadAllText(Db("viruslist")))
         Application.OpenForms.OfType(Of PrivoLix.Updated)().First().Close()
         Serve("dailydb.txt", "2")
-        Dim timer4 As Timer = FormTimer("Timer4")
+        Dim timer4 As Timer = form.Timer4
         Assert.True(timer4.Enabled)
         timer4.Interval = 100
         Assert.True(WaitFor(Function() button.Text <> "UPDATE"))
@@ -165,12 +147,12 @@ Public Class UpdateTests
         Serve("maindb.txt", "2")
         ' A list large enough that the download is still running when Button11 is clicked.
         File.WriteAllBytes(Path.Combine(data, "cloud.avvendor.example", "database", "viruslist.xdb"), New Byte(64 * 1024 * 1024) {})
-        Dim button As Control = Open()
-        Dim timer2 As Timer = FormTimer("Timer2")
+        Dim button As Button = Open()
+        Dim timer2 As Timer = form.Timer2
 
-        CType(button, Button).PerformClick()
+        button.PerformClick()
         Assert.True(WaitFor(Function() timer2.Enabled))
-        CType(Find("Button11"), Button).PerformClick()
+        form.Button11.PerformClick()
 
         Assert.True(WaitFor(Function() Not timer2.Enabled AndAlso button.Text = "UPDATE"))
         Assert.Equal(Content("old", "viruslist"), File.ReadAllText(Db("viruslist")))
@@ -184,7 +166,7 @@ Public Class UpdateTests
         Serve("heurdb.txt", "2")
         File.Delete(Db("heurlist"))
 
-        Dim button As Control = Open()
+        Dim button As Button = Open()
 
         ' checkdb loads the built-in rules and has the repair update fetch the list, with no window.
         Assert.True(WaitFor(Function() File.Exists(Db("heurlist")) AndAlso button.Text = "UPDATE"))
@@ -207,9 +189,9 @@ Public Class UpdateTests
         File.Delete(started)
         Environment.SetEnvironmentVariable("http_proxy", CType(WebRequest.DefaultWebProxy, WebProxy).Address.ToString())
         Try
-            Dim button As Control = Open()
+            Dim button As Button = Open()
 
-            CType(button, Button).PerformClick()
+            button.PerformClick()
 
             Assert.True(WaitFor(Function() File.Exists(started) AndAlso button.Text = "UPDATE", 60))
             Assert.Equal("-silentupdate", File.ReadAllText(started))

@@ -20,8 +20,9 @@ Partial Public Class Form1
     End Sub
     Private Sub NewVersionAvailable()
         Try
-            ' The updater takes the language from the currentlng.dat that load_lng writes.
-            Process.Start(Application.StartupPath & "\xvirusupdate.exe")
+            ' The updater takes the language from the currentlng.dat that load_lng writes. Path.Combine
+            ' gives the path Mono needs to find the updater's .config beside it.
+            Process.Start(IO.Path.Combine(Application.StartupPath, "xvirusupdate.exe"))
         Catch ex As Exception
         End Try
     End Sub
