@@ -54,6 +54,7 @@ Public Class UpdateTests
         For Each key As String In saved.Keys
             Settings(key) = saved(key)
         Next
+        Settings.Save()
         For Each list As String In Lists
             File.Delete(Db(list))
             If kept.ContainsKey(list) Then File.WriteAllBytes(Db(list), kept(list))
