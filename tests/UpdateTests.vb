@@ -102,6 +102,8 @@ Public Class UpdateTests
         Assert.Equal(Content("new", "viruslist"), File.ReadAllText(Db("viruslist")))
         Assert.Equal(Content("new", "heurlist"), File.ReadAllText(Db("heurlist")))
         Assert.Equal(Content("old", "dailylist"), File.ReadAllText(Db("dailylist")))
+        ' The scanner's list is reloaded from the new file.
+        Assert.Contains("new viruslist entry 1", form.md5s)
         Assert.False(File.Exists(Path.Combine(database, "viruslist2.xdb")))
         Assert.Equal("2", Settings("maindb"))
         Assert.Equal("3", Settings("heurlist"))
