@@ -11,8 +11,10 @@ Partial Public Class Form1
             ' This is an exact, case-sensitive match, and every argument is checked, including the
             ' executable path.
             If cmdargs(i) = "-boot" Then
-                Me.ShowInTaskbar = False
-                Me.Hide()
+                ' A form can't be hidden in its own Load: it is hidden once it has been shown. A
+                ' hidden window has no taskbar button, and changing ShowInTaskbar would recreate
+                ' the window, which under Mono raises Load a second time.
+                BeginInvoke(New MethodInvoker(AddressOf Hide))
             End If
         Next
         Try
