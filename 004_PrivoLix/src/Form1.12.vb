@@ -70,9 +70,9 @@ Partial Public Class Form1
             ComboBox1.SelectedItem = My.Settings.lang
             load_lng(type1)
         End If
-        ' Environ gives a drive such as "C:", so the added backslash makes the watcher path the
-        ' drive root, "C:\".
-        FileSystemWatcher1.Path = Environ("SystemDrive") & "\"
+        ' Environ gives a drive such as "C:", so the added separator (a backslash on Windows) makes
+        ' the watcher path the drive root, "C:\".
+        FileSystemWatcher1.Path = Environ("SystemDrive") & IO.Path.DirectorySeparatorChar
         FileSystemWatcher3.Path = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         Label5.Text = lastupdcheck & " " & My.Settings.ls
         Label3.Text = mngshields

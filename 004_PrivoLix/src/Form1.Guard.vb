@@ -215,7 +215,7 @@ Partial Public Class Form1
     Private Sub FileSystemWatcher1_Error(sender As Object, e As IO.ErrorEventArgs) Handles FileSystemWatcher1.Error
         Try
             FileSystemWatcher1.EnableRaisingEvents = False
-            FileSystemWatcher1.Path = Environ("SystemDrive") & "\"
+            FileSystemWatcher1.Path = Environ("SystemDrive") & IO.Path.DirectorySeparatorChar
             If My.Settings.fileguard = True And My.Settings.fgaccess = True Then
                 FileSystemWatcher1.EnableRaisingEvents = True
             End If
