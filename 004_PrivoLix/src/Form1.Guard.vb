@@ -309,10 +309,10 @@ Partial Public Class Form1
             For Each p In o
                 Try
                     Dim path As String = p.ExecutablePath.ToString
-                    If Not path = "" And Not localwhitelist.Contains(path) And Not p.Processid = Process.GetCurrentProcess.Id Then
-                        If Not rproc.Contains(p.Processid.ToString) Then
-                            rproc.Add(p.Processid.ToString)
-                        End If
+                    ' A process already in rproc is suspended already; a second suspend would need a
+                    ' second resume.
+                    If Not path = "" And Not localwhitelist.Contains(path) And Not p.Processid = Process.GetCurrentProcess.Id And Not rproc.Contains(p.Processid.ToString) Then
+                        rproc.Add(p.Processid.ToString)
                         For Each t As ProcessThread In Process.GetProcessById(p.Processid).Threads
                             Dim pOpenThread As IntPtr = OpenThread(askalert.ThreadAccess.SUSPEND_RESUME, False, t.Id)
                             If pOpenThread <> IntPtr.Zero Then

@@ -45,10 +45,12 @@ Public Class netmonitor
             ' one allowed.
             Dim objw = GetObject("winmgmts:\\.\root\cimv2")
             Dim o = objw.ExecQuery("Select * from Win32_Process ")
+            Dim listed As New List(Of String)
             For Each pname In o
                 Dim path As String = pname.ExecutablePath.ToString
                 If Not path = "" Then
-                    If ListView1.FindItemWithText(path, False, 0, False) Is Nothing Then
+                    If Not listed.Contains(path) Then
+                        listed.Add(path)
                         Dim lvi As ListViewItem = ListView1.Items.Add(path)
                         If Form1.blocklist.Contains(path) Then
                             lvi.SubItems.Add(blocked)
