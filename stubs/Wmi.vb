@@ -5,7 +5,8 @@
 ' moniker, it hands the call to the VB run-time's GetObject.
 ' ExecQuery("Select * from Win32_Process [where name = '...']") answers from the real process table:
 ' Process.GetProcesses, /proc/<pid>/exe and /proc/<pid>/cmdline. A Mono program is listed with the .exe
-' it runs as its ExecutablePath, as Windows lists a .NET program. A path that can't be read is "".
+' it runs as its ExecutablePath, as Windows lists a .NET program. A path that can't be read, or whose
+' file is gone, is "".
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
@@ -75,6 +76,8 @@ Public Class WmiProcess
         Dim args As New List(Of String)
         Try
             item.ExecutablePath = Link("/proc/" & p.Id & "/exe")
+            ' An image that is gone ("... (deleted)", memfd) has no path, as WMI gives none.
+            If Not File.Exists(item.ExecutablePath) Then item.ExecutablePath = ""
             Dim raw As String = Encoding.UTF8.GetString(File.ReadAllBytes("/proc/" & p.Id & "/cmdline"))
             args.AddRange(raw.TrimEnd(ChrW(0)).Split(ChrW(0)))
             If Path.GetFileName(item.ExecutablePath).StartsWith("mono") Then
