@@ -1,0 +1,226 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Security.Cryptography
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The real-time guards (issue 7) and the network guard (issue 9), each acting on a file dropped,
+''' a program started or a decoy changed while Form1 runs: the form is shown, so Form1_Load starts
+''' the file guard, the behaviour guard and the firewall as the program does. The watched drive is
+''' a folder of this test (%SystemDrive%).
+''' </summary>
+Public Class GuardTests
+    Implements IDisposable
+
+    Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "plxguard" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly drive As String = Path.Combine(work, "drive")
+    Private ReadOnly settings As Configuration.ApplicationSettingsBase = GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing)
+    Private ReadOnly saved As New Dictionary(Of String, Object)
+    Private ReadOnly savedFiles As New Dictionary(Of String, String)
+    Private ReadOnly started As New List(Of Process)
+    Private ReadOnly sample As String = Path.Combine(drive, "downloads", "invoice.bin")
+    Private frm As PrivoLix.Form1
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(drive, "downloads"))
+        Directory.CreateDirectory(Path.Combine(Folder, "database"))
+        File.WriteAllText(Path.Combine(work, "invoice.bin"), "MZ guard sample " & Guid.NewGuid().ToString())
+        Dim lists As New Dictionary(Of String, String) From {
+            {"viruslist", Md5Of(Path.Combine(work, "invoice.bin"))}, {"dailylist", New String("0"c, 32)},
+            {"heurlist", String.Join(vbCrLf, Enumerable.Repeat("FF-FE-FD-FC-FB-FA,Test.Rule", 5))},
+            {"heurblist", String.Join(vbCrLf, Enumerable.Repeat("FF-FE-FD-FC,Test.Script", 5))},
+            {"malvendor", "CN=Nobody Test Vendor|Test.Vendor"}, {"reglist", "key|hkcu|Software\PlxGuardTest\None"},
+            {"whitelist", New String("1"c, 32)}, {"dailywl", New String("1"c, 32)}, {"complist", "Guard Test Company Incorporated"}}
+        For Each kv In lists
+            Keep(Path.Combine(Folder, "database", kv.Key & ".xdb"), kv.Value)
+        Next
+        Keep(Path.Combine(Folder, "rules.xdb"), "")
+        Keep(Path.Combine(Folder, "localwhitelist.xdb"), "")
+        For Each n In {"first", "update", "fileguard", "behguard", "netguard", "fgaccess", "fgaction", "automode", "bgcloud", "ransomproc", "pro", "firewall"}
+            saved(n) = settings(n)
+        Next
+        settings("first") = False : settings("update") = False : settings("automode") = False
+        settings("fileguard") = True : settings("behguard") = True : settings("netguard") = True
+        settings("fgaccess") = True : settings("bgcloud") = True : settings("ransomproc") = True
+        settings("pro") = False : settings("firewall") = False
+        Environment.SetEnvironmentVariable("SystemDrive", drive)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In started
+            If Not p.HasExited Then p.Kill()
+        Next
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot frm).ToList()
+            f.Close()
+        Next
+        If frm IsNot Nothing Then frm.Dispose()
+        For Each kv In saved
+            settings(kv.Key) = kv.Value
+        Next
+        For Each kv In savedFiles
+            If kv.Value Is Nothing Then File.Delete(kv.Key) Else File.WriteAllText(kv.Key, kv.Value)
+        Next
+        Environment.SetEnvironmentVariable("SystemDrive", Nothing)
+        Directory.Delete(work, True)
+    End Sub
+
+    Private Sub Keep(file As String, text As String)
+        savedFiles(file) = If(IO.File.Exists(file), IO.File.ReadAllText(file), Nothing)
+        IO.File.WriteAllText(file, text & vbCrLf)
+    End Sub
+
+    Private Shared Function Md5Of(p As String) As String
+        Using m = MD5.Create(), s = File.OpenRead(p)
+            Return BitConverter.ToString(m.ComputeHash(s)).Replace("-", "")
+        End Using
+    End Function
+
+    ''' <summary>Starts the program as its user does: Form1_Load starts every guard. The main form is
+    ''' Form1's default instance, the one the alerts and the network monitor address.</summary>
+    Private Sub StartProgram()
+        frm = PrivoLix.My.MyProject.Forms.Form1
+        frm.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a button through its handler (the shields and settings pages are hidden tabs).</summary>
+    Private Sub Click(handler As String)
+        GetType(PrivoLix.Form1).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Starts a copy of /bin/sleep under the given name, a program of this test's own.</summary>
+    Private Function Run(name As String) As Process
+        Dim exe = Path.Combine(work, name)
+        If Not File.Exists(exe) Then
+            File.Copy("/bin/sleep", exe)
+            Process.Start("chmod", "+x """ & exe & """").WaitForExit()
+        End If
+        Dim p = Process.Start(New ProcessStartInfo(exe, "60") With {.UseShellExecute = False})
+        started.Add(p)
+        Return p
+    End Function
+
+    Private Shared Function Shown(Of T As Form)(Optional where As Func(Of T, Boolean) = Nothing) As T
+        Dim found As T = Nothing
+        WaitFor(Function()
+                    found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) where Is Nothing OrElse where(f))
+                    Return found IsNot Nothing
+                End Function, 30)
+        Return found
+    End Function
+
+    <Theory>
+    <InlineData("Quarantine")>
+    <InlineData("Ask the User")>
+    Public Sub FileGuardActsOnAListedFileDroppedUnderTheWatchedDrive(action As String)
+        settings("fgaction") = action
+        StartProgram()
+        File.Copy(Path.Combine(work, "invoice.bin"), sample)
+
+        If action = "Quarantine" Then
+            Dim alert = Shown(Of PrivoLix.autoalert)()
+            Assert.NotNull(alert)
+            Assert.Equal(sample, alert.Label1.Text)
+            Assert.False(File.Exists(sample))
+            Assert.Contains(sample & "|", File.ReadAllText(Path.Combine(Folder, "quarantinedata.xdb")))
+        Else
+            Dim alert = Shown(Of PrivoLix.askalert)()
+            Assert.NotNull(alert)
+            Assert.Equal(sample, alert.Label1.Text)
+            Assert.True(File.Exists(sample))
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub FileGuardSwitchedOffLeavesADroppedFileAlone()
+        settings("fgaction") = "Quarantine"
+        StartProgram()
+        Click("Button19_Click")
+        Assert.False(CBool(settings("fileguard")))
+        File.Copy(Path.Combine(work, "invoice.bin"), sample)
+        Assert.False(WaitFor(Function() Application.OpenForms.OfType(Of PrivoLix.autoalert).Any(), 6))
+        Assert.True(File.Exists(sample))
+    End Sub
+
+    <Fact>
+    Public Sub BehaviourGuardAlertsOnAProgramStartedFromANewHiddenFile()
+        StartProgram()
+        Dim p = Run(".update-helper")
+        Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 4)
+        Assert.NotNull(alert)
+        Assert.Equal(Path.Combine(work, ".update-helper"), alert.Label1.Text)
+        Assert.Equal(p.Id.ToString(), alert.Label2.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RansomwareGuardAlertsWhenTheDecoyChanges()
+        StartProgram()
+        Dim decoy = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "telvevikAR.doc")
+        Assert.True(File.Exists(decoy))
+        File.AppendAllText(decoy, "encrypted")
+        Assert.NotNull(Shown(Of PrivoLix.ransomalert)())
+    End Sub
+
+    <Fact>
+    Public Sub WmiStandInListsThisProcessWithItsPath()
+        Dim wmi = PrivoLix.Wmi.GetObject("winmgmts:\\.\root\cimv2")
+        Dim mine = CType(wmi.ExecQuery("Select * from Win32_Process where name = 'xunit.console.exe'"), IEnumerable).Cast(Of Object).Where(Function(p) p.Processid = Process.GetCurrentProcess().Id).ToList()
+        Assert.Single(mine)
+        Assert.Equal(Path.Combine(Folder, "xunit.console.exe"), mine(0).ExecutablePath)
+    End Sub
+
+    <Fact>
+    Public Sub FirewallEndsABlockedProgramOnlyWhileTheNetworkGuardIsOn()
+        Dim blocked = Path.Combine(work, "blocked-app")
+        File.WriteAllText(Path.Combine(Folder, "rules.xdb"), blocked & "|block" & vbCrLf)
+        settings("pro") = True : settings("firewall") = True
+        StartProgram()
+        Dim first = Run("blocked-app")
+        Assert.True(WaitFor(Function() first.HasExited, 15))
+
+        Click("Button12_Click")
+        Assert.False(CBool(settings("netguard")))
+        Assert.Equal("Disabled", frm.Button12.Text)
+        Assert.Equal(Color.FromArgb(226, 63, 63), frm.Panel36.BackColor)
+        Dim again = Run("blocked-app")
+        Assert.False(WaitFor(Function() again.HasExited, 8))
+
+        Click("Button12_Click")
+        Assert.True(CBool(settings("netguard")))
+        Assert.Equal("Enabled", frm.Button12.Text)
+        Assert.True(WaitFor(Function() again.HasExited, 15))
+    End Sub
+
+    <Fact>
+    Public Sub NetworkMonitorBlockAndAllowKeepRulesInStep()
+        settings("pro") = True
+        StartProgram()
+        Run("monitored-app")
+        Dim app = Path.Combine(work, "monitored-app")
+        Click("Button33_Click")
+        Dim monitor = Shown(Of PrivoLix.netmonitor)()
+        Dim row = monitor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = app)
+        row.Selected = True
+        monitor.Button2.PerformClick()
+        Assert.Contains(app & "|block", File.ReadAllLines(Path.Combine(Folder, "rules.xdb")))
+        Assert.Contains(app, frm.blocklist)
+        monitor.Button3.PerformClick()
+        Assert.Contains(app & "|safe", File.ReadAllLines(Path.Combine(Folder, "rules.xdb")))
+        Assert.DoesNotContain(app, frm.blocklist)
+        Assert.Contains(app, frm.safelist)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutProTheFirewallStaysOffAndBuyproShows()
+        StartProgram()
+        frm.CheckBox11.Checked = True
+        Assert.False(frm.CheckBox11.Checked)
+        Assert.False(CBool(settings("firewall")))
+        Assert.NotNull(Shown(Of PrivoLix.Buypro)())
+        Application.OpenForms.OfType(Of PrivoLix.Buypro).Single().Close()
+        Click("Button33_Click")
+        Assert.NotNull(Shown(Of PrivoLix.Buypro)())
+        Assert.Empty(Application.OpenForms.OfType(Of PrivoLix.netmonitor))
+    End Sub
+End Class
