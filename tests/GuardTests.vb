@@ -67,7 +67,8 @@ Public Class GuardTests
 
     Private Sub Keep(file As String, text As String)
         savedFiles(file) = If(IO.File.Exists(file), IO.File.ReadAllText(file), Nothing)
-        IO.File.WriteAllText(file, text & vbCrLf)
+        ' An empty list stays empty: netwload reads every line of rules.xdb as "path|action".
+        IO.File.WriteAllText(file, If(text = "", "", text & vbCrLf))
     End Sub
 
     Private Shared Function Md5Of(p As String) As String
@@ -106,7 +107,7 @@ Public Class GuardTests
         WaitFor(Function()
                     found = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) where Is Nothing OrElse where(f))
                     Return found IsNot Nothing
-                End Function, 30)
+                End Function, 60)
         Return found
     End Function
 

@@ -83,7 +83,7 @@ Partial Public Class Form1
 
         Try
             If Not File.Exists(Application.StartupPath & "\rules.xdb") Then
-                File.Create(Application.StartupPath & "\rules.xdb")
+                File.Create(Application.StartupPath & "\rules.xdb").Close()
             End If
         Catch ex As Exception
 
