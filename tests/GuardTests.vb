@@ -15,6 +15,7 @@ Public Class GuardTests
 
     Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), "plxguard" & Guid.NewGuid().ToString("N"))
     Private ReadOnly drive As String = Path.Combine(work, "drive")
+    Private oldDrive As String
     Private ReadOnly settings As Configuration.ApplicationSettingsBase = GetType(PrivoLix.Form1).Assembly.GetType("PrivoLix.My.MySettings").GetProperty("Default").GetValue(Nothing)
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly savedFiles As New Dictionary(Of String, String)
@@ -44,6 +45,7 @@ Public Class GuardTests
         settings("fileguard") = True : settings("behguard") = True : settings("netguard") = True
         settings("fgaccess") = True : settings("bgcloud") = True : settings("ransomproc") = True
         settings("pro") = False : settings("firewall") = False
+        oldDrive = Environment.GetEnvironmentVariable("SystemDrive")
         Environment.SetEnvironmentVariable("SystemDrive", drive)
     End Sub
 
@@ -61,7 +63,8 @@ Public Class GuardTests
         For Each kv In savedFiles
             If kv.Value Is Nothing Then File.Delete(kv.Key) Else File.WriteAllText(kv.Key, kv.Value)
         Next
-        Environment.SetEnvironmentVariable("SystemDrive", Nothing)
+        ' tests/run points %SystemDrive% at a folder of the tests: a watcher on "/" would walk /proc.
+        Environment.SetEnvironmentVariable("SystemDrive", oldDrive)
         Directory.Delete(work, True)
     End Sub
 
