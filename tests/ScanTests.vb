@@ -29,7 +29,7 @@ Public Class ScanTests
         For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan", "update", "first", "fileguard", "behguard", "netguard"}
             saved(n) = settings(n)
         Next
-        For Each f In {"viruslist", "heurlist", "heurblist", "reglist"}
+        For Each f In {"viruslist", "heurlist", "heurblist", "reglist", "malvendor"}
             Dim p = Path.Combine(app, "database", f & ".xdb")
             savedFiles(p) = If(File.Exists(p), File.ReadAllText(p), Nothing)
         Next
@@ -194,6 +194,31 @@ Public Class ScanTests
         Assert.True(WaitFor(Function() Not frm.isscanning, 120))
         Assert.False(File.Exists(request))
         Assert.Equal("Malware", Rows()(bad))
+    End Sub
+
+    <Fact>
+    Public Sub AFileSignedByAListedVendorGetsTheVendorsThreatName()
+        ' Mono's own signing tools sign a copy of a program with a made-up vendor's certificate.
+        Dim signed = Path.Combine(work, "signed.exe")
+        File.Copy(Path.Combine(app, "Installer.exe"), signed)
+        Dim key = Path.Combine(work, "k")
+        For Each t In {({"makecert", "-n ""CN=Bad Vendor Test"" -sv """ & key & ".pvk"" """ & key & ".cer"""}),
+                       ({"cert2spc", """" & key & ".cer"" """ & key & ".spc"""}),
+                       ({"signcode", "-spc """ & key & ".spc"" -v """ & key & ".pvk"" """ & signed & """"})}
+            Using p = Process.Start(New ProcessStartInfo(t(0), t(1)) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+                p.StandardInput.Close()
+                p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+            End Using
+        Next
+        Dim unsigned = Sample("plain.exe", "MZ" & New String(" "c, 64) & Guid.NewGuid().ToString())
+        Db("viruslist", Md5Of(unsigned))
+        Db("malvendor", "Bad Vendor Test|Trojan.Vendor")
+        Db("reglist")
+        CustomScan()
+        Dim r = Rows()
+        Assert.Equal("Trojan.Vendor", r(signed))
+        Assert.Equal("Malware", r(unsigned))
     End Sub
 
     <Fact>
