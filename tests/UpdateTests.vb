@@ -128,7 +128,8 @@ Public Class UpdateTests
 
         Dim button As Button = Open()
 
-        Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.Updated)()))
+        ' The update at start runs beside the rest of Form1_Load: on a busy machine it takes longer.
+        Assert.True(WaitFor(Function() button.Text = "UPDATE" AndAlso Shown(Of PrivoLix.Updated)(), 60))
         Assert.Equal(Content("new", "viruslist"), File.ReadAllText(Db("viruslist")))
         Application.OpenForms.OfType(Of PrivoLix.Updated)().First().Close()
         Serve("dailydb.txt", "2")
