@@ -659,80 +659,84 @@ Partial Public Class Form1
     ''' Each runs on the UI thread right after a detection of its kind is listed, and brings the
     ''' threats count up to date.
     ''' </summary>
-    Private Sub adddig()
+    Private Sub countthreats()
         threats.Text = ListView1.Items.Count
+    End Sub
+
+    Private Sub adddig()
+        countthreats()
     End Sub
 
     Private Sub addmaly()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addadw()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addbig()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addhit()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addhitt()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addbtl()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addbtt()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addgoo()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addk()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addk2()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addk3()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub addk5()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub ad4()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub adv()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub adv2()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub adv3()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub adv4()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 
     Private Sub adv5()
-        threats.Text = ListView1.Items.Count
+        countthreats()
     End Sub
 #End Region
 

@@ -85,7 +85,6 @@ Partial Public Class Form1
             isscript = True
         End If
         Dim sizee As Long = New FileInfo(path).Length
-        Dim issmall As Boolean = False
         If My.Settings.fgsizet Then
             Dim limit As Long = 26214400
             If My.Settings.fgsize = "5MB" Then limit = 5242880
@@ -93,10 +92,8 @@ Partial Public Class Form1
             If My.Settings.fgsize = "50MB" Then limit = 52428800
             If My.Settings.fgsize = "100MB" Then limit = 104857600
             If sizee >= limit Then Return ""
-            If sizee < 26214400 Then issmall = True
-        Else
-            If sizee < 26214400 Then issmall = True
         End If
+        Dim issmall As Boolean = sizee < 26214400
         Dim isexee As Boolean = False
         Using reader As New BinaryReader(New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             If Encoding.ASCII.GetString(reader.ReadBytes(2)).ToUpper = "MZ" Then isexee = True
@@ -110,12 +107,13 @@ Partial Public Class Form1
             Next
         End Using
         If whitelist.Contains(buff.ToString) Then Return ""
-        If checkfile(path) = True Then
+        Dim signed As Boolean = checkfile(path)
+        If signed = True Then
+            Dim signer As String = New X509Certificate2(X509Certificate.CreateFromSignedFile(path)).SubjectName.Name
             For i2 As Integer = 0 To malvendor.Count - 1
                 Dim mvs() As String = malvendor(i2).Split("|")
                 Try
-                    Dim cert As New X509Certificate2(X509Certificate.CreateFromSignedFile(path))
-                    If cert.SubjectName.Name.Contains(mvs(0)) Then Return mvs(1)
+                    If signer.Contains(mvs(0)) Then Return mvs(1)
                 Catch ex As Exception
                 End Try
             Next
@@ -140,7 +138,7 @@ Partial Public Class Form1
                         If fbytes.Contains(byt(0)) Then
                             count = count + 1
                             If Not byt(1) = "" Then
-                                If bytelist(j).ToLower.Contains("adware") Or checkfile(path) = False Then
+                                If bytelist(j).ToLower.Contains("adware") Or signed = False Then
                                     If Not My.Settings.fghlevel = "Low" Or count > 1 Then Return byt(1)
                                 End If
                             End If

@@ -27,56 +27,59 @@ Partial Public Class Form1
         End Try
     End Sub
     ' A list is current or its download has finished: the counter on Button5 moves on.
-    Private Sub MainDB()
+    Private Sub updateprogress()
         Button5.Text = updatingcap & updnumber & "/9"
+    End Sub
+    Private Sub MainDB()
+        updateprogress()
     End Sub
     Private Sub DailyDB()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub heurdb1()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub heurdb12()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub Whitelistdb()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub Whitelistdb2()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub rvdb()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub VendorDB()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub Compdb()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub mainupdate2()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub DailyUpdate2()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub heur2dbupdate()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub vendorupdate2()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub whitelistupdate2()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub whitelistupdate22()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub dl()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     Private Sub dm()
-        Button5.Text = updatingcap & updnumber & "/9"
+        updateprogress()
     End Sub
     ' A list that differs from the server is fetched under the temporary name its
     ' DownloadFileCompleted handler copies over the live list.
@@ -138,9 +141,7 @@ Partial Public Class Form1
         Label5.Text = lastupdcheck & " " & My.Settings.ls
     End Sub
     Private Sub CancelUpdate2()
-        Label42.Text = updateneed
-        actioncentercheck()
-        cancelupd()
+        CancelUpdateMessage()
     End Sub
 #End Region
 End Class
