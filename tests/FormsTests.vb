@@ -29,10 +29,6 @@ Public Class FormsTests
         PrivoLix.My.MyProject.Forms.Form1 = Nothing
     End Sub
 
-    Private Shared Sub Handler(target As Object, name As String)
-        target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, {Nothing, EventArgs.Empty})
-    End Sub
-
     ' Sets a password the way the password form makes it: typed twice and created.
     Private Shared Sub CreatePassword(password As String)
         Dim form As New PrivoLix.pass()

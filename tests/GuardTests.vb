@@ -74,12 +74,6 @@ Public Class GuardTests
         IO.File.WriteAllText(file, If(text = "", "", text & vbCrLf))
     End Sub
 
-    Private Shared Function Md5Of(p As String) As String
-        Using m = MD5.Create(), s = File.OpenRead(p)
-            Return BitConverter.ToString(m.ComputeHash(s)).Replace("-", "")
-        End Using
-    End Function
-
     ''' <summary>Starts the program as its user does: Form1_Load starts every guard. The main form is
     ''' Form1's default instance, the one the alerts and the network monitor address.</summary>
     Private Sub StartProgram()
@@ -89,8 +83,8 @@ Public Class GuardTests
     End Sub
 
     ''' <summary>Clicks a button through its handler (the shields and settings pages are hidden tabs).</summary>
-    Private Sub Click(handler As String)
-        GetType(PrivoLix.Form1).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {Nothing, EventArgs.Empty})
+    Private Sub Click(name As String)
+        Handler(frm, name)
     End Sub
 
     ''' <summary>Starts a copy of /bin/sleep under the given name, a program of this test's own.</summary>

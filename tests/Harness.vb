@@ -57,6 +57,22 @@ Public Module Harness
         thread.Join()
     End Sub
 
+    ' A click as the user makes it: the control's Click event, through the form's Handles clauses.
+    Public Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ' Runs an event handler by its name, as its control would.
+    Public Sub Handler(target As Object, name As String)
+        target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {Nothing, EventArgs.Empty})
+    End Sub
+
+    Public Function Md5Of(p As String) As String
+        Using m = System.Security.Cryptography.MD5.Create(), s = File.OpenRead(p)
+            Return BitConverter.ToString(m.ComputeHash(s)).Replace("-", "")
+        End Using
+    End Function
+
     ' Lets the UI thread handle its messages until the condition holds or the time is up.
     Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 20) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)

@@ -75,10 +75,6 @@ Public Class ScanTests
         c.GetType().GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
-    Private Shared Sub Click(c As Control)
-        Raise(c, "OnClick")
-    End Sub
-
     Private Sub Db(name As String, ParamArray lines() As String)
         File.WriteAllLines(Path.Combine(app, "database", name & ".xdb"), lines)
     End Sub
@@ -88,12 +84,6 @@ Public Class ScanTests
         Directory.CreateDirectory(Path.GetDirectoryName(p))
         File.WriteAllText(p, text)
         Return p
-    End Function
-
-    Private Shared Function Md5Of(p As String) As String
-        Using m = MD5.Create(), s = File.OpenRead(p)
-            Return BitConverter.ToString(m.ComputeHash(s)).Replace("-", "")
-        End Using
     End Function
 
     Private Function Rows() As Dictionary(Of String, String)

@@ -49,11 +49,6 @@ Public Class UiTests
         Next
     End Sub
 
-    ' A click as the user makes it: the control's Click event, through the form's Handles clauses.
-    Private Shared Sub Click(c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub TheWindowStartsAndShowsTheShieldsStatus()
         s.fileguard = True : s.behguard = True : s.netguard = True
