@@ -60,6 +60,8 @@ Public Class GuardTests
         For Each kv In saved
             settings(kv.Key) = kv.Value
         Next
+        ' The program's handlers save the settings the tests set: the saved file gets the old ones back.
+        settings.Save()
         For Each kv In savedFiles
             If kv.Value Is Nothing Then File.Delete(kv.Key) Else File.WriteAllText(kv.Key, kv.Value)
         Next
@@ -87,13 +89,12 @@ Public Class GuardTests
         Handler(frm, name)
     End Sub
 
-    ''' <summary>Starts a copy of /bin/sleep under the given name, a program of this test's own.</summary>
+    ''' <summary>Starts a copy of /bin/sleep under the given name, a program of this test's own. The copy
+    ''' keeps the file's mode, so no other process (such as chmod) starts and ends beside it: the
+    ''' behaviour guard looks at the programs only when their count has changed.</summary>
     Private Function Run(name As String) As Process
         Dim exe = Path.Combine(work, name)
-        If Not File.Exists(exe) Then
-            File.Copy("/bin/sleep", exe)
-            Process.Start("chmod", "+x """ & exe & """").WaitForExit()
-        End If
+        If Not File.Exists(exe) Then File.Copy("/bin/sleep", exe)
         Dim p = Process.Start(New ProcessStartInfo(exe, "60") With {.UseShellExecute = False})
         started.Add(p)
         Return p

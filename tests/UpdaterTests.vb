@@ -31,8 +31,13 @@ Public Class UpdaterTests
         Dim server As Process = StubWithInstaller(Path.Combine(Folder, "stub-upd"), "setup.exe")
         Try
             Dim form As New xvirusupdate.programupd()
-            form.Show()
-            Assert.True(WaitFor(Function() File.Exists(downloaded & ".args")))
+            ' A failed download would open its error message: answered, it fails the test instead of waiting.
+            Dim texts As List(Of String) = WithDialogs(Sub()
+                                                           form.Show()
+                                                           WaitFor(Function() File.Exists(downloaded & ".args"))
+                                                       End Sub)
+            Assert.Empty(texts)
+            Assert.True(File.Exists(downloaded & ".args"))
             Assert.Equal("-silentupdate", File.ReadAllText(downloaded & ".args"))
             Assert.True(form.IsDisposed)
         Finally
