@@ -83,6 +83,27 @@ Public Class UiTests
     End Sub
 
     <Fact>
+    Public Sub AFreshInstallKeepsEveryDefaultThroughItsFirstSave()
+        s.Save()
+        Dim config = New DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)).GetFiles("user.config", SearchOption.AllDirectories).OrderBy(Function(c) c.LastWriteTime).Last().FullName
+        Dim kept = File.ReadAllText(config)
+        Try
+            File.Delete(config)
+            s.Reload()
+            ' The first start (loadsettings) reads first, upgrades and saves.
+            Assert.True(s.first)
+            s.Upgrade()
+            s.first = False
+            s.Save()
+            s.Reload()
+            Assert.Equal({"25MB", "10MB", "High"}, {s.scansize, s.fgsize, s.scanhlevel})
+        Finally
+            File.WriteAllText(config, kept)
+            s.Reload()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheTrayMenuOpensTheSettingsPage()
         f.Show()
         f.Hide()

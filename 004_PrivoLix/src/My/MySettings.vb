@@ -662,5 +662,15 @@ Namespace My
                 Me("license") = value
             End Set
         End Property
+
+        ' Mono's settings provider writes a setting that still holds its default as an empty
+        ' value, which then reads back empty: each one is assigned again so that its value is
+        ' written.
+        Public Overrides Sub Save()
+            For Each v As Global.System.Configuration.SettingsPropertyValue In PropertyValues
+                v.PropertyValue = v.PropertyValue
+            Next
+            MyBase.Save()
+        End Sub
     End Class
 End Namespace
