@@ -170,20 +170,22 @@ Public Class ScanTests
     End Sub
 
     <Fact>
-    Public Sub RightClickFileRequestScansTheNamedFile()
-        Dim bad = Sample("bad.bin", "known bad " & Guid.NewGuid().ToString())
-        Db("viruslist", Md5Of(bad))
+    Public Sub TheExplorerCommandsMakeTheProgramScanTheClickedFileAndFolder()
+        Dim bad = Sample("bad file.bin", "known bad " & Guid.NewGuid().ToString())
+        Dim inner = Sample(Path.Combine("clicked", "inner.bin"), "known bad " & Guid.NewGuid().ToString())
+        Db("viruslist", Md5Of(bad), Md5Of(inner))
         Db("reglist")
         ' Form1_Load runs on the Show; the guards and the update check stay off.
         settings.update = False : settings.first = False : settings.fileguard = False : settings.behguard = False : settings.netguard = False
-        Dim request = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix", "rightclickscanfil.xdb")
-        Directory.CreateDirectory(Path.GetDirectoryName(request))
-        File.WriteAllText(request, bad & "|")
         Run("loaddb") : Run("loadwhitelist")
-        WithDialogs(Sub() Raise(frm.Timer6, "OnTick"))
-        Assert.True(WaitFor(Function() Not frm.isscanning, 120))
-        Assert.False(File.Exists(request))
-        Assert.Equal("Malware", Rows()(bad))
+        For Each clicked In {({"shellfile.exe", bad, bad}), ({"shellfolder.exe", Path.GetDirectoryName(inner), inner})}
+            ' As Explorer runs the registered command: the path stands unquoted for %1.
+            Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(app, clicked(0)) & """ " & clicked(1)) With {.UseShellExecute = False}).WaitForExit()
+            WithDialogs(Sub() Raise(frm.Timer6, "OnTick"))
+            Assert.True(WaitFor(Function() Not frm.isscanning, 120))
+            Assert.Equal({clicked(2)}, Rows().Keys.ToArray())
+        Next
+        Assert.Empty(Directory.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix")))
     End Sub
 
     <Fact>
@@ -221,6 +223,18 @@ Public Class ScanTests
         settings.scansize = "5MB"
         CustomScan()
         Assert.Equal({small}, Rows().Keys.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AProgramNamedLikeADocumentIsListedAndAnEmptyFileIsNot()
+        Dim report = Sample("report.pdf.exe", "MZ" & New String(" "c, 64) & Guid.NewGuid().ToString())
+        Sample("empty.bin", "")
+        Db("viruslist")
+        Db("malvendor", "Some Signer|Trojan.SignedSample")
+        Db("reglist")
+        CustomScan()
+        Assert.Equal({report}, Rows().Keys.ToArray())
+        Assert.Equal("Malware", Rows()(report))
     End Sub
 
     <Fact>
@@ -284,5 +298,26 @@ Public Class ScanTests
         Click(frm.Button31)
         Assert.Empty(Directory.GetFiles(Path.Combine(app, "logs")))
         Assert.Equal(0, frm.ListView3.Items.Count)
+    End Sub
+    <Fact>
+    Public Sub StopEndsTheScanWithNothingListedOrLoggedAfter()
+        Dim bad As New List(Of String)
+        For i = 1 To 3000
+            bad.Add(Md5Of(Sample("f" & i & ".bin", "listed " & i & " " & Guid.NewGuid().ToString())))
+        Next
+        Db("viruslist", bad.ToArray())
+        Db("reglist")
+        frm.FolderBrowserDialog1.SelectedPath = work
+        Run("loaddb") : Run("loadwhitelist")
+        WithDialogs(Sub() Click(frm.Button4))
+        Assert.True(WaitFor(Function() frm.ListView1.Items.Count > 20, 60))
+        Click(frm.Button10)
+        Dim listed = frm.ListView1.Items.Count
+        Dim logs = Directory.GetFiles(Path.Combine(app, "logs")).ToDictionary(Function(f) f, Function(f) File.ReadAllText(f))
+        WaitFor(Function() False, 6)
+        Assert.Equal(listed, frm.ListView1.Items.Count)
+        Assert.Equal(logs, Directory.GetFiles(Path.Combine(app, "logs")).ToDictionary(Function(f) f, Function(f) File.ReadAllText(f)))
+        Assert.NotEqual("Stop Scan", frm.Button6.Text)
+        Assert.False(frm.isscanning)
     End Sub
 End Class

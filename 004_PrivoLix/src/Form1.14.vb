@@ -88,7 +88,7 @@ Partial Public Class Form1
                                                 If My.Settings.fghlevel = "High" Then
                                                     Dim path1 As String = getfilenameonlywithnoext(path).ToLower
 
-                                                    If path.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.Windows)) = False Then
+                                                    If inwindows(path) = False Then
                                                         If path1.EndsWith(".pdf") Or path1.EndsWith(".doc") Or path1.EndsWith(".mp3") Or path1.EndsWith(".mp4") Or path1.EndsWith(".png") Or path1.EndsWith(".docx") Or path1.EndsWith(".jpg") Or path1.EndsWith(".gif") Or path1.EndsWith(".tmp") Or path1.EndsWith(".html") Or path1.EndsWith(".php") Then
                                                             behdb.Add(path)
                                                             showsmartalert(path, objItem.Processid)

@@ -34,6 +34,9 @@ Partial Public Class Form1
         Do
             If Not isscan1 And scanloaddone = True Or isscan1 Then
                 For i As Integer = 0 To scannerlist.Count - 1
+                    ' Stop (Button10) ends the scan: Mono's Thread.Abort does not end a thread
+                    ' under On Error Resume Next.
+                    If Not isscanning Then Exit Sub
                     Dim item As New ScanItem
                     item.owner = Me
                     If i Mod 2 = 0 Then
@@ -61,6 +64,8 @@ Partial Public Class Form1
                     Dim isgoodd As Boolean = False
                     Dim isexee As Boolean = False
                     Dim isscript As Boolean = False
+                    ' Each of the two scanner threads reads its own file's bytes.
+                    Dim bytes As String = ""
                     If Not IO.File.Exists(item.path) Then
                         Continue For
                     End If
@@ -192,7 +197,7 @@ Partial Public Class Form1
 
                                         If isexee Or isscript Then
                                             Dim filenn = getfilenameonlywithnoext(item.path).ToLower
-                                            If item.path.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.Windows)) Then
+                                            If inwindows(item.path) Then
 
                                             Else
                                                 If filenn.EndsWith(".pdf") Or filenn.EndsWith(".doc") Or filenn.EndsWith(".mp3") Or filenn.EndsWith(".mp4") Or filenn.EndsWith(".png") Or filenn.EndsWith(".docx") Or filenn.EndsWith(".jpg") Or filenn.EndsWith(".gif") Or filenn.EndsWith(".tmp") Or filenn.EndsWith(".html") Or filenn.EndsWith(".php") Then
@@ -330,6 +335,7 @@ Partial Public Class Form1
                     th2done = True
                 End If
                 Do
+                    If Not isscanning Then Exit Sub
                     If th1done = True And th2done = True And isscan1 = True Then
                         Timer1.Stop()
                         Invoke(Sub() Label1.Visible = False)
@@ -562,11 +568,19 @@ Partial Public Class Form1
     ''' </summary>
     Private Function checkfile(ByVal path As String) As Boolean
         Try
-            X509Certificate.CreateFromSignedFile(path)
-            Return True
+            ' Mono gives an empty certificate for an empty file instead of throwing.
+            Return X509Certificate.CreateFromSignedFile(path).Handle <> IntPtr.Zero
         Catch ex As Exception
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' True for a path under the Windows folder; where there is none (Mono gives ""), for none.
+    ''' </summary>
+    Private Function inwindows(ByVal path As String) As Boolean
+        Dim windows As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)
+        Return windows <> "" AndAlso path.StartsWith(windows)
     End Function
 
     Private Function getfilenameonly(ByVal fullpath As String) As String
@@ -655,6 +669,13 @@ Partial Public Class Form1
     End Sub
 
 #Region "Detection counters"
+    ''' <summary>
+    ''' Lists a detection on the UI thread, unless Stop has ended the scan (isscanning).
+    ''' </summary>
+    Friend Sub listthreat(ByVal path As String, ByVal name As String)
+        If isscanning Then ListView1.Items.Add(path).SubItems.Add(name)
+    End Sub
+
     ''' <summary>
     ''' Each runs on the UI thread right after a detection of its kind is listed, and brings the
     ''' threats count up to date.
@@ -756,28 +777,28 @@ Partial Public Class Form1
         ''' Signed by a vendor from malvendor.xdb: the vendor's threat name.
         ''' </summary>
         Sub invadddig()
-            owner.ListView1.Items.Add(path).SubItems.Add(malw)
+            owner.listthreat(path, malw)
         End Sub
 
         ''' <summary>
         ''' A program named like a document (report.pdf.exe).
         ''' </summary>
         Sub invaddmaly()
-            owner.ListView1.Items.Add(path).SubItems.Add(owner.malware)
+            owner.listthreat(path, owner.malware)
         End Sub
 
         ''' <summary>
         ''' Found in the MD5 list and already quarantined by dela (cleanauto).
         ''' </summary>
         Sub invaddclean()
-            owner.ListView1.Items.Add(path).SubItems.Add(owner.Quarantined)
+            owner.listthreat(path, owner.Quarantined)
         End Sub
 
         ''' <summary>
         ''' Found in the MD5 list.
         ''' </summary>
         Sub invaddt()
-            owner.ListView1.Items.Add(path).SubItems.Add(owner.malware)
+            owner.listthreat(path, owner.malware)
         End Sub
 
         ''' <summary>
@@ -789,7 +810,7 @@ Partial Public Class Form1
             Public byt() As String
 
             Sub invadd()
-                parent.owner.ListView1.Items.Add(parent.path).SubItems.Add(byt(1))
+                parent.owner.listthreat(parent.path, byt(1))
             End Sub
 
             Sub invaddbig()
@@ -813,7 +834,7 @@ Partial Public Class Form1
             Public byt() As String
 
             Sub invaddbatlow()
-                parent.owner.ListView1.Items.Add(parent.path).SubItems.Add(byt(1))
+                parent.owner.listthreat(parent.path, byt(1))
             End Sub
 
             Sub invaddbatt()
@@ -832,11 +853,11 @@ Partial Public Class Form1
         Public ini() As String
 
         Private Sub addkey(ByVal hive As String)
-            owner.ListView1.Items.Add(hive & "\" & ini(2)).SubItems.Add("Registry.Key")
+            owner.listthreat(hive & "\" & ini(2), "Registry.Key")
         End Sub
 
         Private Sub addvalue(ByVal hive As String)
-            owner.ListView1.Items.Add(hive & "\" & ini(2) & "|" & ini(3) & "|" & ini(4)).SubItems.Add("Registry.Value")
+            owner.listthreat(hive & "\" & ini(2) & "|" & ini(3) & "|" & ini(4), "Registry.Value")
         End Sub
 
         Sub invaddkeylm()

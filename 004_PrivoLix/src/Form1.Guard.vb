@@ -123,7 +123,7 @@ Partial Public Class Form1
             heur = True
             If My.Settings.fghlevel = "High" Then
                 Dim filenn As String = getfilenameonlywithnoext(path).ToLower
-                If Not path.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.Windows)) Then
+                If Not inwindows(path) Then
                     For Each dext As String In {".pdf", ".doc", ".mp3", ".mp4", ".png", ".docx", ".jpg", ".gif", ".tmp", ".html", ".php"}
                         If filenn.EndsWith(dext) Then Return "Suspicious:DoubleExtension"
                     Next
