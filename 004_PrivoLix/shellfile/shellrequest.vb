@@ -1,0 +1,18 @@
+' Explorer's "Scan with" commands, which loadsettings and Form1.15.vb register: "shellfile.exe %1"
+' for a file and "shellfolder.exe %1" for a folder, both built from this file. Each hands the
+' clicked path on to the running program, whose Timer6 scans what %AppData%\privolix\
+' rightclickscanfil.xdb (files) or rightclickscanfol.xdb (folders) holds: paths, each followed by "|".
+Module shellrequest
+#If FOLDER Then
+    Const request As String = "rightclickscanfol.xdb"
+#Else
+    Const request As String = "rightclickscanfil.xdb"
+#End If
+
+    Sub Main(ByVal args() As String)
+        Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix")
+        IO.Directory.CreateDirectory(folder)
+        ' %1 is not quoted in the command, so a path with spaces comes as several arguments.
+        IO.File.AppendAllText(IO.Path.Combine(folder, request), String.Join(" ", args) & "|")
+    End Sub
+End Module
