@@ -2,12 +2,12 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' 004_PrivoLix, issue 3: the password gate (login) and the purchase offer (Buypro) as Form1 calls them.
+' 004_PrivoLix, issue 3: the password gate (login) as Form1 calls it (the purchase offer: GuardTests).
 ' login grants the program's main window, Form1's default instance, so the tests use that one.
 Public Class FormsTests
     Implements IDisposable
 
-    Private Shared ReadOnly Kept As String() = {"passwordset", "password", "protectscan", "protectupdate", "protectshields", "protectlicense", "protecthistory", "protectsettings", "pro", "firewall"}
+    Private Shared ReadOnly Kept As String() = {"passwordset", "password", "protectscan", "protectupdate", "protectshields", "protectlicense", "protecthistory", "protectsettings"}
     Private ReadOnly saved As New Dictionary(Of String, Object)
     Private ReadOnly frm As PrivoLix.Form1
 
@@ -96,19 +96,5 @@ Public Class FormsTests
         Assert.Equal({"login shield"}, Answering("Gate-Pass 2", Sub() Handler(frm, "Label3_Click")))
         Assert.True(AtFront(frm.shieldstab))
         Assert.False(frm.procallow Or frm.settallow Or frm.scanallow Or frm.updallow Or frm.histallow Or frm.licenseallow)
-    End Sub
-
-    <Fact>
-    Public Sub WithoutProTheFirewallStaysOffAndThePurchaseOfferOpens()
-        PrivoLix.My.Settings.pro = False
-        PrivoLix.My.Settings.firewall = False
-        GetType(PrivoLix.Form1).GetField("loadset", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, True)
-
-        frm.CheckBox11.Checked = True
-
-        Assert.False(frm.CheckBox11.Checked)
-        Assert.False(PrivoLix.My.Settings.firewall)
-        Assert.False(PrivoLix.My.Settings.pro)
-        Assert.Single(Application.OpenForms.OfType(Of PrivoLix.Buypro)())
     End Sub
 End Class
