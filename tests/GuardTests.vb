@@ -153,6 +153,30 @@ Public Class GuardTests
     End Sub
 
     <Fact>
+    Public Sub ARunEntryAddedWhileTheProgramRunsRaisesTheStartupAlert()
+        Const run As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+        ' Commands as Windows holds them: the guard cuts a command at its first "/" (a switch).
+        Const existing As String = "C:\Program Files\Plx Existing\app.exe", added As String = "C:\Users\Public\plx-added.exe"
+        Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(run)
+            k.SetValue("PlxExisting", """" & existing & """ /minimized")
+        End Using
+        Try
+            StartProgram()
+            ' The guard has looked at the key a few times before another program adds the entry.
+            WaitFor(Function() False, 8)
+            Dim script = "Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@'" & run & "').SetValue('PlxAdded', @'" & added & "');"
+            Process.Start(New ProcessStartInfo("csharp", "-e """ & script.Replace("'", "\""") & """") With {.UseShellExecute = False}).WaitForExit()
+            Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 2)
+            Assert.NotNull(alert)
+            Assert.Equal(added, alert.Label1.Text)
+        Finally
+            Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(run)
+                k.DeleteValue("PlxExisting", False) : k.DeleteValue("PlxAdded", False)
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RansomwareGuardAlertsWhenTheDecoyChanges()
         StartProgram()
         Dim decoy = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "telvevikAR.doc")

@@ -67,6 +67,12 @@ Public Module Harness
         target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(target, {Nothing, EventArgs.Empty})
     End Sub
 
+    ' Raises the component's event as the user or the clock does, through the form's Handles clauses.
+    Public Sub Raise(c As Object, onEvent As String, Optional e As EventArgs = Nothing)
+        e = If(e, EventArgs.Empty)
+        c.GetType().GetMethod(onEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
     Public Function Md5Of(p As String) As String
         Using m = System.Security.Cryptography.MD5.Create(), s = File.OpenRead(p)
             Return BitConverter.ToString(m.ComputeHash(s)).Replace("-", "")

@@ -69,12 +69,6 @@ Public Class ScanTests
         GetType(PrivoLix.Form1).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
     End Sub
 
-    ''' <summary>Raises the component's event as the user or the clock does, through the form's Handles clauses.</summary>
-    Private Shared Sub Raise(c As Object, onEvent As String, Optional e As EventArgs = Nothing)
-        e = If(e, EventArgs.Empty)
-        c.GetType().GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-    End Sub
-
     Private Sub Db(name As String, ParamArray lines() As String)
         File.WriteAllLines(Path.Combine(app, "database", name & ".xdb"), lines)
     End Sub

@@ -104,6 +104,17 @@ Public Class UiTests
     End Sub
 
     <Fact>
+    Public Sub AnExpiredProShowsBuyNowBesideTheLicenseCaption()
+        s.pro = True : s.protime = Now.AddDays(-1).ToString()
+        f.Show()
+        Dim caption = f.Label13.Text
+        Raise(f.Timer5, "OnTick")
+        Assert.False(s.pro)
+        Assert.Equal("Buy Now", f.Label14.Text)
+        Assert.Equal(caption, f.Label13.Text)
+    End Sub
+
+    <Fact>
     Public Sub TheTrayMenuOpensTheSettingsPage()
         f.Show()
         f.Hide()

@@ -443,7 +443,7 @@ Partial Public Class Form1
         If runkey Is Nothing Then
         Else
             For i As Integer = 0 To runkey.ValueCount - 1
-                Dim s As String = runkey.GetValueNames.GetValue(i)
+                Dim s As String = runkey.GetValue(runkey.GetValueNames(i), "").ToString
                 ' Quotes are removed, then the text is cut at the first "/". For example,
                 ' "C:\a\b.exe" /silent becomes C:\a\b.exe with one trailing space kept.
                 If s.Contains("""") Then
@@ -467,7 +467,7 @@ Partial Public Class Form1
         If runkey2 Is Nothing Then
         Else
             For o As Integer = 0 To runkey2.ValueCount - 1
-                Dim s As String = runkey2.GetValueNames.GetValue(o)
+                Dim s As String = runkey2.GetValue(runkey2.GetValueNames(o), "").ToString
                 If s.Contains("""") Then
                     s = s.Replace("""", "")
                 End If
@@ -491,7 +491,7 @@ Partial Public Class Form1
 
         Else
             For o As Integer = 0 To runoncekey.ValueCount - 1
-                Dim s As String = runoncekey.GetValueNames.GetValue(o)
+                Dim s As String = runoncekey.GetValue(runoncekey.GetValueNames(o), "").ToString
                 If s.Contains("""") Then
                     s = s.Replace("""", "")
                 End If
@@ -515,7 +515,7 @@ Partial Public Class Form1
         If runoncekey2 Is Nothing Then
         Else
             For o As Integer = 0 To runoncekey2.ValueCount - 1
-                Dim s As String = runoncekey2.GetValueNames.GetValue(o)
+                Dim s As String = runoncekey2.GetValue(runoncekey2.GetValueNames(o), "").ToString
                 If s.Contains("""") Then
                     s = s.Replace("""", "")
                 End If

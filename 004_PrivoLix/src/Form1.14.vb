@@ -264,8 +264,8 @@ Partial Public Class Form1
                                                     End If
                                                 End If
                                             Next
-                                            runsKey.Close()
                                         End If
+                                        runsKey.Close()
 
                                     End If
                                     Dim runsKey2 As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
@@ -325,8 +325,8 @@ Partial Public Class Form1
                                                     End If
                                                 End If
                                             Next
-                                            runsKey2.Close()
                                         End If
+                                        runsKey2.Close()
 
                                     End If
                                     Dim runsKey3 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce", True)
@@ -389,8 +389,8 @@ Partial Public Class Form1
                                                 End If
                                             Next
 
-                                            runsKey3.Close()
                                         End If
+                                        runsKey3.Close()
 
                                     End If
                                     Dim runsKey4 As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce", True)
@@ -450,8 +450,8 @@ Partial Public Class Form1
                                                     End If
                                                 End If
                                             Next
-                                            runsKey4.Close()
                                         End If
+                                        runsKey4.Close()
 
                                     End If
                                 End If

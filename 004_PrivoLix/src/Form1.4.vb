@@ -135,7 +135,7 @@ Partial Public Class Form1
                 Timer5.Stop()
                 My.Settings.protime = ""
                 My.Settings.pro = False
-                Label13.Text = buynow
+                Label14.Text = buynow
                 CheckBox11.Checked = False
                 My.Settings.firewall = False
                 CheckBox28.Checked = False

@@ -25,5 +25,13 @@ Namespace My
             My.Forms.Form1.Show()
             My.Forms.Form1.BringToFront()
         End Sub
+
+        ' Mono does not end a background thread that runs under On Error Resume Next (the
+        ' behaviour guard) and waits for it at exit, so the process is ended once the Shutdown
+        ' handlers (the settings' save) have run.
+        Protected Overrides Sub OnShutdown()
+            MyBase.OnShutdown()
+            Environment.Exit(0)
+        End Sub
     End Class
 End Namespace
