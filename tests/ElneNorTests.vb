@@ -39,4 +39,13 @@ Public Class ElneNorTests
         Dim answer As String() = New ElneNor.ElneNor().Analyze(Path.Combine(Folder, "Tests.dll")).Split("|"c)
         Assert.True(Double.Parse(answer(3), Globalization.CultureInfo.InvariantCulture) < 0)
     End Sub
+
+    <Fact>
+    Public Sub AMissingFileIsNotDescribedByTheFileBefore()
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
+        Dim elnenor As New ElneNor.ElneNor()
+        elnenor.Analyze(Path.Combine(Folder, "Tests.dll"))
+        Dim missing As String = Path.Combine(Folder, "missing.exe")
+        Assert.Equal({missing, "0", "0", "-1"}, elnenor.Analyze(missing).Split("|"c))
+    End Sub
 End Class

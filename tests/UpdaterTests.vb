@@ -8,12 +8,12 @@ Imports Xunit
 ' 002_xvirusupdate: the updater fetches the installer named by amurl.txt and starts it.
 Public Class UpdaterTests
     Private ReadOnly downloaded As String = Path.Combine(Folder, "Xvirus Updater.exe")
+    Private ReadOnly main As String = Path.Combine(Folder, "Telvevik Anti-Malware.exe")
 
+    ' The main program writes its language, English by default, for the updater.
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(Folder, "language"))
-        File.WriteAllText(Path.Combine(Folder, "currentlng.dat"), "Test")
-        File.WriteAllText(Path.Combine(Folder, "language", "Test.lng"), "[programupd]" & vbCrLf & "erroroccurred=Update failed (test)" & vbCrLf & "rusure_1=Cancel" & vbCrLf & "rusure_2=Cancel the update?" & vbCrLf)
-        For Each leftover As String In {downloaded, downloaded & ".args", Path.Combine(Folder, "Xvirus Anti-Malware.exe.args")}
+        File.WriteAllText(Path.Combine(Folder, "currentlng.dat"), "English")
+        For Each leftover As String In {downloaded, downloaded & ".args", main & ".args"}
             File.Delete(leftover)
         Next
     End Sub
@@ -54,7 +54,7 @@ Public Class UpdaterTests
                                                            form.Show()
                                                            WaitFor(Function() form.IsDisposed)
                                                        End Sub)
-            Assert.Equal({"Update failed (test)"}, texts)
+            Assert.Equal({"An error occurred while downloading the update!"}, texts)
             Assert.False(File.Exists(downloaded & ".args"))
         Finally
             server.Kill()
@@ -63,7 +63,10 @@ Public Class UpdaterTests
 
     <Fact>
     Public Sub CancelAnsweredYesRemovesThePartialFileAndStartsTheProgram()
-        File.Copy(Path.Combine(Folder, "Installer.exe"), Path.Combine(Folder, "Xvirus Anti-Malware.exe"), True)
+        ' The installer's stand-in takes the main program's place; the tests run on the loaded one,
+        ' whose file is put back below.
+        File.Move(main, main & ".kept")
+        File.Copy(Path.Combine(Folder, "Installer.exe"), main)
         ' A proxy that names the installer, then sends only the start of it and stalls.
         Dim proxy As New TcpListener(IPAddress.Loopback, 0)
         proxy.Start()
@@ -90,12 +93,14 @@ Public Class UpdaterTests
             Assert.True(WaitFor(Function() File.Exists(downloaded)))
             Dim cancel As Button = CType(form.Controls.Find("Button1", True)(0), Button)
             Dim texts As List(Of String) = WithDialogs(Sub() cancel.PerformClick(), DialogResult.Yes)
-            Assert.Equal({"Cancel the update?"}, texts)
+            Assert.Equal({"Do you want to cancel the update?"}, texts)
             Assert.True(form.IsDisposed)
             Assert.False(File.Exists(downloaded))
-            Assert.True(WaitFor(Function() File.Exists(Path.Combine(Folder, "Xvirus Anti-Malware.exe.args"))))
+            Assert.True(WaitFor(Function() File.Exists(main & ".args")))
         Finally
             proxy.Stop()
+            File.Delete(main)
+            File.Move(main & ".kept", main)
         End Try
     End Sub
 End Class

@@ -167,7 +167,7 @@ Public Class programupd
             If IO.File.Exists(Application.StartupPath & "\" & "Xvirus Updater.exe") Then
                 IO.File.Delete(Application.StartupPath & "\" & "Xvirus Updater.exe")
             End If
-            Process.Start(Application.StartupPath & "\" & "Xvirus Anti-Malware.exe")
+            Process.Start(Application.StartupPath & "\" & "Telvevik Anti-Malware.exe")
             Me.Close()
         End If
     End Sub

@@ -12,6 +12,8 @@ Partial Public Class ElneNor
     ''' </summary>
     Public Function Analyze(ByVal path As String) As String
         Dim score As Object = -1
+        ' A file that can't be read is described as empty, not by the file asked about before.
+        Feature133 = 0 : Feature134 = 0 : Feature135 = 0 : Feature136 = 0
         Try
             Dim bytes As Byte() = File.ReadAllBytes(path)
             Dim counts(255) As Long
