@@ -29,7 +29,7 @@ Public Class ScanTests
         For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan", "update", "first", "fileguard", "behguard", "netguard"}
             saved(n) = settings(n)
         Next
-        For Each f In {"viruslist", "heurlist", "heurblist", "reglist", "malvendor"}
+        For Each f In {"viruslist", "heurlist", "heurblist", "reglist", "malvendor", "dailylist", "whitelist", "dailywl", "complist"}
             Dim p = Path.Combine(app, "database", f & ".xdb")
             savedFiles(p) = If(File.Exists(p), File.ReadAllText(p), Nothing)
         Next
@@ -167,9 +167,12 @@ Public Class ScanTests
     Public Sub TheExplorerCommandsMakeTheProgramScanTheClickedFileAndFolder()
         Dim bad = Sample("bad file.bin", "known bad " & Guid.NewGuid().ToString())
         Dim inner = Sample(Path.Combine("clicked", "inner.bin"), "known bad " & Guid.NewGuid().ToString())
+        ' Form1_Load runs on the Show: sound lists, so that it starts no repair download (which
+        ' would show its failure from the download's thread), and the guards and the update check off.
+        For Each l In {"heurlist", "heurblist", "reglist", "malvendor", "dailylist", "whitelist", "dailywl", "complist"}
+            Db(l, Enumerable.Repeat("FF-FE-FD-FC-FB-FA,Test.Rule", 5).ToArray())
+        Next
         Db("viruslist", Md5Of(bad), Md5Of(inner))
-        Db("reglist")
-        ' Form1_Load runs on the Show; the guards and the update check stay off.
         settings.update = False : settings.first = False : settings.fileguard = False : settings.behguard = False : settings.netguard = False
         Run("loaddb") : Run("loadwhitelist")
         For Each clicked In {({"shellfile.exe", bad, bad}), ({"shellfolder.exe", Path.GetDirectoryName(inner), inner})}
