@@ -155,8 +155,11 @@ Public Class GuardTests
     <Fact>
     Public Sub ARunEntryAddedWhileTheProgramRunsRaisesTheStartupAlert()
         Const run As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
-        ' Commands as Windows holds them: the guard cuts a command at its first "/" (a switch).
-        Const existing As String = "C:\Program Files\Plx Existing\app.exe", added As String = "C:\Users\Public\plx-added.exe"
+        ' Programs of this test's own, named with backslashes (MONO_IOMAP): the guard cuts a command
+        ' at its first "/", a switch on Windows.
+        Dim existing = Path.Combine(work, "existing-app.exe").Replace("/", "\"), added = Path.Combine(work, "added-app.exe").Replace("/", "\")
+        File.WriteAllText(existing, "existing " & Guid.NewGuid().ToString())
+        File.WriteAllText(added, "added " & Guid.NewGuid().ToString())
         Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(run)
             k.SetValue("PlxExisting", """" & existing & """ /minimized")
         End Using
@@ -166,7 +169,7 @@ Public Class GuardTests
             WaitFor(Function() False, 8)
             Dim script = "Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@'" & run & "').SetValue('PlxAdded', @'" & added & "');"
             Process.Start(New ProcessStartInfo("csharp", "-e """ & script.Replace("'", "\""") & """") With {.UseShellExecute = False}).WaitForExit()
-            Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 2)
+            Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 2 AndAlso f.Visible)
             Assert.NotNull(alert)
             Assert.Equal(added, alert.Label1.Text)
         Finally

@@ -167,7 +167,9 @@ Public Class programupd
             If IO.File.Exists(Application.StartupPath & "\" & "Xvirus Updater.exe") Then
                 IO.File.Delete(Application.StartupPath & "\" & "Xvirus Updater.exe")
             End If
-            Process.Start(Application.StartupPath & "\" & "Telvevik Anti-Malware.exe")
+            ' A combined path: Mono takes the folder before the last "/" as the program's own, where
+            ' it finds the program's libraries.
+            Process.Start(IO.Path.Combine(Application.StartupPath, "Telvevik Anti-Malware.exe"))
             Me.Close()
         End If
     End Sub
