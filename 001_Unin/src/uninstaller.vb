@@ -21,11 +21,10 @@ Public Class uninstaller
             If Not File.Exists(Application.StartupPath + "\lng") Then GoTo exitlanguage
             langfile = New StreamReader(Application.StartupPath + "\lng")
         End If
-        lcode = langfile.ReadToEnd
+        ' The code names the language file without the whitespace or line end around it.
+        lcode = langfile.ReadToEnd.Trim
         langfile.Close()
         Dim lang As StreamReader
-        ' The code read above is used as the file name unchanged, so any surrounding whitespace or
-        ' newline becomes part of the path.
         lang = New StreamReader(Application.StartupPath + "\language\" + lcode + ".lng")
         Dim lng_line As String
         lng_line = lang.ReadToEnd
@@ -147,12 +146,15 @@ Public Class uninstaller
 exitlanguage:
         'Uninstall
         Try
-            ' Processes are stopped first so their files are not locked when deleted. If one Kill
-            ' throws, the rest of the loop is skipped.
+            ' Processes are stopped first so their files are not locked when deleted. A Kill that
+            ' throws (the process has just ended) does not keep the rest from being stopped.
             For Each p As Process In Process.GetProcesses
-                If p.ProcessName = "Telvevik Anti-Malware" Then p.Kill()
-                If p.ProcessName = "xvirusstart" Then p.Kill()
-                If p.ProcessName = "xvirusupdate" Then p.Kill()
+                Try
+                    If p.ProcessName = "Telvevik Anti-Malware" Then p.Kill()
+                    If p.ProcessName = "xvirusstart" Then p.Kill()
+                    If p.ProcessName = "xvirusupdate" Then p.Kill()
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try
@@ -162,8 +164,10 @@ exitlanguage:
         End Try
         Try
             ' cdrive is the root of the uninstaller's drive, such as "C:\" giving "C:\telvevik".
-            ' If this delete throws, startup.xml is left, because both share one Try.
             Directory.Delete(cdrive + "telvevik", True)
+        Catch ex As Exception
+        End Try
+        Try
             If File.Exists(cdrive + "startup.xml") Then
                 File.Delete(cdrive + "startup.xml")
             End If
