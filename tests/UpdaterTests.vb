@@ -94,7 +94,8 @@ Public Class UpdaterTests
             Dim cancel As Button = CType(form.Controls.Find("Button1", True)(0), Button)
             Dim texts As List(Of String) = WithDialogs(Sub() cancel.PerformClick(), DialogResult.Yes)
             Assert.Equal({"Do you want to cancel the update?"}, texts)
-            Assert.True(form.IsDisposed)
+            ' The form closes once the cancelled download has ended.
+            Assert.True(WaitFor(Function() form.IsDisposed))
             Assert.False(File.Exists(downloaded))
             Assert.True(WaitFor(Function() File.Exists(main & ".args")))
         Finally

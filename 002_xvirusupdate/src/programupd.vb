@@ -16,7 +16,8 @@ Public Class programupd
         End If
 
         Dim readcurrentlng As New StreamReader(Application.StartupPath & "\" & "currentlng.dat")
-        Dim currentlngtext As String = readcurrentlng.ReadToEnd()
+        ' The language name, without the whitespace or line end around it, names the language file.
+        Dim currentlngtext As String = readcurrentlng.ReadToEnd().Trim()
         readcurrentlng.Close()
 
         Dim readlng As New StreamReader(Application.StartupPath & "\" & "language" & "\" & currentlngtext & ".lng")
@@ -134,6 +135,7 @@ Public Class programupd
             Dim url As New TextBox
             Dim path As New TextBox
             Dim urltext As String = client.DownloadString("http://updates.example/download/amurl.txt")
+            client.Dispose()
             url.Text = urltext
             path.Text = Application.StartupPath & "\" & "Xvirus Updater.exe"
             webclient1.DownloadFileAsync(New Uri(url.Text), path.Text)
@@ -145,7 +147,18 @@ Public Class programupd
     End Sub
 
     Private Sub webclient1_DownloadFileCompleted1(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles webclient1.DownloadFileCompleted
-        If e.Cancelled Then Return
+        If e.Cancelled Then
+            ' Cancelled by the user (Button1): the download has closed the partial file, which can
+            ' now be removed; the program starts again.
+            If IO.File.Exists(Application.StartupPath & "\" & "Xvirus Updater.exe") Then
+                IO.File.Delete(Application.StartupPath & "\" & "Xvirus Updater.exe")
+            End If
+            ' A combined path: Mono takes the folder before the last "/" as the program's own, where
+            ' it finds the program's libraries.
+            Process.Start(IO.Path.Combine(Application.StartupPath, "Telvevik Anti-Malware.exe"))
+            Me.Close()
+            Return
+        End If
         If e.Error IsNot Nothing Then
             MsgBox(erroroccurred, vbCritical)
             Me.Close()
@@ -163,14 +176,9 @@ Public Class programupd
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim result As MsgBoxResult = MsgBox(rusure_2, vbYesNo, rusure_1)
         If result = MsgBoxResult.Yes Then
+            ' The download still writes the file: webclient1_DownloadFileCompleted1 removes it once
+            ' the cancelled download has closed it, starts the program and closes.
             webclient1.CancelAsync()
-            If IO.File.Exists(Application.StartupPath & "\" & "Xvirus Updater.exe") Then
-                IO.File.Delete(Application.StartupPath & "\" & "Xvirus Updater.exe")
-            End If
-            ' A combined path: Mono takes the folder before the last "/" as the program's own, where
-            ' it finds the program's libraries.
-            Process.Start(IO.Path.Combine(Application.StartupPath, "Telvevik Anti-Malware.exe"))
-            Me.Close()
         End If
     End Sub
 End Class
