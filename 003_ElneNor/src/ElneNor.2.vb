@@ -299,23 +299,25 @@ Partial Public Class ElneNor
             authCredentials.ContentType = "application/json"
             authCredentials.ContentLength = postMessage.Length
 
+            ' The request stream and the response are closed also when writing or reading fails.
             cred = authCredentials.GetRequestStream()
-            cred.Write(postMessage, 0, postMessage.Length)
-            cred.Close()
+            Using cred
+                cred.Write(postMessage, 0, postMessage.Length)
+            End Using
 
 
             Dim authResp As HttpWebResponse = CType(authCredentials.GetResponse(), HttpWebResponse)
-            Dim destinationStream As Stream = authResp.GetResponseStream()
-            Dim streamReader As StreamReader = New StreamReader(destinationStream, Encoding.UTF8)
-
             Dim responseText As String
+            Using authResp
+                Dim destinationStream As Stream = authResp.GetResponseStream()
+                Dim streamReader As StreamReader = New StreamReader(destinationStream, Encoding.UTF8)
 
 
-            responseText = streamReader.ReadToEnd()
+                responseText = streamReader.ReadToEnd()
 
 
-            authResp.Close()
-            streamReader.Close()
+                streamReader.Close()
+            End Using
 
             Dim oResults As Object = serializer.Deserialize(Of Object)(responseText)
 
@@ -326,6 +328,10 @@ Partial Public Class ElneNor
             Else
                 Return -1
             End If
+        Catch ex As WebException
+            ' An error status comes with a response, which is closed.
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Return -1
         Catch ex As Exception
             Return -1
         End Try

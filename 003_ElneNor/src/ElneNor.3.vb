@@ -18,7 +18,8 @@ Partial Public Class ElneNor
             cs.FlushFinalBlock()
             Return Convert.ToBase64String(output.ToArray())
         Catch ex As Exception
-            Return ""
+            ' A key under eight characters throws: it is no empty cipher text.
+            Throw
         End Try
     End Function
 
@@ -40,7 +41,8 @@ Partial Public Class ElneNor
 
             Return encoding.GetString(output.ToArray())
         Catch ex As Exception
-            Return ""
+            ' A corrupt cipher text or a key under eight characters throws: it is no empty text.
+            Throw
         End Try
     End Function
 

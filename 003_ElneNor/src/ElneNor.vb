@@ -282,7 +282,8 @@ Partial Public Class ElneNor
             End Using
             Return exists
         Catch ex As Exception
-            Return False
+            ' A failed connection or query throws: it is no missing record.
+            Throw
         End Try
     End Function
 #End Region
