@@ -25,7 +25,7 @@ Public Class askalert
     Dim malware As String = "Malware"
     Public Const MOVEFILE_DELAY_UNTIL_REBOOT = 4
 
-    Declare Function MoveFileEx Lib "kernel32" Alias "MoveFileExA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
+    Declare Unicode Function MoveFileEx Lib "kernel32" Alias "MoveFileExW" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
 
     Public Declare Function OpenThread Lib "kernel32.dll" (ByVal dwDesiredAccess As ThreadAccess, ByVal bInheritHandle As Boolean, ByVal dwThreadId As UInt32) As IntPtr
 
@@ -132,9 +132,7 @@ Public Class askalert
                     Catch ex As Exception
 
                     End Try
-                    ' Only the first process whose path matches, compared case-insensitively, is
-                    ' terminated.
-                    Exit Sub
+                    ' Every process whose path matches, compared case-insensitively, is terminated.
                 End If
             End If
 
@@ -154,14 +152,14 @@ Public Class askalert
         Try
             If IO.File.Exists(Label1.Text) Then
                 'move file to quarantine folder
-                Dim backupName As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                Dim backupName As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & DateTime.Now.ToString("HH-mm-ss-fff") & ".infected"
                 IO.File.Copy(Label1.Text, backupName)
 
                 ' Each record is one appended line: original path|quarantine path|label.
                 Dim dbdata As String = Label1.Text & "|" & backupName & "|" & malware
-                Dim newitem As New IO.StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
-                newitem.WriteLine(dbdata)
-                newitem.Close()
+                Using newitem As New IO.StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                    newitem.WriteLine(dbdata)
+                End Using
                 ' The original is deleted only after the copy and its record are written.
                 IO.File.Delete(Label1.Text)
                 Form1.rtpalert = False
@@ -182,10 +180,10 @@ Public Class askalert
         Catch ex As Exception
             If IO.File.Exists(Label1.Text) Then
                 ' A null destination with the delay flag schedules deletion at the next restart.
-                ' The path goes back into rtpdb, and the reboot prompt is shown.
-                MoveFileEx(Label1.Text, Nothing, MOVEFILE_DELAY_UNTIL_REBOOT)
+                ' The path goes back into rtpdb, and the reboot prompt is shown once it is scheduled.
+                Dim scheduled As Integer = MoveFileEx(Label1.Text, Nothing, MOVEFILE_DELAY_UNTIL_REBOOT)
                 Form1.rtpdb.Add(Label1.Text)
-                rebootneed.Show()
+                If scheduled <> 0 Then rebootneed.Show()
             End If
         End Try
         ' Every path that closes this form clears Form1.rtpalert first.
@@ -198,12 +196,13 @@ Public Class askalert
 
             Dim GetProcesses() As Process = Process.GetProcesses
             For Each process As Process In GetProcesses
-
-                If process.MainModule.FileName = Label1.Text Then
-                    Dim Resml() As Process = Process.GetProcessesByName(process.ProcessName)
-                    ResumeProcess(Resml(0))
-
-                End If
+                ' A process whose module cannot be read is skipped, and the loop goes on.
+                Try
+                    If process.MainModule.FileName = Label1.Text Then
+                        ResumeProcess(process)
+                    End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
 
@@ -224,11 +223,12 @@ Public Class askalert
         End If
         Try
             For Each process As Process In Process.GetProcesses
-                If process.MainModule.FileName = Label1.Text Then
-                    Dim Resml() As Process = Process.GetProcessesByName(process.ProcessName)
-                    ResumeProcess(Resml(0))
-
-                End If
+                Try
+                    If process.MainModule.FileName = Label1.Text Then
+                        ResumeProcess(process)
+                    End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
 
@@ -367,11 +367,12 @@ Public Class askalert
 
         Try
             For Each process As Process In Process.GetProcesses
-                If process.MainModule.FileName = Label1.Text Then
-                    Dim Resml() As Process = Process.GetProcessesByName(process.ProcessName)
-                    SuspendProcess(Resml(0))
-
-                End If
+                Try
+                    If process.MainModule.FileName = Label1.Text Then
+                        SuspendProcess(process)
+                    End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
 

@@ -30,7 +30,7 @@ Public Class heuralert
         DIRECT_IMPERSONATION = &H200
     End Enum
     Public Const MOVEFILE_DELAY_UNTIL_REBOOT As Int32 = &H4
-    Declare Function MoveFileEx Lib "kernel32" Alias "MoveFileExA" (ByVal lpExistingFileName As String, _
+    Declare Unicode Function MoveFileEx Lib "kernel32" Alias "MoveFileExW" (ByVal lpExistingFileName As String, _
     ByVal lpNewFileName As String, _
     ByVal dwFlags As Int32) As Int32
 
@@ -119,7 +119,7 @@ Public Class heuralert
     End Function
 
     ''' <summary>
-    ''' Stops only the first process whose first module path matches Label1, ignoring case.
+    ''' Stops every process whose first module path matches Label1, ignoring case.
     ''' Processes whose modules cannot be read are skipped. Other exceptions leave this method, and
     ''' the caller ignores them.
     ''' </summary>
@@ -138,7 +138,6 @@ Public Class heuralert
                         ZwTerminateProcess(p.Handle, 0)
                     Catch ex As Exception
                     End Try
-                    Exit Sub
                 End If
             End If
         Next
@@ -146,8 +145,7 @@ Public Class heuralert
 
     ''' <summary>
     ''' Quarantine order: stop the process, copy the file, append a log line, delete the file. If
-    ''' any step throws, including a copy onto an existing name, deletef deletes the file without
-    ''' keeping a copy.
+    ''' any step throws, deletef deletes the file without keeping a copy.
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         If CheckBox1.Checked = True Then
@@ -164,16 +162,16 @@ Public Class heuralert
         Try
 
             If File.Exists(Label1.Text) Then
-                ' The "h" format gives a 12-hour clock, so a morning and an evening time on the
-                ' same day yield the same name.
-                Dim newpath As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & "." & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                ' A 24-hour time with milliseconds, so that copies of two files of one name get
+                ' two names.
+                Dim newpath As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & "." & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & Date.Now.ToString("HH-mm-ss-fff") & ".infected"
                 File.Copy(Label1.Text, newpath)
 
                 ' Log line format: original path|quarantine copy|detection name.
                 Dim write As String = Label1.Text & "|" & newpath & "|" & Label2.Text
-                Dim sWrite As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
-                sWrite.WriteLine(write)
-                sWrite.Close()
+                Using sWrite As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                    sWrite.WriteLine(write)
+                End Using
                 File.Delete(Label1.Text)
                 Form1.rtpalert = False
                 Me.Close()
@@ -189,7 +187,7 @@ Public Class heuralert
     ''' <summary>
     ''' If the delete fails and the file is still there, the path is handed to MoveFileEx with no
     ''' target and the delay-until-reboot flag, so Windows deletes it at the next start. The path is
-    ''' also added to rtpdb.
+    ''' also added to rtpdb, and the reboot prompt is shown once the deletion is scheduled.
     ''' </summary>
     Private Sub deletef()
         Try
@@ -198,9 +196,9 @@ Public Class heuralert
             End If
         Catch ex As Exception
             If File.Exists(Label1.Text) Then
-                MoveFileEx(Label1.Text, Nothing, MOVEFILE_DELAY_UNTIL_REBOOT)
+                Dim scheduled As Int32 = MoveFileEx(Label1.Text, Nothing, MOVEFILE_DELAY_UNTIL_REBOOT)
                 Form1.rtpdb.Add(Label1.Text)
-                rebootneed.Show()
+                If scheduled <> 0 Then rebootneed.Show()
             End If
         End Try
         Form1.rtpalert = False

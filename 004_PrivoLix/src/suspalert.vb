@@ -11,7 +11,7 @@ Public Class suspalert
     Dim mousex As Integer
     Dim mousey As Integer
     Public alerttype As Integer = 1
-    Public Declare Function MoveFileEx Lib "kernel32" Alias "MoveFileExA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
+    Public Declare Unicode Function MoveFileEx Lib "kernel32" Alias "MoveFileExW" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal dwFlags As Integer) As Integer
     Public Const MOVEFILE_DELAY_UNTIL_REBOOT = &H4
     Dim iscloudd As String = "Behavior: Cloud detection"
     Dim isntcloudd1 As String = "Behavior: Suspicious process"
@@ -134,7 +134,7 @@ Public Class suspalert
 
             Dim wc As New System.Net.WebClient
             wc.Headers("content-type") = "application/x-www-form-urlencoded"
-            wc.UseDefaultCredentials = True
+            wc.UseDefaultCredentials = False
             Dim result As String = wc.UploadString("http://votes.example/submitvote.php", "data=" & sBuilder.ToString & "&vote=block")
 
         Catch ex As Exception
@@ -147,17 +147,17 @@ Public Class suspalert
             If File.Exists(Label1.Text) = True Then
 
 
-                Dim nam As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & now.Day & "-" & now.Month & "-" & now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                Dim nam As String = Application.StartupPath & "\quarantine\" & getfilenameonly(Label1.Text) & now.Day & "-" & now.Month & "-" & now.Year & "-" & now.ToString("HH-mm-ss-fff") & ".infected"
                 File.Copy(Label1.Text, nam)
 
                 Dim line As String = Label1.Text & "|" & nam & "|" & "Suspicious:NewThreat"
                 ' Write the new line to the file
 
 
-                Dim w As New StreamWriter(Application.StartupPath & "\" & "quarantinedata.xdb", True)
-                w.WriteLine(line)
-                ' Close the writer and underlying file.
-                w.Close()
+                Using w As New StreamWriter(Application.StartupPath & "\" & "quarantinedata.xdb", True)
+                    w.WriteLine(line)
+                    ' End Using closes the writer and underlying file.
+                End Using
 
                 File.Delete(Label1.Text)
 
@@ -192,8 +192,7 @@ Public Class suspalert
                 End If
             Catch ex1 As Exception
                 If File.Exists(Label1.Text) = True Then
-                    MoveFileEx(Label1.Text, vbNullString, MOVEFILE_DELAY_UNTIL_REBOOT)
-                    rebootneed.Show()
+                    If MoveFileEx(Label1.Text, vbNullString, MOVEFILE_DELAY_UNTIL_REBOOT) <> 0 Then rebootneed.Show()
                 End If
             End Try
 
@@ -261,7 +260,7 @@ Public Class suspalert
 
             Dim wc As New System.Net.WebClient
             wc.Headers("content-type") = "application/x-www-form-urlencoded"
-            wc.UseDefaultCredentials = True
+            wc.UseDefaultCredentials = False
             Dim result As String = wc.UploadString("http://votes.example/submitvote.php", "data=" & sBuilder.ToString & "&vote=safe")
 
         Catch ex As Exception
@@ -368,17 +367,6 @@ Public Class suspalert
     End Sub
 
     Private Sub suspalert_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If alerttype = 1 Then
-            Label4.Text = iscloudd
-        ElseIf alerttype = 2 Then
-            Label4.Text = isntcloudd1
-        ElseIf alerttype = 3 Then
-            Label4.Text = isntcloudd2
-        Else
-            Label4.Text = isntcloudd3
-        End If
-
-
         TextBox1.Text = Label1.Text
         If Label1.Text = "" Then
             Form1.startupalertb = False
@@ -429,6 +417,16 @@ Public Class suspalert
 
             End Try
 
+            ' After load_lng, which translates these texts.
+            If alerttype = 1 Then
+                Label4.Text = iscloudd
+            ElseIf alerttype = 2 Then
+                Label4.Text = isntcloudd1
+            ElseIf alerttype = 3 Then
+                Label4.Text = isntcloudd2
+            Else
+                Label4.Text = isntcloudd3
+            End If
 
         End If
 
