@@ -97,4 +97,36 @@ Public Class FormsTests
         Assert.True(AtFront(frm.shieldstab))
         Assert.False(frm.procallow Or frm.settallow Or frm.scanallow Or frm.updallow Or frm.histallow Or frm.licenseallow)
     End Sub
+
+    ' Issue 20: the password form's menu chooses the areas the password guards, and Create keeps them.
+    <Fact>
+    Public Sub CreatingAPasswordKeepsTheAreaUntickedInTheMenu()
+        PrivoLix.My.Settings.protectscan = True
+        Dim form As New PrivoLix.pass()
+        form.Show()
+        form.EnglishToolStripMenuItem.PerformClick()
+        form.TextBox1.Text = "Menu-Pass 1"
+        form.TextBox2.Text = "Menu-Pass 1"
+        Click(form.Button1)
+        Assert.True(PrivoLix.My.Settings.passwordset)
+        Assert.False(PrivoLix.My.Settings.protectscan)
+    End Sub
+
+    ' Issue 20: the vault lists a file whose folder and name hold commas by its whole paths.
+    <Fact>
+    Public Sub TheVaultListsAFileWhosePathHoldsCommasWhole()
+        Dim list As String = IO.Path.Combine(Folder, "vault.xdb")
+        Dim kept As String = If(IO.File.Exists(list), IO.File.ReadAllText(list), Nothing)
+        Dim original As String = "/home/user/Smith, J/report, final.txt"
+        Dim copy As String = Folder & "\vault\report, final.txt2-5-2025-14-30-05-120.vault"
+        IO.File.WriteAllText(list, original & "," & copy & vbCrLf)
+        Try
+            Dim form As New PrivoLix.vault()
+            form.Show()
+            Assert.Equal(original, form.Listview1.Items(0).Text)
+            Assert.Equal(copy, form.Listview1.Items(0).SubItems(2).Text)
+        Finally
+            If kept Is Nothing Then IO.File.Delete(list) Else IO.File.WriteAllText(list, kept)
+        End Try
+    End Sub
 End Class

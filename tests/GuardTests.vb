@@ -188,6 +188,26 @@ Public Class GuardTests
         Assert.NotNull(Shown(Of PrivoLix.ransomalert)())
     End Sub
 
+    ''' <summary>Block on the ransomware alert, with no vault list (nothing was vaulted), ends and
+    ''' forgets the processes it was given: a later alert blocks its own alone. It runs on a thread of
+    ''' its own, whose Form1 is the one the alert addresses, so that a hang fails the test.</summary>
+    <Fact>
+    Public Sub RansomwareBlockWithoutAVaultListEndsAndForgetsItsProcesses()
+        Keep(Path.Combine(Folder, "vault.xdb"), "")
+        File.Delete(Path.Combine(Folder, "vault.xdb"))
+        Dim left As List(Of String) = Nothing
+        Dim block As New Threading.Thread(Sub()
+                                              Dim main = PrivoLix.My.MyProject.Forms.Form1
+                                              main.rproc.Add(Run("encrypting-app").Id.ToString())
+                                              Harness.Click(New PrivoLix.ransomalert().Button2)
+                                              left = main.rproc.ToList()
+                                          End Sub) With {.IsBackground = True}
+        block.SetApartmentState(Threading.ApartmentState.STA)
+        block.Start()
+        Assert.True(block.Join(20000))
+        Assert.Empty(left)
+    End Sub
+
     <Fact>
     Public Sub WmiStandInListsThisProcessWithItsPath()
         Dim wmi = PrivoLix.Wmi.GetObject("winmgmts:\\.\root\cimv2")

@@ -22,7 +22,7 @@ Public Class pass
         My.Settings.protectscan = True
         My.Settings.protectlicense = True
         My.Settings.protectshields = True
-        My.Settings.protectlicense = True
+        My.Settings.protectsettings = True
         My.Settings.protecthistory = True
         Me.Close()
     End Sub
@@ -41,14 +41,7 @@ Public Class pass
                 Dim encoded As String = Convert.ToBase64String(hash)
                 My.Settings.password = encoded
                 My.Settings.passwordset = True
-                ' All six flags are set on here, which overwrites any choices made in the menu
-                ' before Create.
-                My.Settings.protectscan = True
-                My.Settings.protectupdate = True
-                My.Settings.protectshields = True
-                My.Settings.protectlicense = True
-                My.Settings.protecthistory = True
-                My.Settings.protectsettings = True
+                ' The six flags keep what the menu set: its items write them when clicked.
                 Me.Close()
             Else
                 MsgBox(error1, MsgBoxStyle.Information)

@@ -222,16 +222,21 @@ Public Class ransomalert
                 ZwTerminateProcess(pid.Handle, 0)
             End If
         Next
+        ' Cleared so the next alert does not end these processes again.
+        Form1.rproc.Clear()
         fproc.Clear()
         ' Each vault line is "original path,protected copy path". A copy is restored only when its
-        ' original no longer exists.
+        ' original no longer exists. With no vault list (nothing vaulted), proc stays Nothing.
         Dim proc As New StreamReader(Application.StartupPath + "\vault.xdb")
-        While proc.Peek > -1
+        While proc IsNot Nothing AndAlso proc.Peek > -1
             fproc.Add(proc.ReadLine())
         End While
         proc.Close()
         For Each ply As String In fproc
-            Dim plz() As String = ply.Split(",")
+            ' The protected copy's path starts at the comma before the vault folder: the original
+            ' path may hold commas.
+            Dim cut As Integer = ply.LastIndexOf("," + Application.StartupPath + "\vault\")
+            Dim plz() As String = {ply.Substring(0, cut), ply.Substring(cut + 1)}
             If Not File.Exists(plz(0)) Then
                 Dim orig As FileSystemSecurity = IO.File.GetAccessControl(plz(1))
                 ' The deny rule is lifted only long enough to copy the file, then added back.

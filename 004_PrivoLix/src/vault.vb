@@ -41,7 +41,10 @@ Public Class vault
             Dim sf As New StreamReader(Application.StartupPath & "\vault.xdb")
             While sf.Peek > -1
                 Dim ln As String = sf.ReadLine
-                Dim ar() As String = ln.Split(",")
+                ' The vault copy's path starts at the comma before the vault folder: the original
+                ' path and the file name may hold commas.
+                Dim cut As Integer = ln.LastIndexOf("," & Application.StartupPath & "\vault\")
+                Dim ar() As String = {ln.Substring(0, cut), ln.Substring(cut + 1)}
                 Dim lvi As New ListViewItem
                 lvi = Listview1.Items.Add(ar(0))
                 ' load_lng runs after this loop, so rows read here show the built-in status text,
@@ -184,11 +187,15 @@ Public Class vault
                         ' is lifted first and put back after the copy.
                         ac.RemoveAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
                         System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac)
-                        System.IO.File.Copy(lvi.SubItems.Item(2).Text, lvi.Text, True)
-                        Dim ac2 As System.Security.AccessControl.FileSystemSecurity
-                        ac2 = System.IO.File.GetAccessControl(lvi.SubItems.Item(2).Text)
-                        ac2.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
-                        System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac2)
+                        ' The Deny rule goes back also when the copy fails.
+                        Try
+                            System.IO.File.Copy(lvi.SubItems.Item(2).Text, lvi.Text, True)
+                        Finally
+                            Dim ac2 As System.Security.AccessControl.FileSystemSecurity
+                            ac2 = System.IO.File.GetAccessControl(lvi.SubItems.Item(2).Text)
+                            ac2.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
+                            System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac2)
+                        End Try
                     Else
                         ' A missing vault copy only shows a message. The loop goes on and the
                         ' success message still follows.
@@ -211,11 +218,15 @@ Public Class vault
                         ac = System.IO.File.GetAccessControl(lvi.SubItems.Item(2).Text)
                         ac.RemoveAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
                         System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac)
-                        System.IO.File.Copy(lvi.Text, lvi.SubItems.Item(2).Text, True)
-                        Dim ac2 As System.Security.AccessControl.FileSystemSecurity
-                        ac2 = System.IO.File.GetAccessControl(lvi.SubItems.Item(2).Text)
-                        ac2.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
-                        System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac2)
+                        ' The Deny rule goes back also when the copy fails.
+                        Try
+                            System.IO.File.Copy(lvi.Text, lvi.SubItems.Item(2).Text, True)
+                        Finally
+                            Dim ac2 As System.Security.AccessControl.FileSystemSecurity
+                            ac2 = System.IO.File.GetAccessControl(lvi.SubItems.Item(2).Text)
+                            ac2.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Environment.UserName, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.AccessControlType.Deny))
+                            System.IO.File.SetAccessControl(lvi.SubItems.Item(2).Text, ac2)
+                        End Try
                     Else
                         MsgBox(errormsg, MsgBoxStyle.Exclamation)
                     End If
@@ -266,10 +277,10 @@ Public Class vault
     Private Sub OpenFileDialog1_FileOk(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
         Try
             For Each str As String In OpenFileDialog1.FileNames
-                ' The vault name is the base name, then day-month-year, then a 12-hour h-mm-ss
-                ' time. There is no separator after the name and no leading zero on day or month.
-                ' Two picks with the same base name in the same second get the same path.
-                Dim newpath As String = Application.StartupPath & "\vault\" & getfilenamewithext(str) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".vault"
+                ' The vault name is the file name with its extension, then day-month-year, then a
+                ' 12-hour h-mm-ss time. There is no separator after the name and no leading zero on
+                ' day or month. Two picks of the same file name in the same second get the same path.
+                Dim newpath As String = Application.StartupPath & "\vault\" & Path.GetFileName(str) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".vault"
                 ' Copy needs the vault folder under the startup path to exist already.
                 File.Copy(str, newpath, True)
                 Dim ac As System.Security.AccessControl.FileSystemSecurity
