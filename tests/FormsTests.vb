@@ -29,9 +29,10 @@ Public Class FormsTests
         PrivoLix.My.MyProject.Forms.Form1 = Nothing
     End Sub
 
-    ' Sets a password the way the password form makes it: typed twice and created.
+    ' Sets a password the way the password form makes it: opened, typed twice and created.
     Private Shared Sub CreatePassword(password As String)
         Dim form As New PrivoLix.pass()
+        form.Show()
         form.TextBox1.Text = password
         form.TextBox2.Text = password
         Handler(form, "Button1_Click")

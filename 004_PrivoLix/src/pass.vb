@@ -41,7 +41,13 @@ Public Class pass
                 Dim encoded As String = Convert.ToBase64String(hash)
                 My.Settings.password = encoded
                 My.Settings.passwordset = True
-                ' The six flags keep what the menu set: its items write them when clicked.
+                ' The six flags take what the menu shows, which the user may have unticked.
+                My.Settings.protectscan = EnglishToolStripMenuItem.Checked
+                My.Settings.protectupdate = PortuguêsToolStripMenuItem.Checked
+                My.Settings.protectshields = EspañolToolStripMenuItem.Checked
+                My.Settings.protectlicense = ProtectToolboxToolStripMenuItem.Checked
+                My.Settings.protecthistory = ProtectHistoryToolStripMenuItem.Checked
+                My.Settings.protectsettings = ProtectSettingsToolStripMenuItem.Checked
                 Me.Close()
             Else
                 MsgBox(error1, MsgBoxStyle.Information)
