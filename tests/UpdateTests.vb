@@ -166,6 +166,56 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub AFailedDownloadKeepsTheOldListAndItsVersionTillTheNextUpdateFetchesIt()
+        ' The main, daily, registry and compatibility lists are raised but missing on the server.
+        Dim failing As Integer() = {0, 1, 6, 8}
+        For Each i As Integer In failing
+            Serve(Versions(i) & ".txt", "2")
+            File.Delete(Path.Combine(data, "cloud.avvendor.example", "database", Lists(i) & ".xdb"))
+        Next
+        Dim button As Button = Open()
+
+        Dim shown As List(Of String) = WithDialogs(Sub()
+                                                       button.PerformClick()
+                                                       Assert.True(WaitFor(Function() button.Text = "UPDATE"))
+                                                   End Sub)
+
+        ' Each failure leaves its list and version as they were, and is told.
+        For Each i As Integer In failing
+            Assert.Equal(Content("old", Lists(i)), File.ReadAllText(Db(Lists(i))))
+            Assert.Equal("1", Settings(Keys(i)))
+            Assert.False(File.Exists(Path.Combine(database, Lists(i) & "2.xdb")))
+        Next
+        Assert.Equal(4, shown.Count)
+
+        For Each i As Integer In failing
+            Serve(Lists(i) & ".xdb", Content("new", Lists(i)))
+        Next
+        button.PerformClick()
+
+        Assert.True(WaitFor(Function() button.Text = "UPDATE"))
+        For Each i As Integer In failing
+            Assert.Equal(Content("new", Lists(i)), File.ReadAllText(Db(Lists(i))))
+            Assert.Equal("2", Settings(Keys(i)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AFailedVersionRequestPutsTheUpdateButtonBack()
+        File.Delete(Path.Combine(data, "cloud.avvendor.example", "database", "maindb.txt"))
+        Dim button As Button = Open()
+
+        Dim shown As List(Of String) = WithDialogs(Sub()
+                                                       button.PerformClick()
+                                                       Assert.True(WaitFor(Function() button.Text = "UPDATE"))
+                                                   End Sub)
+
+        Assert.Equal(1, shown.Count)
+        Assert.False(form.Button11.Visible)
+        Assert.True(form.ComboBox1.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub MissingHeuristicListIsRestoredAtStart()
         Serve("heurdb.txt", "2")
         File.Delete(Db("heurlist"))

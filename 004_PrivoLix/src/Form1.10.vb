@@ -17,18 +17,19 @@ Partial Public Class Form1
             updnumber += 1
             Invoke(Sub() dl())
             Try
-                ' Overwrites the live list with the downloaded one. A failed copy is ignored, so
-                ' the temp file is still deleted and the version setting below is still stored.
+                ' Overwrites the live list with the downloaded one. A failed download or copy is
+                ' shown and keeps the list's old version, so the next update fetches it again.
+                If e.Error IsNot Nothing Then Throw e.Error
                 File.Copy(Application.StartupPath & "\database\reglist2.xdb", Application.StartupPath & "\database\reglist.xdb", True)
+                ' Storing the new version here is what lets the next update check treat this list as
+                ' current.
+                My.Settings.reglist = regupd
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
             End Try
 
             File.Delete(Application.StartupPath & "\database\reglist2.xdb")
             regupdatec = True
-            ' Storing the new version here is what lets the next update check treat this list as
-            ' current.
-            My.Settings.reglist = regupd
         End If
     End Sub
 
@@ -45,14 +46,15 @@ Partial Public Class Form1
             ' Same steps as the reglist handler, applied to complist.
             Invoke(Sub() dm())
             Try
+                If e.Error IsNot Nothing Then Throw e.Error
                 File.Copy(Application.StartupPath & "\database\complist2.xdb", Application.StartupPath & "\database\complist.xdb", True)
+                My.Settings.complist = compupd
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
             End Try
 
             File.Delete(Application.StartupPath & "\database\complist2.xdb")
             compupdatec = True
-            My.Settings.complist = compupd
         End If
     End Sub
     ''' <summary>
@@ -128,36 +130,37 @@ Partial Public Class Form1
             ' The file name is built from day-month-year and a 12-hour "h-mm-ss" time with no
             ' AM/PM marker. The same clock time in the morning and the evening gives the same
             ' name, and append mode then adds to that file.
-            Dim writer As New System.IO.StreamWriter(Application.StartupPath & "\logs\updatelog" & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".txt", True)
-            writer.WriteLine(updatereport)
-            writer.WriteLine(datetime1 & " " & Date.Now)
-            Dim viruslistv As Double
-            Dim dailyv As Double
-            Dim heurv As Double
-            Dim hwhitelist As Double
-            Dim regx As Double
-            Dim malvend As Double
-            Dim whitev As Double
-            Dim heurbv As Double
-            Dim compdbv As Double
-            Dim allversion As String
-            ' Each version setting is parsed as a number. If one is not numeric the parse throws,
-            ' and the rest of the entry is skipped by the Catch.
-            viruslistv = Double.Parse(My.Settings.maindb)
-            dailyv = Double.Parse(My.Settings.dailydb)
-            heurv = Double.Parse(My.Settings.heurlist)
-            hwhitelist = Double.Parse(My.Settings.whitelist)
-            regx = Double.Parse(My.Settings.reglist)
-            malvend = Double.Parse(My.Settings.malvendor)
-            whitev = Double.Parse(My.Settings.whitelist2)
-            heurbv = Double.Parse(My.Settings.heurlist2)
-            compdbv = Double.Parse(My.Settings.complist)
-            ' The logged figure is the sum of the nine versions. For example, eight lists at 1 and
-            ' the main list at 5 log 13.
-            allversion = viruslistv + dailyv + heurv + hwhitelist + regx + malvend + whitev + heurbv + compdbv
-            writer.WriteLine(upodsuccess & " " & allversion)
-            writer.WriteLine("--------------------------------------------------------------------------")
-            writer.Close()
+            Using writer As New System.IO.StreamWriter(Application.StartupPath & "\logs\updatelog" & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".txt", True)
+                writer.WriteLine(updatereport)
+                writer.WriteLine(datetime1 & " " & Date.Now)
+                Dim viruslistv As Double
+                Dim dailyv As Double
+                Dim heurv As Double
+                Dim hwhitelist As Double
+                Dim regx As Double
+                Dim malvend As Double
+                Dim whitev As Double
+                Dim heurbv As Double
+                Dim compdbv As Double
+                Dim allversion As String
+                ' Each version setting is parsed as a number. If one is not numeric the parse throws,
+                ' and the rest of the entry is skipped by the Catch.
+                viruslistv = Double.Parse(My.Settings.maindb)
+                dailyv = Double.Parse(My.Settings.dailydb)
+                heurv = Double.Parse(My.Settings.heurlist)
+                hwhitelist = Double.Parse(My.Settings.whitelist)
+                regx = Double.Parse(My.Settings.reglist)
+                malvend = Double.Parse(My.Settings.malvendor)
+                whitev = Double.Parse(My.Settings.whitelist2)
+                heurbv = Double.Parse(My.Settings.heurlist2)
+                compdbv = Double.Parse(My.Settings.complist)
+                ' The logged figure is the sum of the nine versions. For example, eight lists at 1 and
+                ' the main list at 5 log 13.
+                allversion = viruslistv + dailyv + heurv + hwhitelist + regx + malvend + whitev + heurbv + compdbv
+                writer.WriteLine(upodsuccess & " " & allversion)
+                writer.WriteLine("--------------------------------------------------------------------------")
+                writer.Close()
+            End Using
         Catch ex As Exception
 
         End Try

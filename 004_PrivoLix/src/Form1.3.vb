@@ -75,7 +75,7 @@ Partial Public Class Form1
         Try
             ' An empty file is created only when none exists, so existing data is never truncated.
             If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
-                File.Create(Application.StartupPath & "\quarantinedata.xdb")
+                File.Create(Application.StartupPath & "\quarantinedata.xdb").Close()
             End If
         Catch ex As Exception
 
@@ -91,7 +91,7 @@ Partial Public Class Form1
 
         Try
             If Not File.Exists(Application.StartupPath & "\vault.xdb") Then
-                File.Create(Application.StartupPath & "\vault.xdb")
+                File.Create(Application.StartupPath & "\vault.xdb").Close()
             End If
         Catch ex As Exception
 
@@ -187,7 +187,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Panel22_Paint(sender As Object, e As PaintEventArgs) Handles Panel22.Paint
-        ControlPaint.DrawBorder(e.Graphics, e.ClipRectangle, Color.FromArgb(25, 25, 25), ButtonBorderStyle.Solid)
+        ControlPaint.DrawBorder(e.Graphics, Panel22.ClientRectangle, Color.FromArgb(25, 25, 25), ButtonBorderStyle.Solid)
     End Sub
 
 End Class

@@ -16,8 +16,8 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub shieldstab_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles shieldstab.Paint
-        ' A dark solid border is drawn around the area being repainted.
-        ControlPaint.DrawBorder(e.Graphics, e.ClipRectangle, Color.FromArgb(25, 25, 25), ButtonBorderStyle.Solid)
+        ' A dark solid border is drawn around the whole panel, whatever part of it is repainted.
+        ControlPaint.DrawBorder(e.Graphics, shieldstab.ClientRectangle, Color.FromArgb(25, 25, 25), ButtonBorderStyle.Solid)
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click

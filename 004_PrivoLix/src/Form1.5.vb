@@ -14,9 +14,10 @@ Partial Public Class Form1
                 Thread.Sleep(500)
                 customsca = True
                 isscanning = True
+                ' If both reads fail, the error is dropped and rscan stays empty, so nothing of the
+                ' previous request is scanned again.
+                rscan = ""
                 Try
-                    ' If both reads fail, the error is dropped and rscan keeps the text from the
-                    ' previous request.
                     rscan = My.Computer.FileSystem.ReadAllText(appData & "\privolix\rightclickscanfol.xdb")
                 Catch ex As Exception
                     Try
@@ -68,6 +69,7 @@ Partial Public Class Form1
                     Thread.Sleep(500)
                     customsca = True
                     isscanning = True
+                    rscan = ""
                     Try
                         rscan = My.Computer.FileSystem.ReadAllText(appData & "\privolix\rightclickscanfil.xdb")
                     Catch ex As Exception
@@ -249,12 +251,15 @@ Partial Public Class Form1
             ' Each thread is checked in its own Try. A thread field that was never assigned throws
             ' on IsAlive, and catching it here still lets the other threads be stopped.
             If scannerThread1.IsAlive = True Then
+                ' A paused scan's thread is resumed first: Abort throws on a suspended thread.
+                If (scannerThread1.ThreadState And (Threading.ThreadState.Suspended Or Threading.ThreadState.SuspendRequested)) <> 0 Then scannerThread1.Resume()
                 scannerThread1.Abort()
             End If
         Catch ex As Exception
         End Try
         Try
             If scannerThread2.IsAlive = True Then
+                If (scannerThread2.ThreadState And (Threading.ThreadState.Suspended Or Threading.ThreadState.SuspendRequested)) <> 0 Then scannerThread2.Resume()
                 scannerThread2.Abort()
             End If
         Catch ex As Exception

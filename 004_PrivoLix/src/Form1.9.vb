@@ -130,6 +130,7 @@ Partial Public Class Form1
             Dim cv As String = cvupdate.DownloadString("http://avvendor.example/download/amv.txt")
             If cv.Length > 15 Then
                 MsgBox(internetcheck, MsgBoxStyle.Critical, vbNullString)
+                Me.Invoke(Sub() CancelUpdateMessage())
                 Exit Sub
             End If
             If Not Application.ProductVersion = cv Then
@@ -160,6 +161,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
+            Me.Invoke(Sub() CancelUpdateMessage())
             Exit Sub
         End Try
         Try
@@ -344,13 +346,17 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() DailyUpdate2())
         Try
+            ' A failed download leaves the list and its version as they were: the next update
+            ' fetches it again.
+            If e.Error IsNot Nothing Then Throw e.Error
             Dim dupd2 As String = File.ReadAllText(Application.StartupPath + "\database\dailylist2.xdb")
             File.WriteAllText(Application.StartupPath + "\database\dailylist.xdb", dupd2)
+            My.Settings.dailydb = dupd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\dailylist2.xdb")
         dupdatec = True
-        My.Settings.dailydb = dupd
     End Sub
     Private Sub mdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles mdownlaod.DownloadFileCompleted
         If cancelbtn = True Then
@@ -363,12 +369,14 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() mainupdate2())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\viruslist2.xdb", Application.StartupPath + "\database\viruslist.xdb", True)
+            My.Settings.maindb = mupd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\viruslist2.xdb")
         mupdatec = True
-        My.Settings.maindb = mupd
     End Sub
 
     Private Sub hdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles hdownlaod.DownloadFileCompleted
@@ -380,14 +388,16 @@ Partial Public Class Form1
             Exit Sub
         End If
         updnumber = updnumber + 1
-        Me.Invoke(Sub() heurdb12())
+        Me.Invoke(Sub() heurdb1())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\heurlist2.xdb", Application.StartupPath + "\database\heurlist.xdb", True)
+            My.Settings.heurlist = hupd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\heurlist2.xdb")
         hupdatec = True
-        My.Settings.heurlist = hupd
     End Sub
 
     Private Sub hdownlaod2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles h2downlaod.DownloadFileCompleted
@@ -401,12 +411,14 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() heur2dbupdate())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\heurblist2.xdb", Application.StartupPath + "\database\heurblist.xdb", True)
+            My.Settings.heurlist2 = h2upd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\heurblist2.xdb")
         h2updatec = True
-        My.Settings.heurlist2 = h2upd
     End Sub
     Private Sub vendordownlaod_DownloadFileCompleted(sender As Object, e As AsyncCompletedEventArgs) Handles vendordownlaod.DownloadFileCompleted
         If cancelbtn = True Then
@@ -419,12 +431,14 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() vendorupdate2())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\malvendor2.xdb", Application.StartupPath + "\database\malvendor.xdb", True)
+            My.Settings.malvendor = vendorupd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\malvendor2.xdb")
         vendorupdatec = True
-        My.Settings.malvendor = vendorupd
     End Sub
 
     Private Sub wdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownlaod.DownloadFileCompleted
@@ -438,12 +452,14 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() whitelistupdate2())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\whitelist2.xdb", Application.StartupPath + "\database\whitelist.xdb", True)
+            My.Settings.whitelist = whiteupd
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\whitelist2.xdb")
         wupdatec = True
-        My.Settings.whitelist = whiteupd
     End Sub
 
     Private Sub wdownlaod2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownlaod2.DownloadFileCompleted
@@ -457,12 +473,14 @@ Partial Public Class Form1
         updnumber = updnumber + 1
         Me.Invoke(Sub() whitelistupdate22())
         Try
+            If e.Error IsNot Nothing Then Throw e.Error
             File.Copy(Application.StartupPath + "\database\whitelist22.xdb", Application.StartupPath + "\database\dailywl.xdb", True)
+            My.Settings.whitelist2 = whiteupd2
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, vbNullString)
         End Try
         File.Delete(Application.StartupPath + "\database\whitelist22.xdb")
         wupdatec2 = True
-        My.Settings.whitelist2 = whiteupd2
     End Sub
 
 End Class
