@@ -4,7 +4,8 @@
 ' finds this GetObject before Microsoft.VisualBasic.Interaction.GetObject. Off Unix, and for any other
 ' moniker, it hands the call to the VB run-time's GetObject.
 ' ExecQuery("Select * from Win32_Process [where name = '...']") answers from the real process table:
-' Process.GetProcesses, /proc/<pid>/exe and /proc/<pid>/cmdline. A Mono program is listed with the .exe
+' Process.GetProcesses, /proc/<pid>/exe and /proc/<pid>/cmdline (its arguments, each quoted where it
+' holds a space). A Mono program is listed with the .exe
 ' it runs as its ExecutablePath, as Windows lists a .NET program. A path that can't be read, or whose
 ' file is gone, is "".
 Imports System.IO
@@ -92,7 +93,8 @@ Public Class WmiProcess
             End If
         Catch ex As Exception
         End Try
-        item.CommandLine = String.Join(" ", args.Where(Function(a) a <> "").Select(Function(a) """" & a & """"))
+        ' As typed where it was started: an argument is quoted where it holds a space.
+        item.CommandLine = String.Join(" ", args.Where(Function(a) a <> "").Select(Function(a) If(a.Contains(" "), """" & a & """", a)))
         If item.ExecutablePath <> "" Then
             item.Name = Path.GetFileName(item.ExecutablePath)
         Else

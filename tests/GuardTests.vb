@@ -90,8 +90,7 @@ Public Class GuardTests
     End Sub
 
     ''' <summary>Starts a copy of /bin/sleep under the given name, a program of this test's own. The copy
-    ''' keeps the file's mode, so no other process (such as chmod) starts and ends beside it: the
-    ''' behaviour guard looks at the programs only when their count has changed.</summary>
+    ''' keeps the file's mode, so no other process (such as chmod) is needed.</summary>
     Private Function Run(name As String) As Process
         Dim exe = Path.Combine(work, name)
         If Not File.Exists(exe) Then File.Copy("/bin/sleep", exe)
@@ -153,7 +152,22 @@ Public Class GuardTests
     End Sub
 
     <Fact>
-    Public Sub ARunEntryAddedWhileTheProgramRunsRaisesTheStartupAlert()
+    Public Sub BehaviourGuardAlertsOnANewScriptStartedWithAnUnquotedPath()
+        ' The script host is a copy of sh named as Windows' one; the script's path stands unquoted.
+        Dim script = Path.Combine(work, "new.vbs"), host = Path.Combine(work, "wscript.exe")
+        File.WriteAllText(script, "sleep 60; true" & vbLf)
+        File.Copy("/bin/sh", host)
+        StartProgram()
+        started.Add(Process.Start(New ProcessStartInfo(host, script) With {.UseShellExecute = False}))
+        Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 3)
+        Assert.NotNull(alert)
+        Assert.Equal(script, alert.Label1.Text)
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub ARunEntryAddedWhileTheProgramRunsRaisesTheStartupAlert(replacing As Boolean)
         Const run As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
         ' Programs of this test's own, named with backslashes (MONO_IOMAP): the guard cuts a command
         ' at its first "/", a switch on Windows.
@@ -167,7 +181,8 @@ Public Class GuardTests
             StartProgram()
             ' The guard has looked at the key a few times before another program adds the entry.
             WaitFor(Function() False, 8)
-            Dim script = "Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@'" & run & "').SetValue('PlxAdded', @'" & added & "');"
+            ' Replacing an entry keeps the count of entries.
+            Dim script = "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@'" & run & "');" & If(replacing, " k.DeleteValue('PlxExisting');", "") & " k.SetValue('PlxAdded', @'" & added & "'); k.Close();"
             Process.Start(New ProcessStartInfo("csharp", "-e """ & script.Replace("'", "\""") & """") With {.UseShellExecute = False}).WaitForExit()
             Dim alert = Shown(Of PrivoLix.suspalert)(Function(f) f.alerttype = 2 AndAlso f.Visible)
             Assert.NotNull(alert)

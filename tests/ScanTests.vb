@@ -106,7 +106,8 @@ Public Class ScanTests
         Dim copy = Sample(Path.Combine("wl", "copy.bin"), File.ReadAllText(bad))
         Dim script = Sample("run.bat", "@echo off" & vbCrLf & "evilcommand now" & vbCrLf)
         Db("viruslist", Md5Of(bad))
-        Db("heurblist", BitConverter.ToString(Text.Encoding.ASCII.GetBytes("evilcommand")) & ",Script.Evil")
+        ' A rule line with no name ahead of the named one: it counts as a rule with an empty name.
+        Db("heurblist", BitConverter.ToString(Text.Encoding.ASCII.GetBytes("@echo")), BitConverter.ToString(Text.Encoding.ASCII.GetBytes("evilcommand")) & ",Script.Evil")
         Db("reglist", "value|hkcu|" & RegPath & "|Run1|C:\evil.exe", "value|hkcu|" & RegPath & "|Run2|C:\ok.exe", "key|hkcu|" & RegPath & "\Missing")
         Using k = Registry.CurrentUser.CreateSubKey(RegPath)
             k.SetValue("Run1", "C:\evil.exe") : k.SetValue("Run2", "C:\ok.exe")
@@ -223,13 +224,17 @@ Public Class ScanTests
     End Sub
 
     <Fact>
-    Public Sub AProgramNamedLikeADocumentIsListedAndAnEmptyFileIsNot()
+    Public Sub AProgramNamedLikeADocumentIsListedAndAnEmptyOrLockedFileIsNot()
         Dim report = Sample("report.pdf.exe", "MZ" & New String(" "c, 64) & Guid.NewGuid().ToString())
         Sample("empty.bin", "")
+        ' A text file named like a document, which another program holds open: it can't be read.
+        Dim locked = Sample("notes.pdf.txt", "not a program " & Guid.NewGuid().ToString())
         Db("viruslist")
         Db("malvendor", "Some Signer|Trojan.SignedSample")
         Db("reglist")
-        CustomScan()
+        Using lock As New FileStream(locked, FileMode.Open, FileAccess.Read, FileShare.None)
+            CustomScan()
+        End Using
         Assert.Equal({report}, Rows().Keys.ToArray())
         Assert.Equal("Malware", Rows()(report))
     End Sub

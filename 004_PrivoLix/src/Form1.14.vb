@@ -9,12 +9,20 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub behaviorthread()
+        ' The programs' IDs at the last look: the guards look again when one starts or ends, also
+        ' where their count stays the same.
+        Dim pids As String = ""
         While True
             If My.Settings.fileguard = True Or My.Settings.behguard = True Then
                 Dim firepit = GetObject("winmgmts:\\.\root\cimv2")
                 Dim svcSet = firepit.ExecQuery("Select * from Win32_Process ")
-                If Not svcSet.count = pcount Then
+                Dim ids As String = ""
+                For Each objItem In svcSet
+                    ids = ids & objItem.Processid & " "
+                Next
+                If Not svcSet.count = pcount Or Not ids = pids Then
                     pcount = svcSet.count
+                    pids = ids
                     On Error Resume Next
                     For Each objItem In svcSet
                         Dim path As String = objItem.ExecutablePath.ToString
@@ -32,17 +40,19 @@ Partial Public Class Form1
                                 If My.Settings.bgscript = True Then
                                     If objItem.name = "wscript.exe" Then
                                         Dim argl As String = objItem.CommandLine
-                                        Dim isv As String() = argl.Split(""""c)
-                                        If Not localwhitelist.Contains(isv(3)) Then
-                                            If Not behdb.Contains(isv(3)) Then
+                                        ' The arguments, quoted or not, without the host's //options: the script
+                                        ' is the first after the host.
+                                        Dim isv As String() = System.Text.RegularExpressions.Regex.Matches(argl, """[^""]*""|[^ ""]+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value.Trim(""""c)).Where(Function(a) Not a.StartsWith("//")).ToArray
+                                        If Not localwhitelist.Contains(isv(1)) Then
+                                            If Not behdb.Contains(isv(1)) Then
 
-                                                Dim ngs As FileInfo = My.Computer.FileSystem.GetFileInfo(isv(3))
+                                                Dim ngs As FileInfo = My.Computer.FileSystem.GetFileInfo(isv(1))
                                                 If ngs.CreationTime > DateTime.Now.AddDays(-1) Then
                                                     If My.Settings.automode = False Then
-                                                        behdb.Add(isv(3))
-                                                        showscriptalert(isv(3), objItem.Processid)
+                                                        behdb.Add(isv(1))
+                                                        showscriptalert(isv(1), objItem.Processid)
                                                     Else
-                                                        behdb.Add(isv(3))
+                                                        behdb.Add(isv(1))
                                                     End If
 
                                                 End If
@@ -52,6 +62,9 @@ Partial Public Class Form1
                                 End If
                                 If Not localwhitelist.Contains(path) Then
                                     If Not behdb.Contains(path) Then
+                                        ' A program whose file can't be read, or whose cloud reply can't be read,
+                                        ' is left (Err.Number) instead of being judged with no hash or reply.
+                                        Err.Clear()
                                         Dim md5 As New MD5CryptoServiceProvider
                                         Dim filed As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
                                         md5.ComputeHash(filed)
@@ -61,6 +74,9 @@ Partial Public Class Form1
                                             sb.Append(String.Format("{0:X2}", hashByte))
                                         Next
                                         filed.Close()
+                                        If Err.Number <> 0 Then
+                                            Continue For
+                                        End If
                                         If Not sb.ToString = "00" Then
                                             If whitelist.Contains(sb.ToString) Then
                                                 localwhitelist.Add(path)
@@ -118,9 +134,10 @@ Partial Public Class Form1
                                                         level = CDbl(level) + 1
                                                     End If
                                                     If level > 2 Then
+                                                        Err.Clear()
                                                         Dim req As WebClient = New WebClient
                                                         req.Headers("content-type") = "application/x-www-form-urlencoded"
-                                                        req.UseDefaultCredentials = True
+                                                        req.UseDefaultCredentials = False
 
                                                         Dim values As String = req.UploadString("http://cloud.scanservice.example/cloudscan.php", "data=" & sb.ToString)
                                                         If Not values.ToLower = "notfound" Then
@@ -128,6 +145,9 @@ Partial Public Class Form1
                                                             Dim white As Integer = words(0)
                                                             Dim black As Integer = words(1)
                                                             Dim score As Integer = white - black
+                                                            If Err.Number <> 0 Then
+                                                                Continue For
+                                                            End If
                                                             If score > 1 Then
 
                                                                 behdb.Add(path)
@@ -155,6 +175,7 @@ Partial Public Class Form1
                                                         If Not localwhitelist.Contains(path) Then
                                                             If Not behdb.Contains(path) Then
 
+                                                                ElneNorComposite = -1
                                                                 Dim res As String() = results.Analyze(path).Split(New Char() {"|"c})
                                                                 If res.Length > 3 Then
                                                                     ElneNorComposite = CDbl(res(3))
@@ -214,9 +235,9 @@ Partial Public Class Form1
                                     Dim runsKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
                                     If runsKey Is Nothing Then
                                     Else
-                                        If Not CDbl(rcount) = runsKey.ValueCount Then
+                                        If Not rcount = runentries(runsKey) Then
 
-                                            rcount = runsKey.ValueCount
+                                            rcount = runentries(runsKey)
                                             Dim i As Integer
                                             For i = 0 To runsKey.ValueCount - 1
                                                 Dim value As String = runsKey.GetValue(runsKey.GetValueNames(i), "").ToString
@@ -271,9 +292,9 @@ Partial Public Class Form1
                                     Dim runsKey2 As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
                                     If runsKey2 Is Nothing Then
                                     Else
-                                        If Not CDbl(r2count) = runsKey2.ValueCount Then
+                                        If Not r2count = runentries(runsKey2) Then
 
-                                            r2count = runsKey2.ValueCount
+                                            r2count = runentries(runsKey2)
                                             Dim i As Integer
                                             For i = 0 To runsKey2.ValueCount - 1
                                                 Dim value As String = runsKey2.GetValue(runsKey2.GetValueNames(i), "").ToString
@@ -332,9 +353,9 @@ Partial Public Class Form1
                                     Dim runsKey3 As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\RunOnce", True)
                                     If runsKey3 Is Nothing Then
                                     Else
-                                        If Not CDbl(r3count) = runsKey3.ValueCount Then
+                                        If Not r3count = runentries(runsKey3) Then
 
-                                            r3count = runsKey3.ValueCount
+                                            r3count = runentries(runsKey3)
                                             Dim i As Integer
 
                                             For i = 0 To runsKey3.ValueCount - 1
@@ -397,9 +418,9 @@ Partial Public Class Form1
                                     If runsKey4 Is Nothing Then
 
                                     Else
-                                        If Not CDbl(r4count) = runsKey4.ValueCount Then
+                                        If Not r4count = runentries(runsKey4) Then
 
-                                            r4count = runsKey4.ValueCount
+                                            r4count = runentries(runsKey4)
                                             Dim i As Integer
                                             For i = 0 To runsKey4.ValueCount - 1
                                                 Dim value As String = runsKey4.GetValue(runsKey4.GetValueNames(i), "").ToString
@@ -469,4 +490,16 @@ Partial Public Class Form1
 
         End While
     End Sub
+
+    ''' <summary>
+    ''' The entries of a Run or RunOnce key, each name with its command: the startup-entry guard
+    ''' looks again when they change, also where their count stays the same (an entry replaced).
+    ''' </summary>
+    Private Function runentries(ByVal key As RegistryKey) As String
+        Dim entries As String = ""
+        For Each name As String In key.GetValueNames
+            entries = entries & name & "=" & key.GetValue(name, "").ToString & vbLf
+        Next
+        Return entries
+    End Function
 End Class

@@ -57,7 +57,10 @@ Partial Public Class Form1
                             Continue For
                         End If
                     End If
-                    scanned = scanned + 1
+                    ' Both scanner threads count into the one field.
+                    SyncLock scannerlist
+                        scanned = scanned + 1
+                    End SyncLock
                     Dim issmall As Boolean = False
                     Dim isbat As Boolean = False
                     Dim isdir As Boolean = False
@@ -141,6 +144,9 @@ Partial Public Class Form1
                             issmall = True
                         End If
                     End If
+                    ' A file that can't be read (locked, unreadable, gone) is skipped: under On Error
+                    ' Resume Next its failed reads would run into the Ifs below with no header or hash.
+                    Err.Clear()
                     Dim stream1 As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read)
                     Dim reader As New System.IO.BinaryReader(stream1)
                     Dim bytBytes As Byte() = reader.ReadBytes(2)
@@ -164,6 +170,9 @@ Partial Public Class Form1
                         buff.Append(String.Format("{0:X2}", hashByte))
                     Next
                     fsin.Close()
+                    If Err.Number <> 0 Then
+                        Continue For
+                    End If
                     If whitelist.Contains(buff.ToString) Then
                         Continue For
                     End If
@@ -231,7 +240,7 @@ Partial Public Class Form1
                                                 exeRule.byt = bytelist(j).Split(",")
                                                 If bytes.Contains(exeRule.byt(0)) Then
                                                     count = count + 1
-                                                    If Not exeRule.byt(1) = "" Then
+                                                    If exeRule.byt.Length > 1 AndAlso Not exeRule.byt(1) = "" Then
 
                                                         If bytelist(j).ToLower.Contains("adware") Then
                                                             If My.Settings.scanhlevel = "Low" Then
@@ -283,7 +292,7 @@ Partial Public Class Form1
                                             scriptRule.byt = bytelist2(j).Split(",")
                                             If bytes.Contains(scriptRule.byt(0)) Then
                                                 count = count + 1
-                                                If Not scriptRule.byt(1) = "" Then
+                                                If scriptRule.byt.Length > 1 AndAlso Not scriptRule.byt(1) = "" Then
                                                     If My.Settings.scanhlevel = "Low" Then
                                                         If count > 1 Then
                                                             Invoke(New MethodInvoker(AddressOf scriptRule.invaddbatlow))
@@ -398,7 +407,8 @@ Partial Public Class Form1
         Catch ex As Exception
 
         End Try
-        Dim qup As String = Application.StartupPath() & "\quarantine\" & getfilenameonly(aa) & Now.Day & "-" & Now.Month & "-" & Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+        ' Two files of one name, cleaned within a second (or twelve hours apart), get their own copies.
+        Dim qup As String = Application.StartupPath() & "\quarantine\" & getfilenameonly(aa) & Now.Day & "-" & Now.Month & "-" & Now.Year & "-" & TimeOfDay.ToString("HH-mm-ss-fffffff") & ".infected"
         Try
             If File.Exists(aa) Then
                 File.Copy(aa, qup)
@@ -410,7 +420,7 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             If File.Exists(aa) Then
-                rtpdb.Add(Label1.Text)
+                rtpdb.Add(aa)
                 MoveFileEx(aa, vbNullString, 4)
             End If
         End Try
@@ -459,6 +469,7 @@ Partial Public Class Form1
                 If cd.ini(1) = "hkml" Then
                     Dim kmonh As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
+                        kmonh.Close()
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeylm))
                             Invoke(New MethodInvoker(AddressOf addk))
@@ -468,6 +479,7 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hku" Then
                     Dim kmonh As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
+                        kmonh.Close()
                         If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhku))
                             Invoke(New MethodInvoker(AddressOf addk2))
@@ -477,6 +489,7 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hkcu" Then
                     Dim kmonh As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
+                        kmonh.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcu))
                             Invoke(New MethodInvoker(AddressOf addk3))
@@ -486,6 +499,7 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hkcr" Then
                     Dim kmonh As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
+                        kmonh.Close()
                         If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcr))
                             Invoke(New MethodInvoker(AddressOf addk5))
@@ -496,6 +510,7 @@ Partial Public Class Form1
 
                     Dim kmonh As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
                     If Not kmonh Is Nothing Then
+                        kmonh.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcc))
                             Invoke(New MethodInvoker(AddressOf ad4))
@@ -509,7 +524,9 @@ Partial Public Class Form1
                 If cd.ini(1) = "hkml" Then
 
                     Dim monh As Object = Nothing
-                    monh = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                    Dim vkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
+                    monh = vkey.GetValue(cd.ini(3), Nothing)
+                    vkey.Close()
                     If monh = cd.ini(4) Then
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2) & "\" & cd.ini(3)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehklm))
@@ -519,7 +536,9 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hku" Then
                     If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2) & "\" & cd.ini(3)) Then
                         Dim monh As Object = Nothing
-                        monh = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        Dim vkey As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
+                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        vkey.Close()
                         If monh = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehku))
                             Invoke(New MethodInvoker(AddressOf adv2))
@@ -529,7 +548,9 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hkcu" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2) & "\" & cd.ini(3)) Then
                         Dim monh As Object = Nothing
-                        monh = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        Dim vkey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
+                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        vkey.Close()
                         If monh = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcu))
                             Invoke(New MethodInvoker(AddressOf adv3))
@@ -539,7 +560,9 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hkcr" Then
                     If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2) & "\" & cd.ini(3)) Then
                         Dim monh As Object = Nothing
-                        monh = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        Dim vkey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
+                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        vkey.Close()
                         If monh = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcr))
                             Invoke(New MethodInvoker(AddressOf adv4))
@@ -549,7 +572,9 @@ Partial Public Class Form1
                 ElseIf cd.ini(1) = "hkcc" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2) & "\" & cd.ini(3)) Then
                         Dim monh As Object = Nothing
-                        monh = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True).GetValue(cd.ini(3), Nothing)
+                        Dim vkey As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
+                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        vkey.Close()
                         If monh = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcc))
                             Invoke(New MethodInvoker(AddressOf adv5))
