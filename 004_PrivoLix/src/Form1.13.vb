@@ -416,14 +416,13 @@ Partial Public Class Form1
             On Error Resume Next
 
             myval$ = objItem.CommandLine
-            ' Splitting on the quote character puts the second quoted token at index 3. For
-            ' example, "C:\Windows\System32\wscript.exe" "C:\x\a.vbs" splits into "", the wscript
-            ' path, " ", "C:\x\a.vbs" and "". A command line with fewer quotes fails on
-            ' mysplit(3), and that error is skipped.
-            mysplit = myval$.Split(ControlChars.Quote)
-            If Not mysplit(3) = vbNullString Then
-                If Not behdb.Contains(mysplit(3)) Then
-                    behdb.Add(mysplit(3))
+            ' The arguments, quoted or not, without the host's //options: the script is the first
+            ' after the host. For example, "C:\Windows\System32\wscript.exe" //B C:\x\a.vbs gives the
+            ' wscript path, then C:\x\a.vbs.
+            mysplit = System.Text.RegularExpressions.Regex.Matches(myval$, """[^""]*""|[^ ""]+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value.Trim(""""c)).Where(Function(a) Not a.StartsWith("//")).ToArray
+            If Not mysplit(1) = vbNullString Then
+                If Not behdb.Contains(mysplit(1)) Then
+                    behdb.Add(mysplit(1))
                 End If
             End If
         Next
