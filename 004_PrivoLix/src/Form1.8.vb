@@ -408,7 +408,7 @@ Partial Public Class Form1
 
         End Try
         ' Two files of one name, cleaned within a second (or twelve hours apart), get their own copies.
-        Dim qup As String = Application.StartupPath() & "\quarantine\" & getfilenameonly(aa) & Now.Day & "-" & Now.Month & "-" & Now.Year & "-" & TimeOfDay.ToString("HH-mm-ss-fffffff") & ".infected"
+        Dim qup As String = Application.StartupPath() & "\quarantine\" & getfilenameonly(aa) & Now.Day & "-" & Now.Month & "-" & Now.Year & "-" & Now.ToString("HH-mm-ss-fff") & ".infected"
         Try
             If File.Exists(aa) Then
                 File.Copy(aa, qup)
