@@ -26,7 +26,7 @@ Public Class ScanTests
         For Each d In {"database", "logs", "quarantine"}
             Directory.CreateDirectory(Path.Combine(app, d))
         Next
-        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan", "update", "first", "fileguard", "behguard", "netguard"}
+        For Each n In {"scansize", "scansizet", "scanexe", "scanheur", "scanhlevel", "scanlog", "cleanauto", "sche", "schetime", "lastautoscan", "update", "first", "fileguard", "behguard", "netguard", "rightclickscan"}
             saved(n) = settings(n)
         Next
         For Each f In {"viruslist", "heurlist", "heurblist", "reglist", "malvendor", "dailylist", "whitelist", "dailywl", "complist"}
@@ -150,9 +150,11 @@ Public Class ScanTests
         Assert.StartsWith(app & "\quarantine\bad.bin", record.Split("|"c)(1))
         Assert.True(File.Exists(record.Split("|"c)(1)))
 
-        ' The history page lists it; restoring without whitelisting puts it back and drops the record.
+        ' The history page lists it, and again on Refresh; restoring without whitelisting puts it back
+        ' and drops the record.
         Click(frm.Button9)
         Assert.True(WaitFor(Function() Not CBool(Member("qualoading"))))
+        Click(frm.Button25)
         Dim row = frm.ListView2.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = bad)
         Assert.Equal({"Malware", "bad.bin", bad, record.Split("|"c)(1)}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray())
         row.Checked = True
@@ -161,6 +163,64 @@ Public Class ScanTests
         Assert.False(File.Exists(record.Split("|"c)(1)))
         Assert.DoesNotContain(File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb")), Function(l) l.StartsWith(bad & "|"))
         Assert.DoesNotContain(bad, File.ReadAllLines(Path.Combine(app, "localwhitelist.xdb")))
+    End Sub
+
+    <Fact>
+    Public Sub QuarantineBacksUpAValueGoesPastAKeyItCannotAndKeepsSameNamedFilesApart()
+        ' Results as a scan lists them: a registry key, whose backup (reg.exe, Windows-only) fails
+        ' here, a string value, then two files of one name from two folders, quarantined within one
+        ' second.
+        Dim key = "HKEY_CURRENT_USER\" & RegPath & "\Sub"
+        Registry.CurrentUser.CreateSubKey(RegPath & "\Sub").Close()
+        Dim h = frm.ListView1.Handle
+        For Each quarantine As Action In {Sub() Click(frm.Button13), Sub() frm.ToolStripMenuItem2.PerformClick()}
+            Dim same = {1, 2}.Select(Function(n) Sample(Path.Combine(Guid.NewGuid().ToString("N"), "same.bin"), "bad " & n)).ToArray()
+            Using k = Registry.CurrentUser.CreateSubKey(RegPath)
+                k.SetValue("Run1", "C:\evil.exe")
+            End Using
+            frm.ListView1.Items.Clear()
+            For Each row In {({key, "Registry.Key"}), ({"HKEY_CURRENT_USER\" & RegPath & "|Run1|C:\evil.exe", "Registry.Value"}), ({same(0), "Malware"}), ({same(1), "Malware"})}
+                With frm.ListView1.Items.Add(row(0))
+                    .SubItems.Add(row(1))
+                    .Checked = True : .Selected = True
+                End With
+            Next
+            WithDialogs(quarantine)
+            Using k = Registry.CurrentUser.OpenSubKey(RegPath & "\Sub")
+                Assert.NotNull(k)
+            End Using
+            Assert.False(same.Any(AddressOf File.Exists))
+            Dim records = File.ReadAllLines(Path.Combine(app, "quarantinedata.xdb"))
+            ' The value's backup is a .reg file that reg.exe can import.
+            Using k = Registry.CurrentUser.OpenSubKey(RegPath)
+                Assert.Null(k.GetValue("Run1"))
+            End Using
+            Dim valueBackup = records.Last(Function(l) l.StartsWith("HKEY_CURRENT_USER\" & RegPath & "\Run1|")).Split("|"c)(1)
+            Assert.Contains("""Run1""=""C:\\evil.exe""", File.ReadAllLines(valueBackup))
+            Dim backups = records.Where(Function(l) same.Any(Function(f) l.StartsWith(f & "|"))).Select(Function(l) l.Split("|"c)(1)).ToArray()
+            Assert.Equal(2, backups.Distinct().Count())
+            Assert.True(backups.All(AddressOf File.Exists))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OpenLocationOfAKeySetsRegeditsLastKeyBeforeRegeditEverRan()
+        Dim applet = "Software\Microsoft\Windows\CurrentVersion\Applets\Regedit"
+        Registry.CurrentUser.DeleteSubKeyTree(applet, False)
+        Dim key = "HKEY_CURRENT_USER\" & RegPath
+        Dim h = frm.ListView1.Handle
+        With frm.ListView1.Items.Add(key)
+            .SubItems.Add("Registry.Key")
+            .Selected = True
+        End With
+        Try
+            frm.ToolStripMenuItem4.PerformClick()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Starting regedit.exe itself is Windows-only.
+        End Try
+        Using k = Registry.CurrentUser.OpenSubKey(applet)
+            Assert.Equal(key, k.GetValue("LastKey"))
+        End Using
     End Sub
 
     <Fact>
@@ -174,10 +234,24 @@ Public Class ScanTests
         Next
         Db("viruslist", Md5Of(bad), Md5Of(inner))
         settings.update = False : settings.first = False : settings.fileguard = False : settings.behguard = False : settings.netguard = False
+        settings.rightclickscan = False
+        WithDialogs(Sub() frm.Show())
         Run("loaddb") : Run("loadwhitelist")
-        For Each clicked In {({"shellfile.exe", bad, bad}), ({"shellfolder.exe", Path.GetDirectoryName(inner), inner})}
-            ' As Explorer runs the registered command: the path stands unquoted for %1.
-            Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(app, clicked(0)) & """ " & clicked(1)) With {.UseShellExecute = False}).WaitForExit()
+        ' The user ticks the option, which registers the commands; a language load registers them anew.
+        ' Each path in them is quoted, so a path with spaces stays one argument.
+        Dim command = Function(cls As String)
+                          Using k = Registry.ClassesRoot.OpenSubKey(cls & "\Shell\telvevik_context\Command")
+                              Return CStr(k.GetValue(""))
+                          End Using
+                      End Function
+        For Each register As Action In {Sub() frm.CheckBox2.Checked = True, Sub() GetType(PrivoLix.Form1).GetMethod("load_lng", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {"load"})}
+            register()
+            Assert.Equal("""" & app & "\shellfile.exe"" ""%1""", command("*"))
+            Assert.Equal("""" & app & "\shellfolder.exe"" ""%1""", command("Folder"))
+        Next
+        For Each clicked In {({"*", bad, bad}), ({"Folder", Path.GetDirectoryName(inner), inner})}
+            ' As Explorer runs the registered command, with the clicked path for %1.
+            Process.Start(New ProcessStartInfo("mono", command(clicked(0)).Replace("%1", clicked(1))) With {.UseShellExecute = False}).WaitForExit()
             WithDialogs(Sub() Raise(frm.Timer6, "OnTick"))
             Assert.True(WaitFor(Function() Not frm.isscanning, 120))
             Assert.Equal({clicked(2)}, Rows().Keys.ToArray())

@@ -1,5 +1,5 @@
-' Explorer's "Scan with" commands, which loadsettings and Form1.15.vb register: "shellfile.exe %1"
-' for a file and "shellfolder.exe %1" for a folder, both built from this file. Each hands the
+' Explorer's "Scan with" commands, which loadsettings and Form1.15.vb register: "shellfile.exe" "%1"
+' for a file and "shellfolder.exe" "%1" for a folder (each path quoted), both built from this file. Each hands the
 ' clicked path on to the running program, whose Timer6 scans what %AppData%\privolix\
 ' rightclickscanfil.xdb (files) or rightclickscanfol.xdb (folders) holds: paths, each followed by "|".
 Module shellrequest
@@ -12,7 +12,8 @@ Module shellrequest
     Sub Main(ByVal args() As String)
         Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "privolix")
         IO.Directory.CreateDirectory(folder)
-        ' %1 is not quoted in the command, so a path with spaces comes as several arguments.
+        ' %1 is quoted in the command, so the path comes as one argument; a path given unquoted,
+        ' as several arguments, is joined again.
         IO.File.AppendAllText(IO.Path.Combine(folder, request), String.Join(" ", args) & "|")
     End Sub
 End Module

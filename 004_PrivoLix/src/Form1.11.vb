@@ -47,6 +47,8 @@ Partial Public Class Form1
                             regimport.WindowStyle = ProcessWindowStyle.Hidden
                             Dim pp As Process = Process.Start(regimport)
                             pp.WaitForExit()
+                            ' A failed import keeps the item listed, with its .reg copy and record.
+                            If pp.ExitCode <> 0 Then Continue For
                         Else
                             If System.IO.File.Exists(i.SubItems.Item(2).Text) Then
                                 ' killps is called only when the original path is the main module
@@ -144,37 +146,40 @@ Partial Public Class Form1
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
         ListView2.Items.Clear()
         Try
-            Dim lines As New StreamReader(Application.StartupPath & "\quarantinedata.xdb")
-            While lines.Peek <> -1
-                Dim line As String = lines.ReadLine
-                If Not line = "" Then
-                    ' A line without "|" makes sline(1) throw, which ends the whole load at that
-                    ' line.
-                    Dim sline As String() = line.Split("|"c)
-                    ' A row is shown only when its quarantined copy still exists. exists is reset
-                    ' to 0 after each added row, so the next line is judged on its own.
-                    If File.Exists(sline(1)) Then
-                        exists = 1
-                    End If
-                    Dim k As New ListViewItem
-                    If CDbl(exists) = 1 Then
-                        ' Two fields show as "Unknown". Three fields use the third as the display
-                        ' name.
-                        If sline.Length = 2 Then
-                            k = ListView2.Items.Add("Unknown", 0)
+            ' Using closes the file again, also when a bad line ends the load, so that a later
+            ' rewrite of it (restore or remove) is not refused.
+            Using lines As New StreamReader(Application.StartupPath & "\quarantinedata.xdb")
+                While lines.Peek <> -1
+                    Dim line As String = lines.ReadLine
+                    If Not line = "" Then
+                        ' A line without "|" makes sline(1) throw, which ends the whole load at that
+                        ' line.
+                        Dim sline As String() = line.Split("|"c)
+                        ' A row is shown only when its quarantined copy still exists. exists is reset
+                        ' to 0 after each added row, so the next line is judged on its own.
+                        If File.Exists(sline(1)) Then
+                            exists = 1
                         End If
-                        If sline.Length = 3 Then
-                            k = ListView2.Items.Add(sline(2), 0)
+                        Dim k As New ListViewItem
+                        If CDbl(exists) = 1 Then
+                            ' Two fields show as "Unknown". Three fields use the third as the display
+                            ' name.
+                            If sline.Length = 2 Then
+                                k = ListView2.Items.Add("Unknown", 0)
+                            End If
+                            If sline.Length = 3 Then
+                                k = ListView2.Items.Add(sline(2), 0)
+                            End If
+                            ' Column order is name, file name, original path, quarantined path; the
+                            ' restore and rewrite code read SubItems 2 and 3 by that order.
+                            k.SubItems.Add(getfilenameonly(sline(0)))
+                            k.SubItems.Add(sline(0))
+                            k.SubItems.Add(sline(1))
+                            exists = 0
                         End If
-                        ' Column order is name, file name, original path, quarantined path; the
-                        ' restore and rewrite code read SubItems 2 and 3 by that order.
-                        k.SubItems.Add(getfilenameonly(sline(0)))
-                        k.SubItems.Add(sline(0))
-                        k.SubItems.Add(sline(1))
-                        exists = 0
                     End If
-                End If
-            End While
+                End While
+            End Using
         Catch ex As Exception
 
         End Try

@@ -33,26 +33,31 @@ Partial Public Class Form1
                         ' The key is opened writable, the child is created, then the child is
                         ' reopened. CreateSubKey does not make rkey point at the new key.
                         Dim rkey As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\", True)
-                        rkey.CreateSubKey("telvevik_context")
+                        rkey.CreateSubKey("telvevik_context").Close()
+                        rkey.Close()
                         rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context", True)
                         rkey.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
                         rkey.SetValue("MUIVerb", contextmenuitem)
-                        rkey.CreateSubKey("Command")
+                        rkey.CreateSubKey("Command").Close()
+                        rkey.Close()
                         rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context\Command", True)
                         ' The empty name sets the key's default value, which is the command line.
-                        ' Explorer replaces %1 with the clicked folder's path.
-                        rkey.SetValue("", Application.StartupPath & "\shellfolder.exe %1")
+                        ' Explorer replaces %1 with the clicked folder's path; each path is quoted,
+                        ' so one with spaces stays one argument.
+                        rkey.SetValue("", """" & Application.StartupPath & "\shellfolder.exe"" ""%1""")
                         rkey.Close()
                         ' "*" covers every file type, so files get their own entry that runs
                         ' shellfile.exe.
                         Dim rkey2 As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\", True)
-                        rkey2.CreateSubKey("telvevik_context")
+                        rkey2.CreateSubKey("telvevik_context").Close()
+                        rkey2.Close()
                         rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context", True)
                         rkey2.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
                         rkey2.SetValue("MUIVerb", contextmenuitem)
-                        rkey2.CreateSubKey("Command")
+                        rkey2.CreateSubKey("Command").Close()
+                        rkey2.Close()
                         rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context\Command", True)
-                        rkey2.SetValue("", Application.StartupPath & "\shellfile.exe %1")
+                        rkey2.SetValue("", """" & Application.StartupPath & "\shellfile.exe"" ""%1""")
                         rkey2.Close()
                     End If
                 Catch ex As Exception
@@ -346,22 +351,26 @@ Partial Public Class Form1
         ' These registry writes are not wrapped in Try. If one throws, none of the settings
         ' assigned below are applied and loadsettings is not called.
         Dim rkey As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\", True)
-        rkey.CreateSubKey("telvevik_context")
+        rkey.CreateSubKey("telvevik_context").Close()
+        rkey.Close()
         rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context", True)
         rkey.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
         rkey.SetValue("MUIVerb", contextmenuitem)
-        rkey.CreateSubKey("Command")
+        rkey.CreateSubKey("Command").Close()
+        rkey.Close()
         rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context\Command", True)
-        rkey.SetValue("", Application.StartupPath & "\shellfolder.exe %1")
+        rkey.SetValue("", """" & Application.StartupPath & "\shellfolder.exe"" ""%1""")
         rkey.Close()
         Dim rkey2 As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\", True)
-        rkey2.CreateSubKey("telvevik_context")
+        rkey2.CreateSubKey("telvevik_context").Close()
+        rkey2.Close()
         rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context", True)
         rkey2.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
         rkey2.SetValue("MUIVerb", contextmenuitem)
-        rkey2.CreateSubKey("Command")
+        rkey2.CreateSubKey("Command").Close()
+        rkey2.Close()
         rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context\Command", True)
-        rkey2.SetValue("", Application.StartupPath & "\shellfile.exe %1")
+        rkey2.SetValue("", """" & Application.StartupPath & "\shellfile.exe"" ""%1""")
         rkey2.Close()
         My.Settings.automode = False
         My.Settings.dashboard = True
@@ -476,22 +485,26 @@ Partial Public Class Form1
                 Timer6.Start()
                 My.Settings.rightclickscan = True
                 Dim rkey As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\", True)
-                rkey.CreateSubKey("telvevik_context")
+                rkey.CreateSubKey("telvevik_context").Close()
+                rkey.Close()
                 rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context", True)
                 rkey.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
                 rkey.SetValue("MUIVerb", contextmenuitem)
-                rkey.CreateSubKey("Command")
+                rkey.CreateSubKey("Command").Close()
+                rkey.Close()
                 rkey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context\Command", True)
-                rkey.SetValue("", Application.StartupPath & "\shellfolder.exe %1")
+                rkey.SetValue("", """" & Application.StartupPath & "\shellfolder.exe"" ""%1""")
                 rkey.Close()
                 Dim rkey2 As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\", True)
-                rkey2.CreateSubKey("telvevik_context")
+                rkey2.CreateSubKey("telvevik_context").Close()
+                rkey2.Close()
                 rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context", True)
                 rkey2.SetValue("Icon", System.Reflection.Assembly.GetEntryAssembly().Location)
                 rkey2.SetValue("MUIVerb", contextmenuitem)
-                rkey2.CreateSubKey("Command")
+                rkey2.CreateSubKey("Command").Close()
+                rkey2.Close()
                 rkey2 = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context\Command", True)
-                rkey2.SetValue("", Application.StartupPath & "\shellfile.exe %1")
+                rkey2.SetValue("", """" & Application.StartupPath & "\shellfile.exe"" ""%1""")
                 rkey2.Close()
             End If
             My.Settings.Save()
@@ -563,9 +576,9 @@ Partial Public Class Form1
                     My.Settings.protectsettings = True
                 End If
                 My.Settings.Save()
-            Else
-                ' Unchecking runs this handler again, which for a non-pro user just unchecks once
-                ' more and then stops.
+            ElseIf CheckBox24.Checked = True Then
+                ' Unchecking runs this handler again, which then finds the box unchecked and does
+                ' nothing, so the purchase dialog shows once.
                 CheckBox24.Checked = False
                 Buypro.ShowDialog()
             End If

@@ -334,24 +334,29 @@ Partial Public Class Form1
                 ' from these registry calls is caught.
                 Dim rkpath As RegistryKey = Registry.ClassesRoot.OpenSubKey("Folder\Shell\", True)
                 If Not Registry.ClassesRoot.OpenSubKey("Folder\Shell\" & contextmenuitem) Is Nothing Then rkpath.DeleteSubKeyTree(contextmenuitem)
-                rkpath.CreateSubKey("telvevik_context")
+                rkpath.CreateSubKey("telvevik_context").Close()
+                rkpath.Close()
                 rkpath = Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context", True)
                 rkpath.SetValue("Icon", [Assembly].GetEntryAssembly().Location)
                 rkpath.SetValue("MUIVerb", contextmenuitem)
-                rkpath.CreateSubKey("Command")
+                rkpath.CreateSubKey("Command").Close()
+                rkpath.Close()
                 rkpath = Registry.ClassesRoot.OpenSubKey("Folder\Shell\telvevik_context\Command", True)
-                ' Explorer replaces %1 with the path of the selected item.
-                rkpath.SetValue("", Application.StartupPath + "\shellfolder.exe" + " %1")
+                ' Explorer replaces %1 with the path of the selected item; each path is quoted, so
+                ' one with spaces stays one argument.
+                rkpath.SetValue("", """" + Application.StartupPath + "\shellfolder.exe"" ""%1""")
                 rkpath.Close()
                 Dim rkfile As RegistryKey = Registry.ClassesRoot.OpenSubKey("*\Shell\", True)
                 If Not Registry.ClassesRoot.OpenSubKey("*\Shell\" & contextmenuitem) Is Nothing Then rkfile.DeleteSubKeyTree(contextmenuitem)
-                rkfile.CreateSubKey("telvevik_context")
+                rkfile.CreateSubKey("telvevik_context").Close()
+                rkfile.Close()
                 rkfile = Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context", True)
                 rkfile.SetValue("Icon", [Assembly].GetEntryAssembly().Location)
                 rkfile.SetValue("MUIVerb", contextmenuitem)
-                rkfile.CreateSubKey("Command")
+                rkfile.CreateSubKey("Command").Close()
+                rkfile.Close()
                 rkfile = Registry.ClassesRoot.OpenSubKey("*\Shell\telvevik_context\Command", True)
-                rkfile.SetValue("", Application.StartupPath + "\shellfile.exe" + " %1")
+                rkfile.SetValue("", """" + Application.StartupPath + "\shellfile.exe"" ""%1""")
                 rkfile.Close()
             End If
             ' The order added here is the order the options appear in the lists.

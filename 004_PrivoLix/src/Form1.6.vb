@@ -52,10 +52,9 @@ Partial Public Class Form1
                             Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
                             saver.WriteLine(remover)
                             saver.Close()
-                            ' The data part is written after "=" unchanged, so it must already be
-                            ' in .reg syntax, such as a quoted string or dword:..., for the backup
-                            ' to import.
-                            Dim migght As String = "Windows Registry Editor Version 5.00" & vbNewLine & vbNewLine & "[" & dsbsdvsd(0) & "\" & dsbsdvsd(1) & "]" & vbNewLine & """" & dsbsdvsd(2) & """=" & dsbsdvsd(3)
+                            ' The data part is written as a .reg string: quoted, with "\" and """"
+                            ' escaped by a backslash, for the backup to import.
+                            Dim migght As String = "Windows Registry Editor Version 5.00" & vbNewLine & vbNewLine & "[" & dsbsdvsd(0) & "\" & dsbsdvsd(1) & "]" & vbNewLine & """" & dsbsdvsd(2) & """=""" & dsbsdvsd(3).Replace("\", "\\").Replace("""", "\""") & """"
                             Dim str1 As New StreamWriter(filepath & ".reg", True)
                             str1.WriteLine(migght)
                             str1.Close()
@@ -77,40 +76,46 @@ Partial Public Class Form1
                             MsgBox(ex.Message, 16)
                         End Try
                     ElseIf ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Key" Then
-                        Dim filepath As String = Application.StartupPath & "\quarantine\registry_backup" & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
-                        If File.Exists(filepath & ".reg") Then
-                            pppp += 1
-                            filepath += "_" & pppp.ToString
-                        End If
-                        If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
-                            File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
-                        End If
-                        ' For a key, the list text is indexed unchanged, and reg.exe receives that
-                        ' same text as the key to export.
-                        Dim remover As String = ListView1.Items.Item(replacelastitem).Text & "|" & filepath & ".reg|Registry.Key"
-                        Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
-                        saver.WriteLine(remover)
-                        saver.Close()
-                        Dim info As String = "reg.exe"
-                        Dim arg As New ProcessStartInfo(info, "export """ & ListView1.Items.Item(replacelastitem).Text & """ """ & filepath & ".reg""")
-                        arg.WindowStyle = ProcessWindowStyle.Hidden
-                        Dim proc As Process = Process.Start(arg)
-                        ' Waiting for reg.exe ensures the export has finished before
-                        ' DeleteSubKeyTree removes the key it reads.
-                        proc.WaitForExit()
-                        Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
-                        Dim dsbsdvsd() As String = regpath.Split("|")
-                        If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
-                            My.Computer.Registry.LocalMachine.DeleteSubKeyTree(dsbsdvsd(1), False)
-                        ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
-                            My.Computer.Registry.Users.DeleteSubKeyTree(dsbsdvsd(1), False)
-                        ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
-                            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(dsbsdvsd(1), False)
-                        ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
-                            My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(dsbsdvsd(1), False)
-                        ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
-                            My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(dsbsdvsd(1), False)
-                        End If
+                        Try
+                            Dim filepath As String = Application.StartupPath & "\quarantine\registry_backup" & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                            If File.Exists(filepath & ".reg") Then
+                                pppp += 1
+                                filepath += "_" & pppp.ToString
+                            End If
+                            If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
+                                File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
+                            End If
+                            ' For a key, the list text is indexed unchanged, and reg.exe receives that
+                            ' same text as the key to export.
+                            Dim remover As String = ListView1.Items.Item(replacelastitem).Text & "|" & filepath & ".reg|Registry.Key"
+                            Dim saver As New StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                            saver.WriteLine(remover)
+                            saver.Close()
+                            Dim info As String = "reg.exe"
+                            Dim arg As New ProcessStartInfo(info, "export """ & ListView1.Items.Item(replacelastitem).Text & """ """ & filepath & ".reg""")
+                            arg.WindowStyle = ProcessWindowStyle.Hidden
+                            Dim proc As Process = Process.Start(arg)
+                            ' Waiting for reg.exe ensures the export has finished before
+                            ' DeleteSubKeyTree removes the key it reads; a failed export leaves the
+                            ' key in place, with no backup, and is shown by the Catch.
+                            proc.WaitForExit()
+                            If proc.ExitCode <> 0 Then Throw New IOException("reg.exe export """ & ListView1.Items.Item(replacelastitem).Text & """: " & proc.ExitCode)
+                            Dim regpath As String = ListView1.Items.Item(replacelastitem).Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|")
+                            Dim dsbsdvsd() As String = regpath.Split("|")
+                            If dsbsdvsd(0) = "HKEY_LOCAL_MACHINE" Then
+                                My.Computer.Registry.LocalMachine.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_USERS" Then
+                                My.Computer.Registry.Users.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_USER" Then
+                                My.Computer.Registry.CurrentUser.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CLASSES_ROOT" Then
+                                My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            ElseIf dsbsdvsd(0) = "HKEY_CURRENT_CONFIG" Then
+                                My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(dsbsdvsd(1), False)
+                            End If
+                        Catch ex As Exception
+                            MsgBox(ex.Message, 16)
+                        End Try
                     Else
                         Try
                             ' This is an exact, case-sensitive string match against the main
@@ -122,8 +127,15 @@ Partial Public Class Form1
                         Catch ex As Exception
                         End Try
                         ' Quarantine copies are named original file name + timestamp + ".infected"
-                        ' inside the quarantine folder under the startup path.
-                        Dim filepath As String = Application.StartupPath & "\quarantine\" & getfilenameonly(ListView1.Items.Item(replacelastitem).Text) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                        ' inside the quarantine folder under the startup path. A file of the same
+                        ' name quarantined in the same second gets a suffix from the shared counter,
+                        ' as the registry backups do.
+                        Dim filepath As String = Application.StartupPath & "\quarantine\" & getfilenameonly(ListView1.Items.Item(replacelastitem).Text) & DateTime.Now.Day & "-" & DateTime.Now.Month & "-" & DateTime.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                        If File.Exists(filepath & ".infected") Then
+                            pppp += 1
+                            filepath += "_" & pppp.ToString
+                        End If
+                        filepath += ".infected"
                         Try
                             If Not File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then
                                 File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
@@ -140,9 +152,11 @@ Partial Public Class Form1
                             End If
                         Catch ex As Exception
                             ' This branch is also reached when File.Copy fails. The file is then
-                            ' moved into quarantine at reboot instead of copied now.
+                            ' moved into quarantine at reboot instead of copied now. Flag 5 is
+                            ' delay until reboot (4) with replace existing (1), since the copy may
+                            ' already stand at filepath.
                             If File.Exists(ListView1.Items.Item(replacelastitem).Text) Then
-                                MoveFileEx(ListView1.Items.Item(replacelastitem).Text, filepath, 4)
+                                MoveFileEx(ListView1.Items.Item(replacelastitem).Text, filepath, 5)
                                 Dim reader As New StreamReader(Application.StartupPath & "\quarantinedata.xdb")
                                 Dim per As String = reader.ReadToEnd
                                 reader.Close()
@@ -278,6 +292,9 @@ Partial Public Class Form1
                             saver.Close()
                         End If
                     Catch ex As Exception
+                        ' Not saved: the error is shown and the item stays listed.
+                        MsgBox(ex.Message, 16)
+                        ListView1.Items.Item(replacelastitem).Checked = False
                     End Try
                 End If
             Next

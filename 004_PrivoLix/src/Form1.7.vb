@@ -31,7 +31,8 @@ Partial Public Class Form1
                     For Each p As Process In Process.GetProcesses
                         If p.ProcessName = "regedit" Then p.Kill()
                     Next
-                    Dim reg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", True)
+                    ' CreateSubKey opens the key, or creates it when Regedit has never run.
+                    Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit")
                     reg.SetValue("LastKey", item.Text)
                     reg.Close()
                     Process.Start("regedit.exe")
@@ -42,7 +43,7 @@ Partial Public Class Form1
                     For Each p As Process In Process.GetProcesses
                         If p.ProcessName = "regedit" Then p.Kill()
                     Next
-                    Dim reg As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit", True)
+                    Dim reg As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Applets\Regedit")
                     reg.SetValue("LastKey", vals(0))
                     reg.Close()
                     Process.Start("regedit.exe")
@@ -193,9 +194,9 @@ Partial Public Class Form1
                         sw2.WriteLine(datab)
                         sw2.Close()
 
-                        ' Only this one value is backed up, with its data written exactly as it
-                        ' appears in the item text.
-                        Dim backdata As String = "Windows Registry Editor Version 5.00" & vbNewLine & vbNewLine & "[" & vals(0) & "\" & vals(1) & "]" & vbNewLine & """" & vals(2) & """=" & vals(3)
+                        ' Only this one value is backed up, its data from the item text written
+                        ' as a .reg string: quoted, with "\" and """" escaped by a backslash.
+                        Dim backdata As String = "Windows Registry Editor Version 5.00" & vbNewLine & vbNewLine & "[" & vals(0) & "\" & vals(1) & "]" & vbNewLine & """" & vals(2) & """=""" & vals(3).Replace("\", "\\").Replace("""", "\""") & """"
                         Dim sw As New System.IO.StreamWriter(backup & ".reg", True)
                         sw.WriteLine(backdata)
                         sw.Close()
@@ -216,38 +217,44 @@ Partial Public Class Form1
                     End Try
                 ElseIf item.SubItems(1).Text = "Registry.Key" Then
 
-                    Dim backup As String = Application.StartupPath & "\quarantine\registry_backup" & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                    Try
+                        Dim backup As String = Application.StartupPath & "\quarantine\registry_backup" & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
 
-                    If System.IO.File.Exists(backup & ".reg") Then
-                        time += 1
-                        backup = backup & "_" & time.ToString
-                    End If
-                    If Not System.IO.File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then System.IO.File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
-                    Dim datab As String = item.Text & "|" & backup & ".reg|Registry.Key"
-                    Dim sw2 As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
-                    sw2.WriteLine(datab)
-                    sw2.Close()
+                        If System.IO.File.Exists(backup & ".reg") Then
+                            time += 1
+                            backup = backup & "_" & time.ToString
+                        End If
+                        If Not System.IO.File.Exists(Application.StartupPath & "\quarantinedata.xdb") Then System.IO.File.Create(Application.StartupPath & "\quarantinedata.xdb").Dispose()
+                        Dim datab As String = item.Text & "|" & backup & ".reg|Registry.Key"
+                        Dim sw2 As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata.xdb", True)
+                        sw2.WriteLine(datab)
+                        sw2.Close()
 
-                    ' reg.exe writes the whole key tree to the backup file. Waiting for it to exit
-                    ' makes sure the export is complete before the tree is deleted.
-                    Dim pro As ProcessStartInfo = New ProcessStartInfo("reg.exe", "export """ & item.Text & """ """ & backup & ".reg""")
-                    pro.WindowStyle = ProcessWindowStyle.Hidden
-                    Dim p As Process = Process.Start(pro)
-                    p.WaitForExit()
+                        ' reg.exe writes the whole key tree to the backup file. Waiting for it to exit
+                        ' makes sure the export is complete before the tree is deleted; a failed
+                        ' export leaves the tree in place and is shown by the Catch.
+                        Dim pro As ProcessStartInfo = New ProcessStartInfo("reg.exe", "export """ & item.Text & """ """ & backup & ".reg""")
+                        pro.WindowStyle = ProcessWindowStyle.Hidden
+                        Dim p As Process = Process.Start(pro)
+                        p.WaitForExit()
+                        If p.ExitCode <> 0 Then Throw New System.IO.IOException("reg.exe export """ & item.Text & """: " & p.ExitCode)
 
-                    Dim vals As String() = item.Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|").Split("|")
+                        Dim vals As String() = item.Text.Replace("HKEY_LOCAL_MACHINE\", "HKEY_LOCAL_MACHINE|").Replace("HKEY_CURRENT_USER\", "HKEY_CURRENT_USER|").Replace("HKEY_CLASSES_ROOT\", "HKEY_CLASSES_ROOT|").Replace("HKEY_USERS\", "HKEY_USERS|").Replace("HKEY_CURRENT_CONFIG\", "HKEY_CURRENT_CONFIG|").Split("|")
 
-                    If vals(0) = "HKEY_LOCAL_MACHINE" Then
-                        My.Computer.Registry.LocalMachine.DeleteSubKeyTree(vals(1), False)
-                    ElseIf vals(0) = "HKEY_USERS" Then
-                        My.Computer.Registry.Users.DeleteSubKeyTree(vals(1), False)
-                    ElseIf vals(0) = "HKEY_CURRENT_USER" Then
-                        My.Computer.Registry.CurrentUser.DeleteSubKeyTree(vals(1), False)
-                    ElseIf vals(0) = "HKEY_CLASSES_ROOT" Then
-                        My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(vals(1), False)
-                    ElseIf vals(0) = "HKEY_CURRENT_CONFIG" Then
-                        My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(vals(1), False)
-                    End If
+                        If vals(0) = "HKEY_LOCAL_MACHINE" Then
+                            My.Computer.Registry.LocalMachine.DeleteSubKeyTree(vals(1), False)
+                        ElseIf vals(0) = "HKEY_USERS" Then
+                            My.Computer.Registry.Users.DeleteSubKeyTree(vals(1), False)
+                        ElseIf vals(0) = "HKEY_CURRENT_USER" Then
+                            My.Computer.Registry.CurrentUser.DeleteSubKeyTree(vals(1), False)
+                        ElseIf vals(0) = "HKEY_CLASSES_ROOT" Then
+                            My.Computer.Registry.ClassesRoot.DeleteSubKeyTree(vals(1), False)
+                        ElseIf vals(0) = "HKEY_CURRENT_CONFIG" Then
+                            My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(vals(1), False)
+                        End If
+                    Catch ex As Exception
+                        MsgBox(ex.Message, vbCritical)
+                    End Try
                 Else
 
                     Try
@@ -256,8 +263,14 @@ Partial Public Class Form1
 
                     End Try
                     ' File backups are named from the file name plus the day, month, year and
-                    ' h-mm-ss, with the ".infected" extension.
-                    Dim backup As String = Application.StartupPath & "\quarantine\" & getfilenameonly(item.Text) & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss") & ".infected"
+                    ' h-mm-ss, with the ".infected" extension; a name already taken gets a suffix
+                    ' from the shared counter, as the registry backups do.
+                    Dim backup As String = Application.StartupPath & "\quarantine\" & getfilenameonly(item.Text) & Date.Now.Day & "-" & Date.Now.Month & "-" & Date.Now.Year & "-" & TimeOfDay.ToString("h-mm-ss")
+                    If System.IO.File.Exists(backup & ".infected") Then
+                        time += 1
+                        backup = backup & "_" & time.ToString
+                    End If
+                    backup = backup & ".infected"
                     Try
 
 
@@ -281,8 +294,9 @@ Partial Public Class Form1
 
                         If System.IO.File.Exists(item.Text) Then
                             ' The file is locked, so flag &H4 moves it to the backup path at the
-                            ' next restart instead.
-                            MoveFileEx(item.Text, backup, &H4)
+                            ' next restart instead, and &H1 replaces the copy that may already
+                            ' stand there.
+                            MoveFileEx(item.Text, backup, &H4 Or &H1)
 
                             Dim dataexists As String
                             Dim reader As New System.IO.StreamReader(Application.StartupPath & "\quarantinedata.xdb")
