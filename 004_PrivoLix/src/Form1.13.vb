@@ -416,10 +416,8 @@ Partial Public Class Form1
             On Error Resume Next
 
             myval$ = objItem.CommandLine
-            ' The arguments, quoted or not, without the host's //options: the script is the first
-            ' after the host. For example, "C:\Windows\System32\wscript.exe" //B C:\x\a.vbs gives the
-            ' wscript path, then C:\x\a.vbs.
-            mysplit = System.Text.RegularExpressions.Regex.Matches(myval$, """[^""]*""|[^ ""]+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value.Trim(""""c)).Where(Function(a) Not a.StartsWith("//")).ToArray
+            ' The script is the first argument after the host.
+            mysplit = scriptargs(myval$)
             If Not mysplit(1) = vbNullString Then
                 If Not behdb.Contains(mysplit(1)) Then
                     behdb.Add(mysplit(1))

@@ -40,9 +40,8 @@ Partial Public Class Form1
                                 If My.Settings.bgscript = True Then
                                     If objItem.name = "wscript.exe" Then
                                         Dim argl As String = objItem.CommandLine
-                                        ' The arguments, quoted or not, without the host's //options: the script
-                                        ' is the first after the host.
-                                        Dim isv As String() = System.Text.RegularExpressions.Regex.Matches(argl, """[^""]*""|[^ ""]+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value.Trim(""""c)).Where(Function(a) Not a.StartsWith("//")).ToArray
+                                        ' The script is the first argument after the host.
+                                        Dim isv As String() = scriptargs(argl)
                                         If Not localwhitelist.Contains(isv(1)) Then
                                             If Not behdb.Contains(isv(1)) Then
 
@@ -501,5 +500,13 @@ Partial Public Class Form1
             entries = entries & name & "=" & key.GetValue(name, "").ToString & vbLf
         Next
         Return entries
+    End Function
+
+    ''' <summary>
+    ''' A script host's command line as its arguments, quoted or not, without the host's //options:
+    ''' "C:\Windows\System32\wscript.exe" //B C:\x\a.vbs gives the wscript path, then C:\x\a.vbs.
+    ''' </summary>
+    Private Function scriptargs(ByVal commandline As String) As String()
+        Return System.Text.RegularExpressions.Regex.Matches(commandline, """[^""]*""|[^ ""]+").Cast(Of System.Text.RegularExpressions.Match).Select(Function(m) m.Value.Trim(""""c)).Where(Function(a) Not a.StartsWith("//")).ToArray
     End Function
 End Class
