@@ -277,20 +277,21 @@ Partial Public Class Form1
             For replacelastitem As Integer = 0 To ListView1.Items.Count - 1
                 If ListView1.Items.Item(replacelastitem).Checked = True Then
                     Try
-                        ' Each checked item gets its own append to localwhitelist.xdb, and each
-                        ' branch closes the writer.
-                        Dim saver As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-                        If ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Value" Then
-                            ' For a value, only the first two "|" parts, joined by "\", go into
-                            ' the in-memory list, while the file receives the full text.
-                            localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text.Split("|")(0) & "\" & ListView1.Items.Item(replacelastitem).Text.Split("|")(1))
-                            saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
-                            saver.Close()
-                        Else
-                            localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text)
-                            saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
-                            saver.Close()
-                        End If
+                        ' Each checked item gets its own append to localwhitelist.xdb; Using closes
+                        ' the writer also when a step fails.
+                        Using saver As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                            If ListView1.Items.Item(replacelastitem).SubItems(1).Text = "Registry.Value" Then
+                                ' For a value, only the first two "|" parts, joined by "\", go into
+                                ' the in-memory list, while the file receives the full text.
+                                localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text.Split("|")(0) & "\" & ListView1.Items.Item(replacelastitem).Text.Split("|")(1))
+                                saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
+                                saver.Close()
+                            Else
+                                localwhitelist.Add(ListView1.Items.Item(replacelastitem).Text)
+                                saver.WriteLine(ListView1.Items.Item(replacelastitem).Text)
+                                saver.Close()
+                            End If
+                        End Using
                     Catch ex As Exception
                         ' Not saved: the error is shown and the item stays listed.
                         MsgBox(ex.Message, 16)
@@ -298,10 +299,12 @@ Partial Public Class Form1
                     End Try
                 End If
             Next
+            ' Only what was saved is still checked, and only that is reported as whitelisted.
+            Dim saved As Integer = ListView1.CheckedItems.Count
             For Each Items As ListViewItem In ListView1.CheckedItems
                 ListView1.Items.Remove(Items)
             Next
-            MsgBox(whitelisted, 64)
+            If saved > 0 Then MsgBox(whitelisted, 64)
         Else
             MsgBox(selectfile, 64)
         End If
