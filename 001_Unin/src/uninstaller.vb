@@ -5,7 +5,7 @@ Public Class uninstaller
     Dim uninstalled As String = "Telvevik has been uninstalled successfully"
     Dim contextmenuitem As String = "telvevik_context"
     Dim cdrive As String = Path.GetPathRoot(Application.StartupPath)
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub uninstaller_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The borderless 10x10 form sits off-screen and is hidden at once, so nothing shows while
         ' the uninstall runs.
         Me.Location = New Point(-20, -20)
@@ -26,19 +26,17 @@ Public Class uninstaller
         langfile.Close()
         Dim lang As StreamReader
         lang = New StreamReader(Application.StartupPath + "\language\" + lcode + ".lng")
-        Dim lng_line As String
-        lng_line = lang.ReadToEnd
+        Dim lng_text As String
+        lng_text = lang.ReadToEnd
         lang.Close()
-        Dim matches As String()
-        Dim nwline As String()
-        Dim parameter As String
+        Dim coords As String()
+        Dim parts As String()
         Dim placement As String
-        Dim text_required As String
         Dim checkFlag As String
         Try
             ' The NewLine string is converted to its first character, so lines are split on CR
             ' only; the Trim below removes the LF left at each line start.
-            For Each line As String In lng_line.Split(Environment.NewLine)
+            For Each line As String In lng_text.Split(Environment.NewLine)
                 ' A literal \n in the language file becomes a real line break, so one line can
                 ' hold multi-line text.
                 line = line.Trim.Replace( _
@@ -108,35 +106,35 @@ Public Class uninstaller
                             ' Placement lines look like "name=x,y". For example, "label1=12,40"
                             ' moves label1 to (12,40). A line without "=" or "," throws, and the
                             ' outer Catch then stops parsing all remaining lines.
-                            nwline = line.Split("=")
-                            Dim findcontrol() As Control = Me.Controls.Find(nwline(0), True)
-                            matches = nwline(1).Split(",")
+                            parts = line.Split("=")
+                            Dim findcontrol() As Control = Me.Controls.Find(parts(0), True)
+                            coords = parts(1).Split(",")
                             'Unbox parameters ,textbehelyezés mindig egy sorban m'ködünk egyébként
                             If findcontrol.Count = 1 Then
                                 'Jó a nv azaz megltuk a ket
-                                findcontrol(0).Location = New Point(CInt(matches(0)), CInt(matches(1)))
+                                findcontrol(0).Location = New Point(CInt(coords(0)), CInt(coords(1)))
                                 'Nincs több dolgunk az áthelyezéssel, ezért a következ sor rögtön más kezel szekciót jelöl          
                             End If
                         End If
                     End If
 
-                    ' A header line splits into one element and matches no control, so nwline(1)
+                    ' A header line splits into one element and matches no control, so parts(1)
                     ' is never read for it. Text is cut at a second "=", because only the first
                     ' two parts are used.
                     If checkFlag = 1 Then
                         'Ebben az esetben feloldjuk a beállítást
                         'Mondaniasat, hogy a következ sor majd egy lng változó nevét és értéket tulajdonít neki
                         'Ha nincs értk adva, akkor nem tulajdonit semmit
-                        nwline = line.Split("=")
+                        parts = line.Split("=")
                         ' mezu nevevan
-                        Dim findcontrol() As Control = Me.Controls.Find(nwline(0), True)
+                        Dim findcontrol() As Control = Me.Controls.Find(parts(0), True)
                         If findcontrol.Count = 1 Then
-                            findcontrol(0).Text = nwline(1)
+                            findcontrol(0).Text = parts(1)
                         End If
-                        Select Case nwline(0)
+                        Select Case parts(0)
                             ' This key replaces the message shown once removal is finished.
                             Case "uninstalled"
-                                uninstalled = nwline(1)
+                                uninstalled = parts(1)
                         End Select
                     End If
                 End If
@@ -201,9 +199,8 @@ exitlanguage:
         Catch ex As Exception
         End Try
         Try
-            ' This is the current user's Start Menu folder.
-            Dim CommonStartMenuPath As String = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)
-            File.Delete(CommonStartMenuPath + "\Telvevik.lnk")
+            Dim startMenuPath As String = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)
+            File.Delete(startMenuPath + "\Telvevik.lnk")
         Catch ex As Exception
         End Try
         Try
