@@ -8,7 +8,7 @@ Public Class programupd
     Dim rusure_2 As String
     Private WithEvents webclient1 As New WebClient
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub programupd_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'this will delete an old installation files
         If IO.File.Exists(Application.StartupPath & "\" & "Xvirus Updater.exe") Then
@@ -24,11 +24,11 @@ Public Class programupd
         Dim srcontent As String = readlng.ReadToEnd()
         readlng.Close()
 
-        Dim language As String = Nothing
-        Dim formautho As String = Nothing
-        Dim detect() As String = Nothing
+        Dim placement As String = Nothing
+        Dim checkFlag As String = Nothing
+        Dim parts() As String = Nothing
         Dim ctrl() As Control = Nothing
-        Dim poin() As String = Nothing
+        Dim coords() As String = Nothing
         Dim ctrl1() As Control = Nothing
 
 
@@ -38,82 +38,82 @@ Public Class programupd
 
                 If line.Length = 0 Then Continue For
 
-                If formautho <> 1 Then
+                If checkFlag <> 1 Then
                     If line.Contains("[") Then
                         If line.Contains(Name) Then
-                            formautho = 1
+                            checkFlag = 1
                         Else
-                            formautho = 0
+                            checkFlag = 0
                         End If
                     Else
-                        formautho = 0
+                        checkFlag = 0
                     End If
                 End If
 
-                If language <> 1 Then
+                If placement <> 1 Then
 
                     If line.Contains("[") Then
                         If line = "[" & Name & "_" & "placement" & "]" Then
-                            language = 1
-                            formautho = 0
+                            placement = 1
+                            checkFlag = 0
 
                         Else
-                            language = 0
+                            placement = 0
                         End If
                     Else
-                        language = 0
+                        placement = 0
                     End If
 
                 End If
 
                 If line.Contains("[") Then
                     If line.Contains(Name) Then
-                        formautho = 1
+                        checkFlag = 1
                     Else
-                        formautho = 0
+                        checkFlag = 0
                     End If
                 End If
 
                 If line.Contains("[") Then
                     If line = "[" & Name & "_" & "placement" & "]" Then
-                        language = 1
-                        formautho = 0
+                        placement = 1
+                        checkFlag = 0
                     Else
-                        language = 0
+                        placement = 0
                     End If
                 End If
 
-                If language = 1 Then
+                If placement = 1 Then
                     If line <> "[" & Name & "_" & "placement" & "]" Then
-                        detect = line.Split("=")
-                        ctrl = Controls.Find(detect(0), True)
-                        poin = detect(1).Split(",")
+                        parts = line.Split("=")
+                        ctrl = Controls.Find(parts(0), True)
+                        coords = parts(1).Split(",")
                         If ctrl.Count = 1 Then
-                            ctrl(0).Location = New Point(poin(0), poin(1))
+                            ctrl(0).Location = New Point(coords(0), coords(1))
                         End If
                     End If
 
                 End If
 
-                If formautho = 1 Then
+                If checkFlag = 1 Then
 
-                    detect = line.Split("=")
-                    ctrl1 = Controls.Find(detect(0), True)
+                    parts = line.Split("=")
+                    ctrl1 = Controls.Find(parts(0), True)
 
                     If ctrl1.Count = 1 Then
-                        ctrl1(0).Text = detect(1)
+                        ctrl1(0).Text = parts(1)
                     End If
 
-                    If detect(0) = "erroroccurred" Then
-                        erroroccurred = detect(1)
+                    If parts(0) = "erroroccurred" Then
+                        erroroccurred = parts(1)
                     End If
 
-                    If detect(0) = "rusure_1" Then
-                        rusure_1 = detect(1)
+                    If parts(0) = "rusure_1" Then
+                        rusure_1 = parts(1)
                     End If
 
-                    If detect(0) = "rusure_2" Then
-                        rusure_2 = detect(1)
+                    If parts(0) = "rusure_2" Then
+                        rusure_2 = parts(1)
                     End If
 
                 End If
@@ -132,13 +132,9 @@ Public Class programupd
 
         Try
             Dim client As New WebClient
-            Dim url As New TextBox
-            Dim path As New TextBox
             Dim urltext As String = client.DownloadString("http://updates.example/download/amurl.txt")
             client.Dispose()
-            url.Text = urltext
-            path.Text = Application.StartupPath & "\" & "Xvirus Updater.exe"
-            webclient1.DownloadFileAsync(New Uri(url.Text), path.Text)
+            webclient1.DownloadFileAsync(New Uri(urltext), Application.StartupPath & "\" & "Xvirus Updater.exe")
         Catch ex As Exception
             MsgBox(erroroccurred, vbCritical)
             Me.Close()
@@ -146,7 +142,7 @@ Public Class programupd
 
     End Sub
 
-    Private Sub webclient1_DownloadFileCompleted1(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles webclient1.DownloadFileCompleted
+    Private Sub webclient1_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles webclient1.DownloadFileCompleted
         If e.Cancelled Then
             ' Cancelled by the user (Button1): the download has closed the partial file, which can
             ' now be removed; the program starts again.
@@ -176,7 +172,7 @@ Public Class programupd
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim result As MsgBoxResult = MsgBox(rusure_2, vbYesNo, rusure_1)
         If result = MsgBoxResult.Yes Then
-            ' The download still writes the file: webclient1_DownloadFileCompleted1 removes it once
+            ' The download still writes the file: webclient1_DownloadFileCompleted removes it once
             ' the cancelled download has closed it, starts the program and closes.
             webclient1.CancelAsync()
         End If
