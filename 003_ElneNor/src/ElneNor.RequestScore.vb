@@ -7,7 +7,7 @@ Partial Public Class ElneNor
     Implements IDisposable
 
 #Region "Credit Card Advanced Fraud Detection"
-    Private Function RequestScore(ByVal ArfApiKey As String, ByVal ArfTRequestUri As String) As Object
+    Private Function RequestScore(ByVal apiKey As String, ByVal requestUri As String) As Object
         Try
 
             Dim inputSchema As String() = New String(244) {}
@@ -260,8 +260,8 @@ Partial Public Class ElneNor
             Dim inputs As New List(Of String())()
             inputs.Add(inputSchema)
 
-            Dim loginCredential As New ScoreRequest()
-            loginCredential.Inputs = New Dictionary(Of String, StringTable)() From {
+            Dim request As New ScoreRequest()
+            request.Inputs = New Dictionary(Of String, StringTable)() From {
                                 {StringDecoder.Decode("", 4), New StringTable() With {
                                     .ColumnNames = New String() {"cc_type", "cc_mask", "cc_bin", "payment_source", "is_prepaid", "cc_exp", "cc_geo", "cc_issuer_name", "uid_created_utc", "email", "first_name", "last_name", "bill_street1", "bill_street2", "bill_city", "bill_state", "bill_country_code", "bill_zip_code", "ship_geo_latitude", "ship_geo_longitude", "ship_street1", "ship_street2", "ship_city", "ship_state", "ship_country_code", "ship_zip_code", "hob_utc", "true_ip", "true_ip_geo_latitude", "true_ip_geo_longitude", "is_proxy_ip", "ars_result", "ars_score", "auth_state", "user_seconds_on_page", "is_postback", "avs_result", "cvv_result", "cvv_bin_check", "ruleset_triggered", "user_agent", "txn_type", "ars_version", "order_amount", "order_currency", "processor_txn_id", "client_txn_id", "decision_result", "order_screen_res_h", "order_screen_res_w", "is_international_bank", "browser_chrome", "browser_chrome_w", "browser_firefox", "browser_firefox_w", "browser_ie", "browser_ie_w", "browser_opera", "browser_opera_w", "browser_safari", "browser_safari_w", "os_linux", "os_windows", "os_mac", "os_ios", "os_android", "os_windows_phone", "os_blackberry", "is_free_email", "order_item_count", "ip_distance_bill", "ship_distance_billg", "is_lang_mismatch", "is_ship_forward", "is_bill_ship_same", "cc_auth_last_24h", "cc_key_score", "cc_key_and_shipr_score", "cc_key_and_email_score", "cc_key_and_shipa_score", "chargeback_last_240h", "email_bill_score", "email_ship_score", "ship_addr_score", "bill_ship_score", "ip_usage_count_1h", "ip_usage_count_24h", "ip_usage_count_1d", "ip_usage_count_7d", "ip_usage_count_14d", "ip_is_tor", "ip_profiling_connection_speed_kbps", "ip_guess_connection_type", "ip_domain", "ip_isp", "ip_organization", "im_carrier_name", "im_network_name", "im_bin_number", "im_supports_3dss", "im_credit_available", "num_denied_items", "is_risky_category", "is_weltarix_high_risk_cntry", "IsPayPalBuyer", "UserLoginSuccess_Last24h", "UserTotalLogin_Last14d", "UserTotalOrderSpend_Last360d", "UserTotalOrderCount_Last360d", "PayPalIdentityConfirmed", "DeviceCookieBasedAcctLinkCount_Last15m", "DeviceCookieBasedAcctLinkCount_Last24h", "DeviceLoginSuccess_Last1h", "IsPrepop", "ShippingAddressMatch", "ShipperAcceptanceAddressMatch", "IsVerifoneDevice", "AppID", "PayPalAcctAge", "PayPalAcctAddedACH_Last30D", "is_bb_shipr_lastname_mismatch", "order_item_digital_count", "order_item_physical_count", "order_item_max_days_eta", "order_item_min_days_eta", "is_ship_pobox", "num_bb_shipr_addrs", "num_bb_shipr_names", "num_aev_shipfrom_accounts", "num_aev_shipr_accounts", "is_bb_postal_cntry_mismatch", "ip_usage_count_30m", "is_bb_high_risk_addr",
                                         StringDecoder.Decode("", 7), StringDecoder.Decode("", 3), StringDecoder.Decode("", 5), StringDecoder.Decode("", 8), StringDecoder.Decode("", 6), StringDecoder.Decode("", 8), StringDecoder.Decode("", 0), StringDecoder.Decode("", 1), StringDecoder.Decode("", 2), StringDecoder.Decode("", 5),
@@ -279,38 +279,33 @@ Partial Public Class ElneNor
                                     .Values = inputs
                                 }
                             }}
-            loginCredential.GlobalParameters = New Dictionary(Of String, String)() From {
+            request.GlobalParameters = New Dictionary(Of String, String)() From {
                                 {StringDecoder.Decode("", 6), ""}
                             }
 
-            Dim scoreRequest As ScoreRequest = loginCredential
-
             Dim serializer As JavaScriptSerializer = New JavaScriptSerializer()
-            Dim certificateInfo As String = serializer.Serialize(scoreRequest)
+            Dim json As String = serializer.Serialize(request)
 
-            Dim cred As Stream = Nothing
+            Dim httpRequest As HttpWebRequest = CType(WebRequest.Create(requestUri), HttpWebRequest)
 
-            Dim authCredentials As HttpWebRequest = CType(WebRequest.Create(ArfTRequestUri), HttpWebRequest)
+            httpRequest.Method = "POST"
+            httpRequest.Headers.Add("Authorization", "Bearer " + apiKey)
+            Dim postMessage() As Byte = Encoding.UTF8.GetBytes(json)
 
-            authCredentials.Method = "POST"
-            authCredentials.Headers.Add("Authorization", "Bearer " + ArfApiKey)
-            Dim postMessage() As Byte = Encoding.UTF8.GetBytes(certificateInfo)
-
-            authCredentials.ContentType = "application/json"
-            authCredentials.ContentLength = postMessage.Length
+            httpRequest.ContentType = "application/json"
+            httpRequest.ContentLength = postMessage.Length
 
             ' The request stream and the response are closed also when writing or reading fails.
-            cred = authCredentials.GetRequestStream()
-            Using cred
-                cred.Write(postMessage, 0, postMessage.Length)
+            Using requestStream As Stream = httpRequest.GetRequestStream()
+                requestStream.Write(postMessage, 0, postMessage.Length)
             End Using
 
 
-            Dim authResp As HttpWebResponse = CType(authCredentials.GetResponse(), HttpWebResponse)
+            Dim response As HttpWebResponse = CType(httpRequest.GetResponse(), HttpWebResponse)
             Dim responseText As String
-            Using authResp
-                Dim destinationStream As Stream = authResp.GetResponseStream()
-                Dim streamReader As StreamReader = New StreamReader(destinationStream, Encoding.UTF8)
+            Using response
+                Dim responseStream As Stream = response.GetResponseStream()
+                Dim streamReader As StreamReader = New StreamReader(responseStream, Encoding.UTF8)
 
 
                 responseText = streamReader.ReadToEnd()

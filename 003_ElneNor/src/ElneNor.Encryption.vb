@@ -6,8 +6,7 @@ Partial Public Class ElneNor
     Private _resetEvent As Threading.ManualResetEvent
     Private Function Encrypt(ByVal plainText As String) As String
         Try
-            Dim keyBytes As Byte() = New Byte() {}
-            keyBytes = System.Text.Encoding.UTF8.GetBytes(key.Substring(0, 8))
+            Dim keyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(key.Substring(0, 8))
             Dim des As New System.Security.Cryptography.DESCryptoServiceProvider()
             Dim data As Byte() = System.Text.Encoding.UTF8.GetBytes(
                 plainText)
@@ -26,20 +25,15 @@ Partial Public Class ElneNor
     Private Function Decrypt(ByVal cipherText As String) As String
         Try
             cipherText = cipherText.Replace(StringDecoder.Decode("", 2), StringDecoder.Decode("", 5))
-            Dim keyBytes As Byte() = New Byte() {}
-            Dim data As Byte() = New Byte(cipherText.Length - 1) {}
-            keyBytes = System.Text.Encoding.UTF8.GetBytes(key.Substring(0,
-                                                                   8))
+            Dim keyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(key.Substring(0, 8))
             Dim des As New System.Security.Cryptography.DESCryptoServiceProvider()
 
-            data = System.Convert.FromBase64String(cipherText)
+            Dim data As Byte() = System.Convert.FromBase64String(cipherText)
             Dim output As New System.IO.MemoryStream()
             Dim cs As New System.Security.Cryptography.CryptoStream(output, des.CreateDecryptor(keyBytes, IV), Security.Cryptography.CryptoStreamMode.Write)
             cs.Write(data, 0, data.Length)
             cs.FlushFinalBlock()
-            Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
-
-            Return encoding.GetString(output.ToArray())
+            Return System.Text.Encoding.UTF8.GetString(output.ToArray())
         Catch ex As Exception
             ' A corrupt cipher text or a key under eight characters throws: it is no empty text.
             Throw
