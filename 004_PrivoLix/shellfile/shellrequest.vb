@@ -1,4 +1,4 @@
-' Explorer's "Scan with" commands, which loadsettings and Form1.15.vb register: "shellfile.exe" "%1"
+' Explorer's "Scan with" commands, which loadsettings and load_lng register: "shellfile.exe" "%1"
 ' for a file and "shellfolder.exe" "%1" for a folder (each path quoted), both built from this file. Each hands the
 ' clicked path on to the running program, whose Timer6 scans what %AppData%\privolix\
 ' rightclickscanfil.xdb (files) or rightclickscanfol.xdb (folders) holds: paths, each followed by "|".
