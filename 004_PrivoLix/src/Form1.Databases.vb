@@ -4,7 +4,7 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 #Region "downloader"
-    Private Sub regdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles regdownlaod.DownloadFileCompleted
+    Private Sub regdownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles regdownload.DownloadFileCompleted
         ' On cancel the flag is still set so that Timer2 can finish. The partial reglist2.xdb is
         ' removed and the live reglist.xdb is left as it was.
         If cancelbtn Then
@@ -33,7 +33,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub compdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles compdownlaod.DownloadFileCompleted
+    Private Sub compdownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles compdownload.DownloadFileCompleted
         If cancelbtn Then
             ' cancel
             compupdatec = True

@@ -51,15 +51,15 @@ Partial Public Class Form1
     ''' instance moves those handlers to it. The clients are created as field initializers, before
     ''' InitializeComponent runs.
     ''' </summary>
-    Dim WithEvents ddownlaod As New WebClient
-    Dim WithEvents mdownlaod As New WebClient
-    Dim WithEvents hdownlaod As New WebClient
-    Dim WithEvents h2downlaod As New WebClient
-    Dim WithEvents wdownlaod As New WebClient
-    Dim WithEvents wdownlaod2 As New WebClient
-    Dim WithEvents regdownlaod As New WebClient
-    Dim WithEvents vendordownlaod As New WebClient
-    Dim WithEvents compdownlaod As New WebClient
+    Dim WithEvents ddownload As New WebClient
+    Dim WithEvents mdownload As New WebClient
+    Dim WithEvents hdownload As New WebClient
+    Dim WithEvents h2download As New WebClient
+    Dim WithEvents wdownload As New WebClient
+    Dim WithEvents wdownload2 As New WebClient
+    Dim WithEvents regdownload As New WebClient
+    Dim WithEvents vendordownload As New WebClient
+    Dim WithEvents compdownload As New WebClient
 
     ''' <summary>
     ''' One flag per WebClient above, in the same order, and all start as True.

@@ -84,31 +84,31 @@ Partial Public Class Form1
     ' A list that differs from the server is fetched under the temporary name its
     ' DownloadFileCompleted handler copies over the live list.
     Private Sub mainupdate()
-        mdownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/viruslist.xdb"), Application.StartupPath & "\database\viruslist2.xdb")
+        mdownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/viruslist.xdb"), Application.StartupPath & "\database\viruslist2.xdb")
     End Sub
     Private Sub dailyupdate()
-        ddownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/dailylist.xdb"), Application.StartupPath & "\database\dailylist2.xdb")
+        ddownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/dailylist.xdb"), Application.StartupPath & "\database\dailylist2.xdb")
     End Sub
     Private Sub hupdate()
-        hdownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/heurlist.xdb"), Application.StartupPath & "\database\heurlist2.xdb")
+        hdownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/heurlist.xdb"), Application.StartupPath & "\database\heurlist2.xdb")
     End Sub
     Private Sub h2update()
-        h2downlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/heurblist.xdb"), Application.StartupPath & "\database\heurblist2.xdb")
+        h2download.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/heurblist.xdb"), Application.StartupPath & "\database\heurblist2.xdb")
     End Sub
     Private Sub wlupdate()
-        wdownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/whitelist.xdb"), Application.StartupPath & "\database\whitelist2.xdb")
+        wdownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/whitelist.xdb"), Application.StartupPath & "\database\whitelist2.xdb")
     End Sub
     Private Sub wlupdatedaily()
-        wdownlaod2.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/dailywl.xdb"), Application.StartupPath & "\database\whitelist22.xdb")
+        wdownload2.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/dailywl.xdb"), Application.StartupPath & "\database\whitelist22.xdb")
     End Sub
     Private Sub rvupdate()
-        regdownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/reglist.xdb"), Application.StartupPath & "\database\reglist2.xdb")
+        regdownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/reglist.xdb"), Application.StartupPath & "\database\reglist2.xdb")
     End Sub
     Private Sub vendorupdate()
-        vendordownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/malvendor.xdb"), Application.StartupPath & "\database\malvendor2.xdb")
+        vendordownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/malvendor.xdb"), Application.StartupPath & "\database\malvendor2.xdb")
     End Sub
     Private Sub compupdate()
-        compdownlaod.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/complist.xdb"), Application.StartupPath & "\database\complist2.xdb")
+        compdownload.DownloadFileAsync(New Uri("http://cloud.avvendor.example/database/complist.xdb"), Application.StartupPath & "\database\complist2.xdb")
     End Sub
     Private Sub updatefailed()
         ' Not every list was current: the downloads are running and Timer2 waits for their flags.

@@ -73,31 +73,31 @@ Partial Public Class Form1
         Button11.Enabled = False
         cancelbtn = True
         If mupdatec = False Then
-            mdownlaod.CancelAsync()
+            mdownload.CancelAsync()
         End If
         If dupdatec = False Then
-            ddownlaod.CancelAsync()
+            ddownload.CancelAsync()
         End If
         If hupdatec = False Then
-            hdownlaod.CancelAsync()
+            hdownload.CancelAsync()
         End If
         If h2updatec = False Then
-            h2downlaod.CancelAsync()
+            h2download.CancelAsync()
         End If
         If wupdatec = False Then
-            wdownlaod.CancelAsync()
+            wdownload.CancelAsync()
         End If
         If wupdatec2 = False Then
-            wdownlaod2.CancelAsync()
+            wdownload2.CancelAsync()
         End If
         If vendorupdatec = False Then
-            vendordownlaod.CancelAsync()
+            vendordownload.CancelAsync()
         End If
         If regupdatec = False Then
-            regdownlaod.CancelAsync()
+            regdownload.CancelAsync()
         End If
         If compupdatec = False Then
-            compdownlaod.CancelAsync()
+            compdownload.CancelAsync()
         End If
         Button5.Width = 103
         Button5.TextAlign = ContentAlignment.BottomCenter
@@ -335,7 +335,7 @@ Partial Public Class Form1
             Me.Invoke(Sub() updatefailed())
         End If
     End Sub
-    Private Sub ddownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles ddownlaod.DownloadFileCompleted
+    Private Sub ddownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles ddownload.DownloadFileCompleted
         If cancelbtn = True Then
             dupdatec = True
             If File.Exists(Application.StartupPath + "\database\dailylist2.xdb") Then
@@ -358,7 +358,7 @@ Partial Public Class Form1
         File.Delete(Application.StartupPath + "\database\dailylist2.xdb")
         dupdatec = True
     End Sub
-    Private Sub mdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles mdownlaod.DownloadFileCompleted
+    Private Sub mdownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles mdownload.DownloadFileCompleted
         If cancelbtn = True Then
             mupdatec = True
             If File.Exists(Application.StartupPath + "\database\viruslist2.xdb") Then
@@ -379,7 +379,7 @@ Partial Public Class Form1
         mupdatec = True
     End Sub
 
-    Private Sub hdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles hdownlaod.DownloadFileCompleted
+    Private Sub hdownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles hdownload.DownloadFileCompleted
         If cancelbtn = True Then
             hupdatec = True
             If File.Exists(Application.StartupPath + "\database\heurlist2.xdb") Then
@@ -400,7 +400,7 @@ Partial Public Class Form1
         hupdatec = True
     End Sub
 
-    Private Sub hdownlaod2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles h2downlaod.DownloadFileCompleted
+    Private Sub h2download_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles h2download.DownloadFileCompleted
         If cancelbtn = True Then
             h2updatec = True
             If File.Exists(Application.StartupPath + "\database\heurblist2.xdb") Then
@@ -420,7 +420,7 @@ Partial Public Class Form1
         File.Delete(Application.StartupPath + "\database\heurblist2.xdb")
         h2updatec = True
     End Sub
-    Private Sub vendordownlaod_DownloadFileCompleted(sender As Object, e As AsyncCompletedEventArgs) Handles vendordownlaod.DownloadFileCompleted
+    Private Sub vendordownload_DownloadFileCompleted(sender As Object, e As AsyncCompletedEventArgs) Handles vendordownload.DownloadFileCompleted
         If cancelbtn = True Then
             vendorupdatec = True
             If File.Exists(Application.StartupPath + "\database\malvendor2.xdb") Then
@@ -441,7 +441,7 @@ Partial Public Class Form1
         vendorupdatec = True
     End Sub
 
-    Private Sub wdownlaod_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownlaod.DownloadFileCompleted
+    Private Sub wdownload_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownload.DownloadFileCompleted
         If cancelbtn = True Then
             wupdatec = True
             If File.Exists(Application.StartupPath + "\database\whitelist2.xdb") Then
@@ -462,7 +462,7 @@ Partial Public Class Form1
         wupdatec = True
     End Sub
 
-    Private Sub wdownlaod2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownlaod2.DownloadFileCompleted
+    Private Sub wdownload2_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles wdownload2.DownloadFileCompleted
         If cancelbtn = True Then
             wupdatec2 = True
             If File.Exists(Application.StartupPath + "\database\whitelist22.xdb") Then
