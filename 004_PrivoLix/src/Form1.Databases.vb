@@ -380,7 +380,7 @@ Partial Public Class Form1
         If qualoading = True Then
 
         Else
-            Dim qt As New System.Threading.Thread(AddressOf quarantine_Load)
+            Dim qt As New System.Threading.Thread(AddressOf loadhistory)
             qualoading = True
             ' The lists are emptied on the UI thread before the loader starts refilling them.
             ListView2.Items.Clear()
@@ -401,7 +401,7 @@ Partial Public Class Form1
     ''' Runs on a background thread, and every change to a ListView goes through Invoke. Each of the
     ''' three sections has its own Try, so a failure in one list does not stop the other two.
     ''' </summary>
-    Private Sub quarantine_Load()
+    Private Sub loadhistory()
         Try
             Dim line As String
 
@@ -477,11 +477,11 @@ Partial Public Class Form1
         ' This is reached after all three sections, because each one catches its own exceptions.
         qualoading = False
     End Sub
-    Private Sub Labelquar_MouseEnter(sender As Object, e As EventArgs) Handles Label2.MouseEnter, Label4.MouseEnter, Label22.MouseEnter
+    Private Sub historytab_MouseEnter(sender As Object, e As EventArgs) Handles Label2.MouseEnter, Label4.MouseEnter, Label22.MouseEnter
         sender.Font = New Font("Segoe UI", 12, FontStyle.Bold)
 
     End Sub
-    Private Sub Label_mouseleave(sender As Object, e As EventArgs) Handles Label2.MouseLeave, Label4.MouseLeave, Label22.MouseLeave
+    Private Sub historytab_MouseLeave(sender As Object, e As EventArgs) Handles Label2.MouseLeave, Label4.MouseLeave, Label22.MouseLeave
         ' The label of the selected tab is the one drawn in DarkGray, and it keeps its bold font.
         If Not Label4.ForeColor = Color.DarkGray Then
             Label4.Font = New Font("Segoe UI", 12, FontStyle.Regular)

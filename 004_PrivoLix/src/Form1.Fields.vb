@@ -100,7 +100,7 @@ Partial Public Class Form1
     Public settallow As Boolean = False
 
     Dim cancelbtn As Boolean = False
-    Dim customsca As Boolean = False
+    Dim iscustomscan As Boolean = False
     Public startupalertb As Boolean = False
     Public rtpalert As Boolean = False
     Public autoalertshown As Boolean = False

@@ -526,7 +526,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Closure holders for quarantine_Load, which fills the history page from a background thread;
+    ''' Closure holders for loadhistory, which fills the history page from a background thread;
     ''' their methods run on the UI thread. vars holds the form and the current quarantinedata.xdb
     ''' line split at "|" (original|quarantined|threat name).
     ''' </summary>

@@ -12,7 +12,7 @@ Partial Public Class Form1
         If isscanning = False Then
             If System.IO.File.Exists(appData & "\privolix\rightclickscanfol.xdb") = True Then
                 Thread.Sleep(500)
-                customsca = True
+                iscustomscan = True
                 isscanning = True
                 ' If both reads fail, the error is dropped and rscan stays empty, so nothing of the
                 ' previous request is scanned again.
@@ -55,7 +55,7 @@ Partial Public Class Form1
                 Timer1.Start()
                 scannertab.BringToFront()
                 Button10.Enabled = True
-                custom = New Thread(AddressOf rightclicksca)
+                custom = New Thread(AddressOf rightclickscan)
                 custom.IsBackground = True
                 custom.Start()
                 settingstab.SendToBack()
@@ -67,7 +67,7 @@ Partial Public Class Form1
             Else
                 If System.IO.File.Exists(appData & "\privolix\rightclickscanfil.xdb") = True Then
                     Thread.Sleep(500)
-                    customsca = True
+                    iscustomscan = True
                     isscanning = True
                     rscan = ""
                     Try
@@ -101,11 +101,11 @@ Partial Public Class Form1
                     ProgressBar2.Value = "0"
                     watch.Reset()
                     watch.Start()
-                    customsca = True
+                    iscustomscan = True
                     Timer1.Start()
                     scannertab.BringToFront()
                     Button10.Enabled = True
-                    custom = New Thread(AddressOf rightclicksca)
+                    custom = New Thread(AddressOf rightclickscan)
                     custom.IsBackground = True
                     custom.Start()
                     settingstab.SendToBack()
@@ -118,7 +118,7 @@ Partial Public Class Form1
             End If
         End If
     End Sub
-    Private Sub rightclicksca()
+    Private Sub rightclickscan()
         ' The request text is a list of paths, each followed by "|", so the last piece is always
         ' empty. For example, "C:\a|C:\b|" splits into three pieces and only indexes 0 and 1 are
         ' used. Text with no "|" gives one piece, the loops below run zero times, and nothing is

@@ -13,10 +13,10 @@ Partial Public Class Form1
         On Error Resume Next
         If isscan1 Then
             Invoke(Sub() Button6.Text = scanning & " " & 0 & "%")
-            If Not customsca Then
+            If Not iscustomscan Then
                 regscan()
             Else
-                customsca = False
+                iscustomscan = False
             End If
             dirdb.Clear()
             For Each dira As String In localwhitelist

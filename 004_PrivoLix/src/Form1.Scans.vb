@@ -214,7 +214,7 @@ Partial Public Class Form1
 
     Private Sub Button23_Click(sender As Object, e As EventArgs) Handles Button23.Click
         If Button5.Text = updatecap Then
-            customsca = False
+            iscustomscan = False
             isscanning = True
             Button6.Image = My.Resources.appbar_magnify_browse
             viruss = loadingscan
@@ -259,7 +259,7 @@ Partial Public Class Form1
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         If Button5.Text = updatecap Then
 
-            customsca = False
+            iscustomscan = False
             Button6.Image = My.Resources.appbar_magnify_browse
             viruss = loadingscan
             scanned = "0" : ffcount = 0
@@ -301,7 +301,7 @@ Partial Public Class Form1
         If Button5.Text = updatecap Then
             ' Cancelling the folder dialog leaves the form unchanged and starts nothing.
             If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                customsca = True
+                iscustomscan = True
                 viruss = loadingscan
                 Button3.Visible = False
                 Button4.Visible = False
@@ -346,17 +346,17 @@ Partial Public Class Form1
     Private Sub quickscan()
 
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.Startup))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.Startup))
         Catch ex As Exception
         End Try
         Try
-            foo(My.Computer.FileSystem.SpecialDirectories.Temp)
+            queuefolder(My.Computer.FileSystem.SpecialDirectories.Temp)
         Catch ex As Exception
         End Try
 
-        Invoke(New MyInvokds_(AddressOf addlistviewitem))
+        Invoke(New MyInvokds_(AddressOf setprogressmax))
 
-        ' The flags are cleared only after addlistviewitem has run on the UI thread, which is the
+        ' The flags are cleared only after setprogressmax has run on the UI thread, which is the
         ' reverse of the order in fullscan and customscan.
         th1done = False
         th2done = False
@@ -405,30 +405,30 @@ Partial Public Class Form1
 
         ' Each folder has its own Try so a failure in one does not skip the rest.
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.Windows))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.Windows))
         Catch ex As Exception
         End Try
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.System))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.System))
         Catch ex As Exception
         End Try
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData))
         Catch ex As Exception
         End Try
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
         Catch ex As Exception
         End Try
         Try
-            foo(Environment.GetFolderPath(Environment.SpecialFolder.Startup))
+            queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.Startup))
         Catch ex As Exception
         End Try
         Try
             ' SpecialFolder.ProgramFiles resolves to the x86 folder for a 32-bit process, so the
             ' 64-bit folder is passed by path here.
             If Environment.Is64BitOperatingSystem = True Then
-                foo("C:\Program Files")
+                queuefolder("C:\Program Files")
             End If
         Catch ex As Exception
 
@@ -436,23 +436,23 @@ Partial Public Class Form1
 
         Try
             If Environment.Is64BitOperatingSystem = True Then
-                foo(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86))
+                queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86))
             Else
-                foo(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
+                queuefolder(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles))
             End If
         Catch ex As Exception
 
         End Try
         Try
-            foo(My.Computer.FileSystem.SpecialDirectories.Temp)
+            queuefolder(My.Computer.FileSystem.SpecialDirectories.Temp)
         Catch ex As Exception
         End Try
         Try
-            foo(My.Computer.FileSystem.SpecialDirectories.MyDocuments)
+            queuefolder(My.Computer.FileSystem.SpecialDirectories.MyDocuments)
         Catch ex As Exception
         End Try
         Try
-            foo(My.Computer.FileSystem.SpecialDirectories.Desktop)
+            queuefolder(My.Computer.FileSystem.SpecialDirectories.Desktop)
         Catch ex As Exception
         End Try
 
@@ -463,7 +463,7 @@ Partial Public Class Form1
         scanloaddone = False
         ' quickscan, fullscan and customscan run off the UI thread, so the ListView work is
         ' marshalled through Invoke. Invoke waits until the delegate finishes.
-        Invoke(New MyInvokds_(AddressOf addlistviewitem))
+        Invoke(New MyInvokds_(AddressOf setprogressmax))
 
         scannerThread1 = New Thread(AddressOf scannerth1) : scannerThread1.IsBackground = True
         scannerThread2 = New Thread(AddressOf scannerth2) : scannerThread2.IsBackground = True
@@ -512,7 +512,7 @@ Partial Public Class Form1
 
             ' Directory.GetFiles builds the whole array before the loop runs, so one unreadable
             ' subfolder throws before any file is added. The Catch then hands the chosen folder to
-            ' foo instead. ffcount drives the progress text: after 250 files viruss reads
+            ' queuefolder instead. ffcount drives the progress text: after 250 files viruss reads
             ' loadingscan followed by "- 250".
             For Each filePath As String In Directory.GetFiles(FolderBrowserDialog1.SelectedPath, "*", IO.SearchOption.AllDirectories)
                 Dim file As New IO.FileInfo(filePath)
@@ -525,7 +525,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             Try
-                foo(FolderBrowserDialog1.SelectedPath)
+                queuefolder(FolderBrowserDialog1.SelectedPath)
             Catch
             End Try
         End Try
@@ -533,7 +533,7 @@ Partial Public Class Form1
         th1done = False
         th2done = False
         scanloaddone = False
-        Invoke(New MyInvokds_(AddressOf addlistviewitem))
+        Invoke(New MyInvokds_(AddressOf setprogressmax))
 
         scannerThread1 = New Thread(AddressOf scannerth1) : scannerThread1.IsBackground = True
         scannerThread2 = New Thread(AddressOf scannerth2) : scannerThread2.IsBackground = True
@@ -644,7 +644,7 @@ Partial Public Class Form1
     ''' Queues every file under the folder into scannerlist, walking the subfolders one by one so a
     ''' folder that can't be read is passed over and the walk goes on.
     ''' </summary>
-    Private Sub foo(ByVal folder As String)
+    Private Sub queuefolder(ByVal folder As String)
         Try
             For Each filePath As String In Directory.GetFiles(folder)
                 scannerlist.Add(filePath)
@@ -655,7 +655,7 @@ Partial Public Class Form1
         End Try
         Try
             For Each subfolder As String In Directory.GetDirectories(folder)
-                foo(subfolder)
+                queuefolder(subfolder)
             Next
         Catch ex As Exception
         End Try
@@ -664,12 +664,12 @@ Partial Public Class Form1
     ''' <summary>
     ''' Runs on the UI thread once the files are queued: the progress bar counts up to them.
     ''' </summary>
-    Private Sub addlistviewitem()
+    Private Sub setprogressmax()
         ProgressBar2.Maximum = scannerlist.Count
     End Sub
 
     Private Sub addvirusdb()
-        addlistviewitem()
+        setprogressmax()
     End Sub
 
     ''' <summary>
