@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
-' 004_PrivoLix, issue 3: the password gate (login) as Form1 calls it (the purchase offer: GuardTests).
+' 004_PrivoLix: the password gate (login) as Form1 calls it (the purchase offer: GuardTests).
 ' login grants the program's main window, Form1's default instance, so the tests use that one.
 Public Class FormsTests
     Implements IDisposable
@@ -99,7 +99,7 @@ Public Class FormsTests
         Assert.False(frm.procallow Or frm.settallow Or frm.scanallow Or frm.updallow Or frm.histallow Or frm.licenseallow)
     End Sub
 
-    ' Issue 20: the password form's menu chooses the areas the password guards, and Create keeps them.
+    ' The password form's menu chooses the areas the password guards, and Create keeps them.
     <Fact>
     Public Sub CreatingAPasswordKeepsTheAreaUntickedInTheMenu()
         PrivoLix.My.Settings.protectscan = True
@@ -113,7 +113,7 @@ Public Class FormsTests
         Assert.False(PrivoLix.My.Settings.protectscan)
     End Sub
 
-    ' Issue 20: the vault lists a file whose folder and name hold commas by its whole paths.
+    ' The vault lists a file whose folder and name hold commas by its whole paths.
     <Fact>
     Public Sub TheVaultListsAFileWhosePathHoldsCommasWhole()
         Dim list As String = IO.Path.Combine(Folder, "vault.xdb")

@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' The real-time guards (issue 7) and the network guard (issue 9), each acting on a file dropped,
+''' The real-time guards and the network guard, each acting on a file dropped,
 ''' a program started or a decoy changed while Form1 runs: the form is shown, so Form1_Load starts
 ''' the file guard, the behaviour guard and the firewall as the program does. The watched drive is
 ''' a folder of this test (%SystemDrive%).

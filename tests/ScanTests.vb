@@ -6,7 +6,7 @@ Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
-''' Scans and their results (issue 4) and the history page (issue 6), run through Form1's own
+''' Scans and their results and the history page, run through Form1's own
 ''' handlers on files, database lists and registry values made here. The scan threads report to
 ''' the form through Invoke, so each wait pumps the test thread's messages.
 ''' </summary>

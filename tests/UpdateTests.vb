@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Windows.Forms
 Imports Xunit
 
-' 004_PrivoLix, issue 5: Form1 updates its nine lists from the stub server's database folder.
+' 004_PrivoLix: Form1 updates its nine lists from the stub server's database folder.
 <Collection("programs")>
 Public Class UpdateTests
     Implements IDisposable
