@@ -786,7 +786,6 @@ Partial Public Class Form1
     End Sub
 #End Region
 
-    Public Delegate Sub MyInvokds_()
     Public Delegate Sub MyInvoker()
 
     ''' <summary>
