@@ -413,9 +413,9 @@ Partial Public Class Form1
             If File.Exists(aa) Then
                 File.Copy(aa, qup)
                 Dim strValue As String = aa & "|" & qup & "|" & malware
-                Dim objReader As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata" & ".xdb", True)
-                objReader.WriteLine(strValue)
-                objReader.Close()
+                Dim objWriter As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata" & ".xdb", True)
+                objWriter.WriteLine(strValue)
+                objWriter.Close()
                 File.Delete(aa)
             End If
         Catch ex As Exception
@@ -613,7 +613,7 @@ Partial Public Class Form1
     End Function
 
     Private Function getfilenameonlywithnoext(ByVal fullpath As String) As String
-        Return vault.getfilenamewithext(fullpath)
+        Return vault.getfilenamewithnoext(fullpath)
     End Function
 
     Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T

@@ -103,10 +103,7 @@ Public Class askalert
     End Sub
 
     Friend Shared Function getfilenameonly(ByVal fullpath As String) As String
-        Dim getfilename As String
-        getfilename = IO.Path.GetFileName(fullpath)
-
-        Return getfilename
+        Return IO.Path.GetFileName(fullpath)
     End Function
 
     Private Sub killps()

@@ -270,7 +270,7 @@ Public Class vault
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         OpenFileDialog1.ShowDialog()
     End Sub
-    Friend Shared Function getfilenamewithext(ByVal fullpath As String) As String
+    Friend Shared Function getfilenamewithnoext(ByVal fullpath As String) As String
         ' Drops folder and extension: "C:\docs\report.pdf" gives "report".
         Return Path.GetFileNameWithoutExtension(fullpath)
     End Function
