@@ -71,14 +71,14 @@ Partial Public Class Form1
         If ListView1.SelectedItems.Count > 0 Then
 
 
-            Dim p_ As List(Of String) = New List(Of String)
+            Dim proclist As List(Of String) = New List(Of String)
 
             ' MainModule throws for processes whose module path can't be read, and those are
             ' skipped. A file run by such a process is not found in this list and is not stopped
             ' before deleting.
-            For Each p__ In Process.GetProcesses
+            For Each p In Process.GetProcesses
                 Try
-                    p_.Add(p__.MainModule.FileName)
+                    proclist.Add(p.MainModule.FileName)
                 Catch ex As Exception
 
                 End Try
@@ -128,7 +128,7 @@ Partial Public Class Form1
                     Try
                         ' A running executable is locked, so its process is stopped before the
                         ' delete is tried.
-                        If p_.Contains(item.Text) Then killps(item.Text)
+                        If proclist.Contains(item.Text) Then killps(item.Text)
                     Catch ex As Exception
 
                     End Try
@@ -159,11 +159,11 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
         If ListView1.SelectedItems.Count > 0 Then
 
-            Dim p_ As List(Of String) = New List(Of String)
+            Dim proclist As List(Of String) = New List(Of String)
 
-            For Each p__ In Process.GetProcesses
+            For Each p In Process.GetProcesses
                 Try
-                    p_.Add(p__.MainModule.FileName)
+                    proclist.Add(p.MainModule.FileName)
                 Catch ex As Exception
 
                 End Try
@@ -258,7 +258,7 @@ Partial Public Class Form1
                 Else
 
                     Try
-                        If p_.Contains(item.Text) Then killps(item.Text)
+                        If proclist.Contains(item.Text) Then killps(item.Text)
                     Catch ex As Exception
 
                     End Try
