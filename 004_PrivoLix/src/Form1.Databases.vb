@@ -405,7 +405,7 @@ Partial Public Class Form1
         Try
             Dim line As String
 
-            Dim fn As New vars
+            Dim fn As New quarantineline
             fn.fn = Me
 
             Using tradload As StreamReader = New StreamReader(Application.StartupPath & "\quarantinedata.xdb")
@@ -414,7 +414,7 @@ Partial Public Class Form1
                     ' Blank lines are skipped. A non-blank line without a "|" throws on spli(1),
                     ' and that ends the rest of the quarantine list.
                     If Not line = "" Then
-                        Dim rt As New vars22
+                        Dim rt As New quarantinerow
                         rt.fn = fn
                         ' rt.fn points to the shared fn, whose spli is replaced for each line.
                         ' Invoke waits for each UI call to return before the next line is read.
@@ -424,18 +424,18 @@ Partial Public Class Form1
                         End If
                         rt.item = New ListViewItem
                         ' Entries whose quarantined file no longer exists are not listed. A line
-                        ' with two fields uses dec and one with three fields uses dec2.
+                        ' with two fields uses addunknown and one with three fields uses addname.
                         If exists = 1 Then
                             If fn.spli.Length = 2 Then
-                                Invoke(Sub() rt.dec())
+                                Invoke(Sub() rt.addunknown())
                             End If
                             If fn.spli.Length = 3 Then
-                                Invoke(Sub() rt.dec2())
+                                Invoke(Sub() rt.addname())
                             End If
 
-                            Invoke(Sub() rt.dec3())
-                            Invoke(Sub() rt.dec4())
-                            Invoke(Sub() rt.dec5())
+                            Invoke(Sub() rt.addfilename())
+                            Invoke(Sub() rt.addoriginal())
+                            Invoke(Sub() rt.addquarantined())
                             ' exists is set back to 0 only here, after an entry has been shown.
                             exists = 0
                         End If
@@ -447,28 +447,28 @@ Partial Public Class Form1
 
         End Try
         Try
-            Dim path As vars2
+            Dim logentry As logrow
             For Each str As String In Directory.GetFiles(Application.StartupPath & "\logs")
                 ' A new object is made for each log file because the lambda passed to Invoke
                 ' captures it.
-                path = New vars2(path)
-                path.logpath = str
-                path.fn = Me
-                Invoke(Sub() path.fn2())
+                logentry = New logrow(logentry)
+                logentry.logpath = str
+                logentry.fn = Me
+                Invoke(Sub() logentry.add())
             Next
         Catch ex As Exception
 
         End Try
         Try
 
-            Dim seconditm As vars3
+            Dim wlentry As whitelistrow
             For Each comp As String In localwhitelist
-                seconditm = New vars3(seconditm)
-                seconditm.comp = comp
-                seconditm.fn = Me
+                wlentry = New whitelistrow(wlentry)
+                wlentry.comp = comp
+                wlentry.fn = Me
 
                 If Not comp = "" Then
-                    Invoke(Sub() seconditm.fn2())
+                    Invoke(Sub() wlentry.add())
                 End If
             Next
         Catch ex As Exception

@@ -527,10 +527,10 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Closure holders for loadhistory, which fills the history page from a background thread;
-    ''' their methods run on the UI thread. vars holds the form and the current quarantinedata.xdb
+    ''' their methods run on the UI thread. quarantineline holds the form and the current quarantinedata.xdb
     ''' line split at "|" (original|quarantined|threat name).
     ''' </summary>
-    Public Class vars
+    Public Class quarantineline
         Public fn As Form1
         Public spli() As String
     End Class
@@ -539,65 +539,65 @@ Partial Public Class Form1
     ''' Builds one ListView2 row the way Button25_Click does: threat name ("Unknown" for a
     ''' two-field line), file name, original path, quarantined path.
     ''' </summary>
-    Public Class vars22
-        Public fn As vars
+    Public Class quarantinerow
+        Public fn As quarantineline
         Public item As ListViewItem
 
-        Sub dec()
+        Sub addunknown()
             item = fn.fn.ListView2.Items.Add("Unknown", 0)
         End Sub
 
-        Sub dec2()
+        Sub addname()
             item = fn.fn.ListView2.Items.Add(fn.spli(2), 0)
         End Sub
 
-        Sub dec3()
+        Sub addfilename()
             item.SubItems.Add(fn.fn.getfilenameonly(fn.spli(0)))
         End Sub
 
-        Sub dec4()
+        Sub addoriginal()
             item.SubItems.Add(fn.spli(0))
         End Sub
 
-        Sub dec5()
+        Sub addquarantined()
             item.SubItems.Add(fn.spli(1))
         End Sub
     End Class
 
     ''' <summary>
-    ''' One log file: fn2 lists its path in ListView3.
+    ''' One log file: add lists its path in ListView3.
     ''' </summary>
-    Public Class vars2
+    Public Class logrow
         Public fn As Form1
         Public logpath As String
 
-        Sub New(ByVal other As vars2)
+        Sub New(ByVal other As logrow)
             If other IsNot Nothing Then
                 fn = other.fn
                 logpath = other.logpath
             End If
         End Sub
 
-        Sub fn2()
+        Sub add()
             fn.ListView3.Items.Add(logpath)
         End Sub
     End Class
 
     ''' <summary>
-    ''' One local whitelist entry: fn2 lists it in ListView4.
+    ''' One local whitelist entry: add lists it in ListView4.
     ''' </summary>
-    Public Class vars3
+    Public Class whitelistrow
         Public fn As Form1
         Public comp As String
 
-        Sub New(ByVal other As vars3)
+        Sub New(ByVal other As whitelistrow)
             If other IsNot Nothing Then
                 fn = other.fn
                 comp = other.comp
             End If
         End Sub
 
-        Sub fn2()
+        Sub add()
             fn.ListView4.Items.Add(comp)
         End Sub
     End Class
