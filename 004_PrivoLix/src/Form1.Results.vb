@@ -73,7 +73,7 @@ Partial Public Class Form1
                                 My.Computer.Registry.CurrentConfig.OpenSubKey(regparts(1), True).DeleteValue(regparts(2), False)
                             End If
                         Catch ex As Exception
-                            MsgBox(ex.Message, 16)
+                            MsgBox(ex.Message, vbCritical)
                         End Try
                     ElseIf ListView1.Items.Item(itemindex).SubItems(1).Text = "Registry.Key" Then
                         Try
@@ -114,7 +114,7 @@ Partial Public Class Form1
                                 My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(regparts(1), False)
                             End If
                         Catch ex As Exception
-                            MsgBox(ex.Message, 16)
+                            MsgBox(ex.Message, vbCritical)
                         End Try
                     Else
                         Try
@@ -181,9 +181,9 @@ Partial Public Class Form1
                 ListView1.Items.Remove(Items)
             Next
             proclist.Clear()
-            MsgBox(Threatsquarantined, 64)
+            MsgBox(Threatsquarantined, vbInformation)
         Else
-            MsgBox(selectfile, 64)
+            MsgBox(selectfile, vbInformation)
         End If
     End Sub
 
@@ -220,7 +220,7 @@ Partial Public Class Form1
                                 My.Computer.Registry.CurrentConfig.OpenSubKey(regparts(1), True).DeleteValue(regparts(2), False)
                             End If
                         Catch ex As Exception
-                            MsgBox(ex.Message, 16)
+                            MsgBox(ex.Message, vbCritical)
                         End Try
                     ElseIf ListView1.Items.Item(itemindex).SubItems(1).Text = "Registry.Key" Then
                         Try
@@ -238,7 +238,7 @@ Partial Public Class Form1
                                 My.Computer.Registry.CurrentConfig.DeleteSubKeyTree(regparts(1), False)
                             End If
                         Catch ex As Exception
-                            MsgBox(ex.Message, 16)
+                            MsgBox(ex.Message, vbCritical)
                         End Try
                     Else
                         Try
@@ -255,7 +255,7 @@ Partial Public Class Form1
                             If File.Exists(ListView1.Items.Item(itemindex).Text) Then
                                 ' A null new name with the delay flag makes Windows delete the
                                 ' file at the next restart instead of moving it.
-                                MoveFileEx(ListView1.Items.Item(itemindex).Text, vbNullString, 4)
+                                MoveFileEx(ListView1.Items.Item(itemindex).Text, vbNullString, MOVEFILE_DELAY_UNTIL_REBOOT)
                                 rebootneed.Show()
                             End If
                         End Try
@@ -266,9 +266,9 @@ Partial Public Class Form1
                 ListView1.Items.Remove(Items)
             Next
             proclist.Clear()
-            MsgBox(removed, 64)
+            MsgBox(removed, vbInformation)
         Else
-            MsgBox(selectfile, 64)
+            MsgBox(selectfile, vbInformation)
         End If
     End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class Form1
                         End Using
                     Catch ex As Exception
                         ' Not saved: the error is shown and the item stays listed.
-                        MsgBox(ex.Message, 16)
+                        MsgBox(ex.Message, vbCritical)
                         ListView1.Items.Item(itemindex).Checked = False
                     End Try
                 End If
@@ -304,9 +304,9 @@ Partial Public Class Form1
             For Each Items As ListViewItem In ListView1.CheckedItems
                 ListView1.Items.Remove(Items)
             Next
-            If saved > 0 Then MsgBox(whitelisted, 64)
+            If saved > 0 Then MsgBox(whitelisted, vbInformation)
         Else
-            MsgBox(selectfile, 64)
+            MsgBox(selectfile, vbInformation)
         End If
     End Sub
 
@@ -323,7 +323,7 @@ Partial Public Class Form1
                 Clipboard.SetText(selectedItem.Text)
             Next
         Else
-            MsgBox(selectfile, 64)
+            MsgBox(selectfile, vbInformation)
         End If
     End Sub
 

@@ -139,7 +139,7 @@ Partial Public Class Form1
                         ' The file is still locked, so with no destination and flag &H4 it is
                         ' deleted at the next restart instead.
                         If System.IO.File.Exists(item.Text) Then
-                            MoveFileEx(item.Text, Nothing, &H4)
+                            MoveFileEx(item.Text, Nothing, MOVEFILE_DELAY_UNTIL_REBOOT)
                             rebootneed.Show()
                         End If
                     End Try

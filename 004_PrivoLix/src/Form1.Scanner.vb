@@ -421,7 +421,7 @@ Partial Public Class Form1
         Catch ex As Exception
             If File.Exists(aa) Then
                 rtpdb.Add(aa)
-                MoveFileEx(aa, vbNullString, 4)
+                MoveFileEx(aa, vbNullString, MOVEFILE_DELAY_UNTIL_REBOOT)
             End If
         End Try
     End Sub
