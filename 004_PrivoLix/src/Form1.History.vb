@@ -105,11 +105,11 @@ Partial Public Class Form1
 
             ' The file is rebuilt from the rows still listed, always in three-field form. A
             ' two-field record shown as "Unknown" is written back as "orig|quar|Unknown".
-            Dim rewdsdw As New StreamWriter(quarpath)
-            For rewrew As Integer = 0 To ListView2.Items.Count - 1
-                rewdsdw.WriteLine(ListView2.Items(rewrew).SubItems(2).Text & "|" & ListView2.Items(rewrew).SubItems(3).Text & "|" & ListView2.Items(rewrew).Text)
+            Dim quarwriter As New StreamWriter(quarpath)
+            For itemindex As Integer = 0 To ListView2.Items.Count - 1
+                quarwriter.WriteLine(ListView2.Items(itemindex).SubItems(2).Text & "|" & ListView2.Items(itemindex).SubItems(3).Text & "|" & ListView2.Items(itemindex).Text)
             Next
-            rewdsdw.Close()
+            quarwriter.Close()
 
             processes.Clear()
             MsgBox(restored, MsgBoxStyle.Information)
@@ -136,11 +136,11 @@ Partial Public Class Form1
         ' This runs even when nothing was checked. The file is always rebuilt from the rows
         ' listed, so records not loaded into the list are dropped.
         Dim quarpath As String = Application.StartupPath & "\quarantinedata.xdb"
-        Dim rewdsdw As New StreamWriter(quarpath)
-        For rewrew As Integer = 0 To ListView2.Items.Count - 1
-            rewdsdw.WriteLine(ListView2.Items(rewrew).SubItems(2).Text & "|" & ListView2.Items(rewrew).SubItems(3).Text & "|" & ListView2.Items(rewrew).Text)
+        Dim quarwriter As New StreamWriter(quarpath)
+        For itemindex As Integer = 0 To ListView2.Items.Count - 1
+            quarwriter.WriteLine(ListView2.Items(itemindex).SubItems(2).Text & "|" & ListView2.Items(itemindex).SubItems(3).Text & "|" & ListView2.Items(itemindex).Text)
         Next
-        rewdsdw.Close()
+        quarwriter.Close()
     End Sub
 
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
@@ -192,9 +192,9 @@ Partial Public Class Form1
                 ' apart.
                 localwhitelist.Add(FolderBrowserDialog2.SelectedPath)
                 ListView4.Items.Add(FolderBrowserDialog2.SelectedPath)
-                Dim loocalwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-                loocalwhlist.WriteLine(FolderBrowserDialog2.SelectedPath)
-                loocalwhlist.Close()
+                Dim localwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                localwhlist.WriteLine(FolderBrowserDialog2.SelectedPath)
+                localwhlist.Close()
             End If
         Catch ex As Exception
             MsgBox(adderror, MsgBoxStyle.Critical)
@@ -209,9 +209,9 @@ Partial Public Class Form1
         Try
             localwhitelist.Add(OpenFileDialog1.FileName)
             ListView4.Items.Add(OpenFileDialog1.FileName)
-            Dim loocalwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-            loocalwhlist.WriteLine(OpenFileDialog1.FileName)
-            loocalwhlist.Close()
+            Dim localwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+            localwhlist.WriteLine(OpenFileDialog1.FileName)
+            localwhlist.Close()
         Catch ex As Exception
             MsgBox(adderror, MsgBoxStyle.Critical)
         End Try
@@ -273,9 +273,9 @@ Partial Public Class Form1
                 For Each i As ListViewItem In ListView3.SelectedItems
                     ' A log is deleted only if its path exactly equals a file in the logs folder.
                     ' Rows pointing elsewhere are removed from the list but their files are kept.
-                    For Each rewde As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                        If rewde = i.Text Then
-                            File.Delete(rewde)
+                    For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                        If logfile = i.Text Then
+                            File.Delete(logfile)
                         End If
                     Next
                     ListView3.Items.Remove(i)
@@ -287,8 +287,8 @@ Partial Public Class Form1
             ' deletes.
             ListView3.Items.Clear()
             Try
-                For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                    ListView3.Items.Add(dsewe)
+                For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                    ListView3.Items.Add(logfile)
                 Next
             Catch ex As Exception
             End Try
@@ -301,16 +301,16 @@ Partial Public Class Form1
         Try
             ' A failed delete stops the loop, and the reload below then shows the files still
             ' present.
-            For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                File.Delete(dsewe)
+            For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                File.Delete(logfile)
             Next
         Catch ex As Exception
         End Try
 
         ListView3.Items.Clear()
         Try
-            For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                ListView3.Items.Add(dsewe)
+            For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                ListView3.Items.Add(logfile)
             Next
         Catch ex As Exception
         End Try

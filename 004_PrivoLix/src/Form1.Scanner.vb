@@ -64,7 +64,7 @@ Partial Public Class Form1
                     Dim issmall As Boolean = False
                     Dim isbat As Boolean = False
                     Dim isdir As Boolean = False
-                    Dim isgoodd As Boolean = False
+                    Dim inmd5list As Boolean = False
                     Dim isexee As Boolean = False
                     Dim isscript As Boolean = False
                     ' Each of the two scanner threads reads its own file's bytes.
@@ -197,7 +197,7 @@ Partial Public Class Form1
                         Invoke(New MethodInvoker(AddressOf adddig))
                     Else
                         If md5s.Contains(buff.ToString) Then
-                            isgoodd = True
+                            inmd5list = True
                         End If
                         If My.Settings.scanheur Then
                             If issmall Then
@@ -322,7 +322,7 @@ Partial Public Class Form1
                         If isbat Then
                             bytes = ""
                         Else
-                            If isgoodd Then
+                            If inmd5list Then
                                 If My.Settings.cleanauto Then
                                     dela(item.path)
                                     Thread.Sleep(10)
@@ -393,9 +393,9 @@ Partial Public Class Form1
         files.Text = scanned
         TextBox1.Text = viruss
         ProgressBar2.Value = scanned
-        Dim fals As Double = Val(ProgressBar2.Value)
-        Dim fals2 As Double = Val(ProgressBar2.Maximum)
-        Dim res As Double = fals / fals2 * 100
+        Dim progress As Double = Val(ProgressBar2.Value)
+        Dim progressmax As Double = Val(ProgressBar2.Maximum)
+        Dim res As Double = progress / progressmax * 100
         Dim ress As String = Math.Truncate(res)
         Button6.Text = scanning & " " & ress & "%"
         timesec.Text = $"{watch.Elapsed.Hours.ToString("00")}:{watch.Elapsed.Minutes.ToString("00")}:{watch.Elapsed.Seconds.ToString("00")}"
@@ -467,9 +467,9 @@ Partial Public Class Form1
             cd.ini = reglist(i).Split("|")
             If cd.ini(0) = "key" Then
                 If cd.ini(1) = "hkml" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeylm))
                             Invoke(New MethodInvoker(AddressOf addk))
@@ -477,9 +477,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hku" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhku))
                             Invoke(New MethodInvoker(AddressOf addk2))
@@ -487,9 +487,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hkcu" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcu))
                             Invoke(New MethodInvoker(AddressOf addk3))
@@ -497,9 +497,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hkcr" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcr))
                             Invoke(New MethodInvoker(AddressOf addk5))
@@ -508,9 +508,9 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcc" Then
 
-                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcc))
                             Invoke(New MethodInvoker(AddressOf ad4))
@@ -523,11 +523,11 @@ Partial Public Class Form1
 
                 If cd.ini(1) = "hkml" Then
 
-                    Dim monh As Object = Nothing
+                    Dim regvalue As Object = Nothing
                     Dim vkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
-                    monh = vkey.GetValue(cd.ini(3), Nothing)
+                    regvalue = vkey.GetValue(cd.ini(3), Nothing)
                     vkey.Close()
-                    If monh = cd.ini(4) Then
+                    If regvalue = cd.ini(4) Then
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2) & "\" & cd.ini(3)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehklm))
                             Invoke(New MethodInvoker(AddressOf adv))
@@ -535,11 +535,11 @@ Partial Public Class Form1
                     End If
                 ElseIf cd.ini(1) = "hku" Then
                     If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehku))
                             Invoke(New MethodInvoker(AddressOf adv2))
                         End If
@@ -547,11 +547,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcu" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcu))
                             Invoke(New MethodInvoker(AddressOf adv3))
                         End If
@@ -559,11 +559,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcr" Then
                     If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcr))
                             Invoke(New MethodInvoker(AddressOf adv4))
                         End If
@@ -571,11 +571,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcc" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcc))
                             Invoke(New MethodInvoker(AddressOf adv5))
                         End If
