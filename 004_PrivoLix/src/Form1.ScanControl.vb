@@ -189,7 +189,7 @@ Partial Public Class Form1
         scanloaddone = False
         ' Invoke runs on the UI thread and blocks until it returns, so addvirusdb has finished
         ' before either scanner thread is created.
-        Me.Invoke(New MyInvoker(AddressOf addvirusdb))
+        Me.Invoke(New MethodInvoker(AddressOf addvirusdb))
         scannerThread1 = New Thread(AddressOf scannerth1)
         scannerThread1.IsBackground = True
         scannerThread2 = New Thread(AddressOf scannerth2)
@@ -215,7 +215,7 @@ Partial Public Class Form1
                 scannerThread2.Priority = ThreadPriority.Lowest
             End If
         End If
-        Me.Invoke(New MyInvoker(AddressOf starttimer))
+        Me.Invoke(New MethodInvoker(AddressOf starttimer))
         Try
             scannerThread1.Start()
             scannerThread2.Start()

@@ -786,8 +786,6 @@ Partial Public Class Form1
     End Sub
 #End Region
 
-    Public Delegate Sub MyInvoker()
-
     ''' <summary>
     ''' One file under scan. Its inv* methods run on the UI thread and list the file in ListView1
     ''' with its threat name.

@@ -354,7 +354,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
 
-        Invoke(New MyInvoker(AddressOf setprogressmax))
+        Invoke(New MethodInvoker(AddressOf setprogressmax))
 
         ' The flags are cleared only after setprogressmax has run on the UI thread, which is the
         ' reverse of the order in fullscan and customscan.
@@ -393,7 +393,7 @@ Partial Public Class Form1
         End Try
 
 
-        Invoke(New MyInvoker(AddressOf startscancon))
+        Invoke(New MethodInvoker(AddressOf startscancon))
 
     End Sub
 
@@ -463,7 +463,7 @@ Partial Public Class Form1
         scanloaddone = False
         ' quickscan, fullscan and customscan run off the UI thread, so the ListView work is
         ' marshalled through Invoke. Invoke waits until the delegate finishes.
-        Invoke(New MyInvoker(AddressOf setprogressmax))
+        Invoke(New MethodInvoker(AddressOf setprogressmax))
 
         scannerThread1 = New Thread(AddressOf scannerth1) : scannerThread1.IsBackground = True
         scannerThread2 = New Thread(AddressOf scannerth2) : scannerThread2.IsBackground = True
@@ -499,7 +499,7 @@ Partial Public Class Form1
 
 
         ' This runs on the UI thread right after both threads start, not after they finish.
-        Invoke(New MyInvoker(AddressOf startscancon))
+        Invoke(New MethodInvoker(AddressOf startscancon))
 
     End Sub
 
@@ -533,7 +533,7 @@ Partial Public Class Form1
         th1done = False
         th2done = False
         scanloaddone = False
-        Invoke(New MyInvoker(AddressOf setprogressmax))
+        Invoke(New MethodInvoker(AddressOf setprogressmax))
 
         scannerThread1 = New Thread(AddressOf scannerth1) : scannerThread1.IsBackground = True
         scannerThread2 = New Thread(AddressOf scannerth2) : scannerThread2.IsBackground = True
@@ -565,7 +565,7 @@ Partial Public Class Form1
         End Try
 
 
-        Invoke(New MyInvoker(AddressOf startscancon))
+        Invoke(New MethodInvoker(AddressOf startscancon))
 
     End Sub
 #End Region
