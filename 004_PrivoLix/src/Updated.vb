@@ -5,7 +5,7 @@ Public Class Updated
     ''' Timer1 raises it from there.
     ''' </summary>
     Dim y As Integer = Screen.PrimaryScreen.WorkingArea.Height
-    Dim lol As String = 20
+    Dim ticksleft As String = 20
     Dim drag As Boolean
     Dim mousex As Integer
     Dim mousey As Integer
@@ -134,9 +134,9 @@ Public Class Updated
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         ' The value is a String. It is converted to a number and back on each tick, so 20
         ' one-second ticks close the form.
-        lol = lol - 1.0
-        If lol = 0 Then
-            lol = 20
+        ticksleft = ticksleft - 1.0
+        If ticksleft = 0 Then
+            ticksleft = 20
             Me.Close()
         End If
     End Sub

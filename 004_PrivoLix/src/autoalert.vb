@@ -5,7 +5,7 @@ Public Class autoalert
     ''' Counts down once per Timer2 tick (1000 ms), so the alert closes about 20 seconds after it
     ''' finishes sliding in.
     ''' </summary>
-    Dim lol As String = 20
+    Dim ticksleft As String = 20
 
     Private drag As Boolean
     Private mousex As Integer
@@ -174,9 +174,9 @@ Public Class autoalert
     End Sub
 
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
-        lol -= 1
-        If lol = 0 Then
-            lol = 20
+        ticksleft -= 1
+        If ticksleft = 0 Then
+            ticksleft = 20
             Form1.autoalertshown = False
             Me.Close()
         End If

@@ -7,7 +7,7 @@ Public Class msgb
     ''' Timer2 ticks every 1000 ms, so this counts 20 seconds from the end of the slide to the
     ''' auto-close.
     ''' </summary>
-    Dim lol As String = 20
+    Dim ticksleft As String = 20
     Private drag As Boolean
     Private mousex As Integer
     Private mousey As Integer
@@ -32,9 +32,9 @@ Public Class msgb
     End Sub
 
     Private Sub Timer2_Tick(sender As System.Object, e As System.EventArgs) Handles Timer2.Tick
-        lol -= 1
-        If lol = 0 Then
-            lol = 20
+        ticksleft -= 1
+        If ticksleft = 0 Then
+            ticksleft = 20
             Me.Close()
         End If
     End Sub

@@ -30,7 +30,7 @@ Public Class ransomalert
     ''' <summary>
     ''' Counts Timer2 ticks: 20 ticks at 1000 ms closes the alert after about 20 seconds.
     ''' </summary>
-    Dim lol As String = 20
+    Dim ticksleft As String = 20
     Dim drag As Boolean
     Dim mousex As Integer
     Dim mousey As Integer
@@ -191,9 +191,9 @@ Public Class ransomalert
     End Sub
 
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
-        lol = lol - 1
-        If lol = 0 Then
-            lol = 20
+        ticksleft = ticksleft - 1
+        If ticksleft = 0 Then
+            ticksleft = 20
             Me.Close()
         Else
             Return

@@ -8,7 +8,7 @@ Public Class scancomplete
     ''' <summary>
     ''' Seconds left before auto-close. Timer2 ticks every 1000 ms, so 20 gives twenty seconds.
     ''' </summary>
-    Dim lol As String = 20
+    Dim ticksleft As String = 20
     Dim drag As Boolean
     Dim mousex As Integer
     Dim mousey As Integer
@@ -147,9 +147,9 @@ Public Class scancomplete
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        lol = lol - 1
-        If lol = 0 Then
-            lol = 20
+        ticksleft = ticksleft - 1
+        If ticksleft = 0 Then
+            ticksleft = 20
             Me.Close()
 
         End If
