@@ -14,8 +14,8 @@ Partial Public Class Form1
         Dim pids As String = ""
         While True
             If My.Settings.fileguard = True Or My.Settings.behguard = True Then
-                Dim firepit = GetObject("winmgmts:\\.\root\cimv2")
-                Dim svcSet = firepit.ExecQuery("Select * from Win32_Process ")
+                Dim objWMIService = GetObject("winmgmts:\\.\root\cimv2")
+                Dim svcSet = objWMIService.ExecQuery("Select * from Win32_Process ")
                 Dim ids As String = ""
                 For Each objItem In svcSet
                     ids = ids & objItem.Processid & " "
@@ -45,8 +45,8 @@ Partial Public Class Form1
                                         If Not localwhitelist.Contains(isv(1)) Then
                                             If Not behdb.Contains(isv(1)) Then
 
-                                                Dim ngs As FileInfo = My.Computer.FileSystem.GetFileInfo(isv(1))
-                                                If ngs.CreationTime > DateTime.Now.AddDays(-1) Then
+                                                Dim finfo As FileInfo = My.Computer.FileSystem.GetFileInfo(isv(1))
+                                                If finfo.CreationTime > DateTime.Now.AddDays(-1) Then
                                                     If My.Settings.automode = False Then
                                                         behdb.Add(isv(1))
                                                         showscriptalert(isv(1), objItem.Processid)
@@ -79,9 +79,9 @@ Partial Public Class Form1
                                         If Not sb.ToString = "00" Then
                                             If whitelist.Contains(sb.ToString) Then
                                                 localwhitelist.Add(path)
-                                                Dim Logs1 As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-                                                Logs1.WriteLine(path)
-                                                Logs1.Close()
+                                                Dim localwhlist As New StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                                                localwhlist.WriteLine(path)
+                                                localwhlist.Close()
                                                 behdb.Add(path)
                                             End If
                                         End If

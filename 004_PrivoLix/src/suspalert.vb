@@ -342,15 +342,15 @@ Public Class suspalert
                     If lp2 = 1 Then
                         If line.ToLower <> "[" & Me.Name.ToLower & "_placement]" Then
                             Dim variable() As String = line.Split("=")
-                            Dim String5 As Control() = Me.Controls.Find(variable(0), True)
-                            Dim variable7() As String = variable(1).Split(",")
-                            If String5.Count = 1 Then String5(0).Location = New Point(variable7(0), variable7(1))
+                            Dim ctl As Control() = Me.Controls.Find(variable(0), True)
+                            Dim coords() As String = variable(1).Split(",")
+                            If ctl.Count = 1 Then ctl(0).Location = New Point(coords(0), coords(1))
                         End If
                     End If
                     If lp1 = 1 Then
                         Dim variable() As String = line.Split("=")
-                        Dim String5 As Control() = Me.Controls.Find(variable(0), True)
-                        If String5.Count = 1 Then String5(0).Text = variable(1)
+                        Dim ctl As Control() = Me.Controls.Find(variable(0), True)
+                        If ctl.Count = 1 Then ctl(0).Text = variable(1)
                         If variable(0) = "Label5" Then Me.Text = variable(1)
 
                         If variable(0) = "iscloudd" Then iscloudd = variable(1)
