@@ -84,21 +84,21 @@ Partial Public Class Form1
         If exte = ".hta" Or exte = ".com" Or exte = ".bat" Or exte = ".jse" Or exte = ".js" Or exte = ".wsf" Or exte = ".vbs" Then
             isscript = True
         End If
-        Dim sizee As Long = New FileInfo(path).Length
+        Dim filesize As Long = New FileInfo(path).Length
         If My.Settings.fgsizet Then
             Dim limit As Long = 26214400
             If My.Settings.fgsize = "5MB" Then limit = 5242880
             If My.Settings.fgsize = "10MB" Then limit = 10485760
             If My.Settings.fgsize = "50MB" Then limit = 52428800
             If My.Settings.fgsize = "100MB" Then limit = 104857600
-            If sizee >= limit Then Return ""
+            If filesize >= limit Then Return ""
         End If
-        Dim issmall As Boolean = sizee < 26214400
-        Dim isexee As Boolean = False
+        Dim issmall As Boolean = filesize < 26214400
+        Dim isexe As Boolean = False
         Using reader As New BinaryReader(New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-            If Encoding.ASCII.GetString(reader.ReadBytes(2)).ToUpper = "MZ" Then isexee = True
+            If Encoding.ASCII.GetString(reader.ReadBytes(2)).ToUpper = "MZ" Then isexe = True
         End Using
-        If My.Settings.fgexe = True And Not isexee Then Return ""
+        If My.Settings.fgexe = True And Not isexe Then Return ""
         Dim md5 As New MD5CryptoServiceProvider
         Dim buff As New StringBuilder
         Using fsin As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 8192)
@@ -119,7 +119,7 @@ Partial Public Class Form1
             Next
         End If
         If md5s.Contains(buff.ToString) Then Return malware
-        If My.Settings.fgheur = True And issmall = True And (isexee Or isscript) Then
+        If My.Settings.fgheur = True And issmall = True And (isexe Or isscript) Then
             heur = True
             If My.Settings.fghlevel = "High" Then
                 Dim filenn As String = getfilenameonlywithnoext(path).ToLower
@@ -131,7 +131,7 @@ Partial Public Class Form1
             End If
             Dim fbytes As String = BitConverter.ToString(File.ReadAllBytes(path))
             Dim count As Integer = 0
-            If isexee Then
+            If isexe Then
                 If Not fbytes.Contains("43-00-6F-00-6D-00-70-00-61-00-6E-00-79-00-4E-00-61-00-6D-00-65-00-00-00-00-00-4D-00-69-00-63-00-72-00-6F-00-73-00-6F-00-66-00-74-00-20-00-43-00-6F-00-72-00-70-00-6F-00-72-00-61-00-74-00-69-00-6F-00-6E") Then
                     For j As Integer = 0 To bytelist.Count - 1
                         Dim byt() As String = bytelist(j).Split(",")

@@ -395,9 +395,9 @@ Partial Public Class Form1
 
         usbguardset.BringToFront()
 
-        ' The checkbox is refreshed from isenabledd each time this page opens, rather than kept
+        ' The checkbox is refreshed from firewallenabled each time this page opens, rather than kept
         ' from the last visit.
-        If isenabledd() = True Then
+        If firewallenabled() = True Then
             CheckBox17.Checked = True
         Else
             CheckBox17.Checked = False

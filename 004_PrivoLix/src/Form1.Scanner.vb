@@ -65,7 +65,7 @@ Partial Public Class Form1
                     Dim isbat As Boolean = False
                     Dim isdir As Boolean = False
                     Dim inmd5list As Boolean = False
-                    Dim isexee As Boolean = False
+                    Dim isexe As Boolean = False
                     Dim isscript As Boolean = False
                     ' Each of the two scanner threads reads its own file's bytes.
                     Dim bytes As String = ""
@@ -102,36 +102,36 @@ Partial Public Class Form1
                         isscript = True
                     End If
                     Dim info As New System.IO.FileInfo(item.path)
-                    Dim sizee As Long = info.Length
+                    Dim filesize As Long = info.Length
                     If My.Settings.scansizet Then
 
                         If My.Settings.scansize = "5MB" Then
-                            If sizee < 5242880 Then
+                            If filesize < 5242880 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "10MB" Then
-                            If sizee < 10485760 Then
+                            If filesize < 10485760 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "25MB" Then
-                            If sizee < 26214400 Then
+                            If filesize < 26214400 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "50MB" Then
-                            If sizee < 52428800 Then
+                            If filesize < 52428800 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "100MB" Then
-                            If sizee < 104857600 Then
-                                If sizee < 26214400 Then
+                            If filesize < 104857600 Then
+                                If filesize < 26214400 Then
                                     issmall = True
                                 End If
                             Else
@@ -140,7 +140,7 @@ Partial Public Class Form1
 
                         End If
                     Else
-                        If sizee < 26214400 Then
+                        If filesize < 26214400 Then
                             issmall = True
                         End If
                     End If
@@ -154,10 +154,10 @@ Partial Public Class Form1
                     reader.Close()
                     stream1.Close()
                     If strHex.ToUpper = "MZ" Then
-                        isexee = True
+                        isexe = True
                     End If
                     If My.Settings.scanexe = True Then
-                        If Not isexee Then
+                        If Not isexe Then
                             Continue For
                         End If
                     End If
@@ -204,7 +204,7 @@ Partial Public Class Form1
                                 If File.Exists(item.path) Then
                                     If My.Settings.scanhlevel = "High" Then
 
-                                        If isexee Or isscript Then
+                                        If isexe Or isscript Then
                                             Dim filenn = getfilenameonlywithnoext(item.path).ToLower
                                             If inwindows(item.path) Then
 
@@ -222,15 +222,15 @@ Partial Public Class Form1
 
                                     End If
 
-                                    If isexee Or isscript Then
+                                    If isexe Or isscript Then
                                         Dim str1 As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read)
                                         Dim reader1 As New System.IO.BinaryReader(str1)
-                                        Dim nByte As Byte() = reader1.ReadBytes(sizee)
+                                        Dim nByte As Byte() = reader1.ReadBytes(filesize)
                                         bytes = System.BitConverter.ToString(nByte)
                                         reader1.Close()
                                         str1.Close()
                                     End If
-                                    If isexee Then
+                                    If isexe Then
                                         If Not bytes.Contains("43-00-6F-00-6D-00-70-00-61-00-6E-00-79-00-4E-00-61-00-6D-00-65-00-00-00-00-00-4D-00-69-00-63-00-72-00-6F-00-73-00-6F-00-66-00-74-00-20-00-43-00-6F-00-72-00-70-00-6F-00-72-00-61-00-74-00-69-00-6F-00-6E") Then
                                             Dim count As String = 0
                                             For j As Integer = 0 To bytelist.Count - 1

@@ -213,7 +213,7 @@ Partial Public Class Form1
         Else
             CheckBox11.Checked = False
         End If
-        If isenabledd() = True Then
+        If firewallenabled() = True Then
             CheckBox17.Checked = True
         Else
             CheckBox17.Checked = False

@@ -243,7 +243,7 @@ Partial Public Class Form1
         End If
         My.Settings.Save()
     End Sub
-    Function isenabledd()
+    Function firewallenabled()
         Dim val1 As String = My.Computer.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\StandardProfile").GetValue("EnableFirewall")
         ' Both OpenSubKey calls return Nothing for a missing key, and GetValue on Nothing throws a
         ' NullReferenceException.
