@@ -114,11 +114,11 @@ Partial Public Class Form1
         sender.ForeColor = Color.DarkGray
     End Sub
 
-    Private Sub Label11_MouseEnter(sender As Object, e As EventArgs) Handles Label17.MouseEnter, Label33.MouseEnter, Label7.MouseEnter
+    Private Sub backlabel_MouseEnter(sender As Object, e As EventArgs) Handles Label17.MouseEnter, Label33.MouseEnter, Label7.MouseEnter
         sender.ForeColor = Color.FromArgb(28, 147, 64)
     End Sub
 
-    Private Sub Label11_MouseLeave(sender As Object, e As EventArgs) Handles Label17.MouseLeave, Label33.MouseLeave, Label7.MouseLeave
+    Private Sub backlabel_MouseLeave(sender As Object, e As EventArgs) Handles Label17.MouseLeave, Label33.MouseLeave, Label7.MouseLeave
         sender.ForeColor = Color.WhiteSmoke
     End Sub
 
