@@ -13,10 +13,10 @@ Partial Public Class Form1
         On Error Resume Next
         If isscan1 Then
             Invoke(Sub() Button6.Text = scanning & " " & 0 & "%")
-            If Not customsca Then
+            If Not iscustomscan Then
                 regscan()
             Else
-                customsca = False
+                iscustomscan = False
             End If
             dirdb.Clear()
             For Each dira As String In localwhitelist
@@ -64,8 +64,8 @@ Partial Public Class Form1
                     Dim issmall As Boolean = False
                     Dim isbat As Boolean = False
                     Dim isdir As Boolean = False
-                    Dim isgoodd As Boolean = False
-                    Dim isexee As Boolean = False
+                    Dim inmd5list As Boolean = False
+                    Dim isexe As Boolean = False
                     Dim isscript As Boolean = False
                     ' Each of the two scanner threads reads its own file's bytes.
                     Dim bytes As String = ""
@@ -102,36 +102,36 @@ Partial Public Class Form1
                         isscript = True
                     End If
                     Dim info As New System.IO.FileInfo(item.path)
-                    Dim sizee As Long = info.Length
+                    Dim filesize As Long = info.Length
                     If My.Settings.scansizet Then
 
                         If My.Settings.scansize = "5MB" Then
-                            If sizee < 5242880 Then
+                            If filesize < 5242880 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "10MB" Then
-                            If sizee < 10485760 Then
+                            If filesize < 10485760 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "25MB" Then
-                            If sizee < 26214400 Then
+                            If filesize < 26214400 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "50MB" Then
-                            If sizee < 52428800 Then
+                            If filesize < 52428800 Then
                                 issmall = True
                             Else
                                 Continue For
                             End If
                         ElseIf My.Settings.scansize = "100MB" Then
-                            If sizee < 104857600 Then
-                                If sizee < 26214400 Then
+                            If filesize < 104857600 Then
+                                If filesize < 26214400 Then
                                     issmall = True
                                 End If
                             Else
@@ -140,7 +140,7 @@ Partial Public Class Form1
 
                         End If
                     Else
-                        If sizee < 26214400 Then
+                        If filesize < 26214400 Then
                             issmall = True
                         End If
                     End If
@@ -154,10 +154,10 @@ Partial Public Class Form1
                     reader.Close()
                     stream1.Close()
                     If strHex.ToUpper = "MZ" Then
-                        isexee = True
+                        isexe = True
                     End If
                     If My.Settings.scanexe = True Then
-                        If Not isexee Then
+                        If Not isexe Then
                             Continue For
                         End If
                     End If
@@ -197,14 +197,14 @@ Partial Public Class Form1
                         Invoke(New MethodInvoker(AddressOf adddig))
                     Else
                         If md5s.Contains(buff.ToString) Then
-                            isgoodd = True
+                            inmd5list = True
                         End If
                         If My.Settings.scanheur Then
                             If issmall Then
                                 If File.Exists(item.path) Then
                                     If My.Settings.scanhlevel = "High" Then
 
-                                        If isexee Or isscript Then
+                                        If isexe Or isscript Then
                                             Dim filenn = getfilenameonlywithnoext(item.path).ToLower
                                             If inwindows(item.path) Then
 
@@ -222,15 +222,15 @@ Partial Public Class Form1
 
                                     End If
 
-                                    If isexee Or isscript Then
+                                    If isexe Or isscript Then
                                         Dim str1 As New FileStream(item.path, FileMode.Open, FileAccess.Read, FileShare.Read)
                                         Dim reader1 As New System.IO.BinaryReader(str1)
-                                        Dim nByte As Byte() = reader1.ReadBytes(sizee)
+                                        Dim nByte As Byte() = reader1.ReadBytes(filesize)
                                         bytes = System.BitConverter.ToString(nByte)
                                         reader1.Close()
                                         str1.Close()
                                     End If
-                                    If isexee Then
+                                    If isexe Then
                                         If Not bytes.Contains("43-00-6F-00-6D-00-70-00-61-00-6E-00-79-00-4E-00-61-00-6D-00-65-00-00-00-00-00-4D-00-69-00-63-00-72-00-6F-00-73-00-6F-00-66-00-74-00-20-00-43-00-6F-00-72-00-70-00-6F-00-72-00-61-00-74-00-69-00-6F-00-6E") Then
                                             Dim count As String = 0
                                             For j As Integer = 0 To bytelist.Count - 1
@@ -322,7 +322,7 @@ Partial Public Class Form1
                         If isbat Then
                             bytes = ""
                         Else
-                            If isgoodd Then
+                            If inmd5list Then
                                 If My.Settings.cleanauto Then
                                     dela(item.path)
                                     Thread.Sleep(10)
@@ -393,9 +393,9 @@ Partial Public Class Form1
         files.Text = scanned
         TextBox1.Text = viruss
         ProgressBar2.Value = scanned
-        Dim fals As Double = Val(ProgressBar2.Value)
-        Dim fals2 As Double = Val(ProgressBar2.Maximum)
-        Dim res As Double = fals / fals2 * 100
+        Dim progress As Double = Val(ProgressBar2.Value)
+        Dim progressmax As Double = Val(ProgressBar2.Maximum)
+        Dim res As Double = progress / progressmax * 100
         Dim ress As String = Math.Truncate(res)
         Button6.Text = scanning & " " & ress & "%"
         timesec.Text = $"{watch.Elapsed.Hours.ToString("00")}:{watch.Elapsed.Minutes.ToString("00")}:{watch.Elapsed.Seconds.ToString("00")}"
@@ -413,15 +413,15 @@ Partial Public Class Form1
             If File.Exists(aa) Then
                 File.Copy(aa, qup)
                 Dim strValue As String = aa & "|" & qup & "|" & malware
-                Dim objReader As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata" & ".xdb", True)
-                objReader.WriteLine(strValue)
-                objReader.Close()
+                Dim objWriter As New System.IO.StreamWriter(Application.StartupPath & "\quarantinedata" & ".xdb", True)
+                objWriter.WriteLine(strValue)
+                objWriter.Close()
                 File.Delete(aa)
             End If
         Catch ex As Exception
             If File.Exists(aa) Then
                 rtpdb.Add(aa)
-                MoveFileEx(aa, vbNullString, 4)
+                MoveFileEx(aa, vbNullString, MOVEFILE_DELAY_UNTIL_REBOOT)
             End If
         End Try
     End Sub
@@ -467,9 +467,9 @@ Partial Public Class Form1
             cd.ini = reglist(i).Split("|")
             If cd.ini(0) = "key" Then
                 If cd.ini(1) = "hkml" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeylm))
                             Invoke(New MethodInvoker(AddressOf addk))
@@ -477,9 +477,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hku" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhku))
                             Invoke(New MethodInvoker(AddressOf addk2))
@@ -487,9 +487,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hkcu" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcu))
                             Invoke(New MethodInvoker(AddressOf addk3))
@@ -497,9 +497,9 @@ Partial Public Class Form1
                     End If
 
                 ElseIf cd.ini(1) = "hkcr" Then
-                    Dim kmonh As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcr))
                             Invoke(New MethodInvoker(AddressOf addk5))
@@ -508,9 +508,9 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcc" Then
 
-                    Dim kmonh As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
-                    If Not kmonh Is Nothing Then
-                        kmonh.Close()
+                    Dim regkey As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
+                    If Not regkey Is Nothing Then
+                        regkey.Close()
                         If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddkeyhkcc))
                             Invoke(New MethodInvoker(AddressOf ad4))
@@ -523,11 +523,11 @@ Partial Public Class Form1
 
                 If cd.ini(1) = "hkml" Then
 
-                    Dim monh As Object = Nothing
+                    Dim regvalue As Object = Nothing
                     Dim vkey As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey(cd.ini(2), True)
-                    monh = vkey.GetValue(cd.ini(3), Nothing)
+                    regvalue = vkey.GetValue(cd.ini(3), Nothing)
                     vkey.Close()
-                    If monh = cd.ini(4) Then
+                    If regvalue = cd.ini(4) Then
                         If Not localwhitelist.Contains("HKEY_LOCAL_MACHINE\" & cd.ini(2) & "\" & cd.ini(3)) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehklm))
                             Invoke(New MethodInvoker(AddressOf adv))
@@ -535,11 +535,11 @@ Partial Public Class Form1
                     End If
                 ElseIf cd.ini(1) = "hku" Then
                     If Not localwhitelist.Contains("HKEY_USERS\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.Users.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehku))
                             Invoke(New MethodInvoker(AddressOf adv2))
                         End If
@@ -547,11 +547,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcu" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_USER\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcu))
                             Invoke(New MethodInvoker(AddressOf adv3))
                         End If
@@ -559,11 +559,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcr" Then
                     If Not localwhitelist.Contains("HKEY_CLASSES_ROOT\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.ClassesRoot.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcr))
                             Invoke(New MethodInvoker(AddressOf adv4))
                         End If
@@ -571,11 +571,11 @@ Partial Public Class Form1
 
                 ElseIf cd.ini(1) = "hkcc" Then
                     If Not localwhitelist.Contains("HKEY_CURRENT_CONFIG\" & cd.ini(2) & "\" & cd.ini(3)) Then
-                        Dim monh As Object = Nothing
+                        Dim regvalue As Object = Nothing
                         Dim vkey As RegistryKey = My.Computer.Registry.CurrentConfig.OpenSubKey(cd.ini(2), True)
-                        monh = vkey.GetValue(cd.ini(3), Nothing)
+                        regvalue = vkey.GetValue(cd.ini(3), Nothing)
                         vkey.Close()
-                        If monh = cd.ini(4) Then
+                        If regvalue = cd.ini(4) Then
                             Invoke(New MethodInvoker(AddressOf cd.invaddvaluehkcc))
                             Invoke(New MethodInvoker(AddressOf adv5))
                         End If
@@ -613,7 +613,7 @@ Partial Public Class Form1
     End Function
 
     Private Function getfilenameonlywithnoext(ByVal fullpath As String) As String
-        Return vault.getfilenamewithext(fullpath)
+        Return vault.getfilenamewithnoext(fullpath)
     End Function
 
     Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
@@ -785,9 +785,6 @@ Partial Public Class Form1
         countthreats()
     End Sub
 #End Region
-
-    Public Delegate Sub MyInvokds_()
-    Public Delegate Sub MyInvoker()
 
     ''' <summary>
     ''' One file under scan. Its inv* methods run on the UI thread and list the file in ListView1

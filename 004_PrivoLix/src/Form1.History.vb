@@ -105,11 +105,11 @@ Partial Public Class Form1
 
             ' The file is rebuilt from the rows still listed, always in three-field form. A
             ' two-field record shown as "Unknown" is written back as "orig|quar|Unknown".
-            Dim rewdsdw As New StreamWriter(quarpath)
-            For rewrew As Integer = 0 To ListView2.Items.Count - 1
-                rewdsdw.WriteLine(ListView2.Items(rewrew).SubItems(2).Text & "|" & ListView2.Items(rewrew).SubItems(3).Text & "|" & ListView2.Items(rewrew).Text)
+            Dim quarwriter As New StreamWriter(quarpath)
+            For itemindex As Integer = 0 To ListView2.Items.Count - 1
+                quarwriter.WriteLine(ListView2.Items(itemindex).SubItems(2).Text & "|" & ListView2.Items(itemindex).SubItems(3).Text & "|" & ListView2.Items(itemindex).Text)
             Next
-            rewdsdw.Close()
+            quarwriter.Close()
 
             processes.Clear()
             MsgBox(restored, MsgBoxStyle.Information)
@@ -136,11 +136,11 @@ Partial Public Class Form1
         ' This runs even when nothing was checked. The file is always rebuilt from the rows
         ' listed, so records not loaded into the list are dropped.
         Dim quarpath As String = Application.StartupPath & "\quarantinedata.xdb"
-        Dim rewdsdw As New StreamWriter(quarpath)
-        For rewrew As Integer = 0 To ListView2.Items.Count - 1
-            rewdsdw.WriteLine(ListView2.Items(rewrew).SubItems(2).Text & "|" & ListView2.Items(rewrew).SubItems(3).Text & "|" & ListView2.Items(rewrew).Text)
+        Dim quarwriter As New StreamWriter(quarpath)
+        For itemindex As Integer = 0 To ListView2.Items.Count - 1
+            quarwriter.WriteLine(ListView2.Items(itemindex).SubItems(2).Text & "|" & ListView2.Items(itemindex).SubItems(3).Text & "|" & ListView2.Items(itemindex).Text)
         Next
-        rewdsdw.Close()
+        quarwriter.Close()
     End Sub
 
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
@@ -192,9 +192,9 @@ Partial Public Class Form1
                 ' apart.
                 localwhitelist.Add(FolderBrowserDialog2.SelectedPath)
                 ListView4.Items.Add(FolderBrowserDialog2.SelectedPath)
-                Dim loocalwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-                loocalwhlist.WriteLine(FolderBrowserDialog2.SelectedPath)
-                loocalwhlist.Close()
+                Dim localwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+                localwhlist.WriteLine(FolderBrowserDialog2.SelectedPath)
+                localwhlist.Close()
             End If
         Catch ex As Exception
             MsgBox(adderror, MsgBoxStyle.Critical)
@@ -209,9 +209,9 @@ Partial Public Class Form1
         Try
             localwhitelist.Add(OpenFileDialog1.FileName)
             ListView4.Items.Add(OpenFileDialog1.FileName)
-            Dim loocalwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
-            loocalwhlist.WriteLine(OpenFileDialog1.FileName)
-            loocalwhlist.Close()
+            Dim localwhlist As New IO.StreamWriter(Application.StartupPath & "\localwhitelist.xdb", True)
+            localwhlist.WriteLine(OpenFileDialog1.FileName)
+            localwhlist.Close()
         Catch ex As Exception
             MsgBox(adderror, MsgBoxStyle.Critical)
         End Try
@@ -273,9 +273,9 @@ Partial Public Class Form1
                 For Each i As ListViewItem In ListView3.SelectedItems
                     ' A log is deleted only if its path exactly equals a file in the logs folder.
                     ' Rows pointing elsewhere are removed from the list but their files are kept.
-                    For Each rewde As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                        If rewde = i.Text Then
-                            File.Delete(rewde)
+                    For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                        If logfile = i.Text Then
+                            File.Delete(logfile)
                         End If
                     Next
                     ListView3.Items.Remove(i)
@@ -287,8 +287,8 @@ Partial Public Class Form1
             ' deletes.
             ListView3.Items.Clear()
             Try
-                For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                    ListView3.Items.Add(dsewe)
+                For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                    ListView3.Items.Add(logfile)
                 Next
             Catch ex As Exception
             End Try
@@ -301,16 +301,16 @@ Partial Public Class Form1
         Try
             ' A failed delete stops the loop, and the reload below then shows the files still
             ' present.
-            For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                File.Delete(dsewe)
+            For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                File.Delete(logfile)
             Next
         Catch ex As Exception
         End Try
 
         ListView3.Items.Clear()
         Try
-            For Each dsewe As String In Directory.GetFiles(Application.StartupPath & "\logs")
-                ListView3.Items.Add(dsewe)
+            For Each logfile As String In Directory.GetFiles(Application.StartupPath & "\logs")
+                ListView3.Items.Add(logfile)
             Next
         Catch ex As Exception
         End Try
@@ -395,9 +395,9 @@ Partial Public Class Form1
 
         usbguardset.BringToFront()
 
-        ' The checkbox is refreshed from isenabledd each time this page opens, rather than kept
+        ' The checkbox is refreshed from firewallenabled each time this page opens, rather than kept
         ' from the last visit.
-        If isenabledd() = True Then
+        If firewallenabled() = True Then
             CheckBox17.Checked = True
         Else
             CheckBox17.Checked = False
@@ -526,11 +526,11 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Closure holders for quarantine_Load, which fills the history page from a background thread;
-    ''' their methods run on the UI thread. vars holds the form and the current quarantinedata.xdb
+    ''' Closure holders for loadhistory, which fills the history page from a background thread;
+    ''' their methods run on the UI thread. quarantineline holds the form and the current quarantinedata.xdb
     ''' line split at "|" (original|quarantined|threat name).
     ''' </summary>
-    Public Class vars
+    Public Class quarantineline
         Public fn As Form1
         Public spli() As String
     End Class
@@ -539,65 +539,65 @@ Partial Public Class Form1
     ''' Builds one ListView2 row the way Button25_Click does: threat name ("Unknown" for a
     ''' two-field line), file name, original path, quarantined path.
     ''' </summary>
-    Public Class vars22
-        Public fn As vars
+    Public Class quarantinerow
+        Public fn As quarantineline
         Public item As ListViewItem
 
-        Sub dec()
+        Sub addunknown()
             item = fn.fn.ListView2.Items.Add("Unknown", 0)
         End Sub
 
-        Sub dec2()
+        Sub addname()
             item = fn.fn.ListView2.Items.Add(fn.spli(2), 0)
         End Sub
 
-        Sub dec3()
+        Sub addfilename()
             item.SubItems.Add(fn.fn.getfilenameonly(fn.spli(0)))
         End Sub
 
-        Sub dec4()
+        Sub addoriginal()
             item.SubItems.Add(fn.spli(0))
         End Sub
 
-        Sub dec5()
+        Sub addquarantined()
             item.SubItems.Add(fn.spli(1))
         End Sub
     End Class
 
     ''' <summary>
-    ''' One log file: fn2 lists its path in ListView3.
+    ''' One log file: add lists its path in ListView3.
     ''' </summary>
-    Public Class vars2
+    Public Class logrow
         Public fn As Form1
         Public logpath As String
 
-        Sub New(ByVal other As vars2)
+        Sub New(ByVal other As logrow)
             If other IsNot Nothing Then
                 fn = other.fn
                 logpath = other.logpath
             End If
         End Sub
 
-        Sub fn2()
+        Sub add()
             fn.ListView3.Items.Add(logpath)
         End Sub
     End Class
 
     ''' <summary>
-    ''' One local whitelist entry: fn2 lists it in ListView4.
+    ''' One local whitelist entry: add lists it in ListView4.
     ''' </summary>
-    Public Class vars3
+    Public Class whitelistrow
         Public fn As Form1
         Public comp As String
 
-        Sub New(ByVal other As vars3)
+        Sub New(ByVal other As whitelistrow)
             If other IsNot Nothing Then
                 fn = other.fn
                 comp = other.comp
             End If
         End Sub
 
-        Sub fn2()
+        Sub add()
             fn.ListView4.Items.Add(comp)
         End Sub
     End Class
